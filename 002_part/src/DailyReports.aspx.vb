@@ -1,0 +1,4 @@
+Partial Class DailyReports
+    Inherits System.Web.UI.Page
+
+End Class

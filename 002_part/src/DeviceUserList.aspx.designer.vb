@@ -1,0 +1,14 @@
+Option Strict On
+Option Explicit On
+
+Partial Public Class DeviceUserList
+
+    '''<summary>
+    '''grid1 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents grid1 As Global.Obout.Grid.Grid
+End Class

@@ -1,0 +1,12 @@
+Imports System.Web
+Imports System.Web.Security
+Imports System.Web.UI
+Imports System.Web.UI.WebControls
+Imports System.Web.UI.WebControls.WebParts
+Imports System.Web.UI.HtmlControls
+Imports FenreNorWebSDK
+
+Partial Public Class ExportEmployeeProfiles
+    Inherits System.Web.UI.Page
+
+End Class

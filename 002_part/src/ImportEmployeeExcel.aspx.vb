@@ -1,0 +1,4 @@
+Partial Public Class ImportEmployeeExcel
+    Inherits System.Web.UI.Page
+
+End Class

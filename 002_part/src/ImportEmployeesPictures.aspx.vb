@@ -1,0 +1,3 @@
+Partial Class ImportEmployeesPictures
+    Inherits System.Web.UI.Page
+End Class

@@ -1,0 +1,4 @@
+Partial Class LeaveRecordsReport
+    Inherits System.Web.UI.Page
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class NoPermission
+    Inherits System.Web.UI.Page
+
+End Class

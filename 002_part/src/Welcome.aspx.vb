@@ -1,0 +1,6 @@
+Imports Microsoft.VisualBasic
+
+Partial Public Class Welcome
+    Inherits System.Web.UI.Page
+
+End Class
