@@ -97,7 +97,7 @@ Partial Class DBSettings1
         'cmbDatabaseType
         '
         Me.cmbDatabaseType.FormattingEnabled = True
-        Me.cmbDatabaseType.Items.AddRange(New Object() {"MS SQL Server"})
+        Me.cmbDatabaseType.Items.AddRange(New Object() {"MS SQL Server", "MS Access", "Oracle", "MY SQL"})
         Me.cmbDatabaseType.Location = New System.Drawing.Point(120, 24)
         Me.cmbDatabaseType.Name = "cmbDatabaseType"
         Me.cmbDatabaseType.Size = New System.Drawing.Size(221, 21)
