@@ -170,18 +170,19 @@ Namespace Obout.Grid
                 Dim row As New GridRow With {.Index = i, .Values = Record(i)}
                 Controls.Add(row)
                 _rows.Add(row)
+                ' Cells are filled before they join the row, so that on postback their saved state (RowDataBound's changes) wins.
                 For Each col In Columns
-                    Dim cell As New TableCell, text = Convert.ToString(row.Values(col.DataField))
-                    row.Cells.Add(cell)
+                    Dim cell As New TableCell, text = Convert.ToString(row.Values(col.DataField)), c As GridTemplateContainer = Nothing
                     Dim tpl = Templates.Find(Function(t) t.ID = col.TemplateId)
                     If col.TemplateId <> "" AndAlso tpl IsNot Nothing AndAlso tpl.Template IsNot Nothing Then
-                        Dim c As New GridTemplateContainer(text, tbl.DefaultView(i), i)
-                        cell.Controls.Add(c)
+                        c = New GridTemplateContainer(text, tbl.DefaultView(i), i)
                         tpl.Template.InstantiateIn(c)
-                        If bind Then c.DataBind()
+                        cell.Controls.Add(c)
                     Else
                         cell.Text = HttpUtility.HtmlEncode(text)
                     End If
+                    row.Cells.Add(cell)
+                    If bind AndAlso c IsNot Nothing Then c.DataBind()
                 Next
                 If bind Then RaiseEvent RowDataBound(Me, New GridRowEventArgs(row))
             Next
