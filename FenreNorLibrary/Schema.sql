@@ -22,3 +22,141 @@ CREATE TABLE SystemUsers (
 INSERT INTO Roles (RoleId, RoleName, Description, Permissions) VALUES (1, 'Administrator', 'All rights', 'MainAdmin');
 INSERT INTO SystemUsers (UserName, Password, FullName, RoleId, Phone, Email, CompanyAccess)
   VALUES ('Admin', 'yTn2+7FpJw5JGWv48Z6vtQ==', 'Administrator', 1, '', '', '');
+
+-- Masters
+CREATE TABLE Companies (
+  CompanyId INT AUTO_INCREMENT PRIMARY KEY,
+  CompanyName VARCHAR(200) NOT NULL,
+  Description VARCHAR(500) NOT NULL DEFAULT '',
+  Logo LONGBLOB
+);
+
+CREATE TABLE CompanyDocuments (
+  CompanyDocumentId INT AUTO_INCREMENT PRIMARY KEY,
+  CompanyId INT NOT NULL,
+  DocumentName VARCHAR(200) NOT NULL,
+  DocumentDate DATETIME,
+  FileName VARCHAR(255) NOT NULL DEFAULT '',
+  DocumentImage LONGBLOB,
+  Description VARCHAR(500) NOT NULL DEFAULT '',
+  UpdatedBy INT
+);
+
+CREATE TABLE Departments (
+  DepartmentId INT AUTO_INCREMENT PRIMARY KEY,
+  CompanyId INT NOT NULL,
+  DepartmentName VARCHAR(200) NOT NULL,
+  Grade INT NOT NULL DEFAULT 0,
+  Code VARCHAR(100) NOT NULL DEFAULT '',
+  Description VARCHAR(500) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE Designations (
+  DesignationId INT AUTO_INCREMENT PRIMARY KEY,
+  Designation VARCHAR(200) NOT NULL,
+  Grade INT NOT NULL DEFAULT 0,
+  Description VARCHAR(500) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE EmploymentTypes (
+  EmploymentTypeId INT AUTO_INCREMENT PRIMARY KEY,
+  EmploymentType VARCHAR(200) NOT NULL,
+  Description VARCHAR(500) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE HolidayGroups (
+  HolidayGroupId INT AUTO_INCREMENT PRIMARY KEY,
+  HolidayGroupName VARCHAR(200) NOT NULL,
+  Description VARCHAR(500) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE Holidays (
+  HolidayId INT AUTO_INCREMENT PRIMARY KEY,
+  Holiday VARCHAR(200) NOT NULL,
+  HolidayDate DATE NOT NULL,
+  HolidayGroupId INT NOT NULL
+);
+
+CREATE TABLE LeaveTypes (
+  LeaveTypeId INT AUTO_INCREMENT PRIMARY KEY,
+  LeaveType VARCHAR(200) NOT NULL,
+  LeaveTypeCode VARCHAR(50) NOT NULL,
+  Description VARCHAR(500) NOT NULL DEFAULT '',
+  CarryForwardLimit INT NOT NULL DEFAULT 0,
+  YearlyLimit INT NOT NULL DEFAULT 0,
+  IsPaidLeave INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE Shifts (
+  ShiftId INT AUTO_INCREMENT PRIMARY KEY,
+  Shift VARCHAR(200) NOT NULL,
+  ShiftCode VARCHAR(50) NOT NULL,
+  IsNightShift INT NOT NULL DEFAULT 0,
+  IsFlexShift INT NOT NULL DEFAULT 0,
+  BeginTime DATETIME NOT NULL,
+  EndTime DATETIME NOT NULL,
+  IsBreak1 INT NOT NULL DEFAULT 0,
+  Break1BeginTime DATETIME,
+  Break1EndTime DATETIME,
+  IsBreak2 INT NOT NULL DEFAULT 0,
+  Break2BeginTime DATETIME,
+  Break2EndTime DATETIME
+);
+
+CREATE TABLE ShiftRosters (
+  ShiftRosterId INT AUTO_INCREMENT PRIMARY KEY,
+  ShiftRosterName VARCHAR(200) NOT NULL,
+  Description VARCHAR(500) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE AttendanceRules (
+  AttendanceRuleId INT AUTO_INCREMENT PRIMARY KEY,
+  AttendanceRule VARCHAR(200) NOT NULL,
+  LateComingGraceTime INT NOT NULL DEFAULT 0,
+  EarlyGoingGraceTime INT NOT NULL DEFAULT 0,
+  AttendanceFormula VARCHAR(100) NOT NULL DEFAULT '',
+  WeeklyOff1 VARCHAR(100) NOT NULL DEFAULT '',
+  WeeklyOff2 VARCHAR(100) NOT NULL DEFAULT '',
+  WeeklyHalfDay VARCHAR(100) NOT NULL DEFAULT '',
+  FullDayDuration INT NOT NULL DEFAULT 0,
+  HalfDayDuration INT NOT NULL DEFAULT 0,
+  DeductBreakHrs INT NOT NULL DEFAULT 0
+);
+
+-- One row: the default shift and attendance rule.
+CREATE TABLE MasterSettings (
+  ShiftName VARCHAR(200) NOT NULL,
+  ShiftCode VARCHAR(50) NOT NULL,
+  IsNightShift INT NOT NULL DEFAULT 0,
+  IsFlexShift INT NOT NULL DEFAULT 0,
+  BeginTime DATETIME NOT NULL,
+  EndTime DATETIME NOT NULL,
+  IsBreak1 INT NOT NULL DEFAULT 0,
+  Break1BeginTime DATETIME,
+  Break1EndTime DATETIME,
+  IsBreak2 INT NOT NULL DEFAULT 0,
+  Break2BeginTime DATETIME,
+  Break2EndTime DATETIME,
+  LateComingGraceTime INT NOT NULL DEFAULT 0,
+  EarlyGoingGraceTime INT NOT NULL DEFAULT 0,
+  AttendanceFormula VARCHAR(100) NOT NULL DEFAULT '',
+  WeeklyOff1 VARCHAR(100) NOT NULL DEFAULT '',
+  WeeklyOff2 VARCHAR(100) NOT NULL DEFAULT '',
+  WeeklyHalfDay VARCHAR(100) NOT NULL DEFAULT '',
+  FullDayDuration INT NOT NULL DEFAULT 0,
+  HalfDayDuration INT NOT NULL DEFAULT 0,
+  DeductBreakHrs INT NOT NULL DEFAULT 0
+);
+
+-- Attendance of FreezeMonth/FreezeYear is frozen up to FreezeDay.
+CREATE TABLE FreezeMonths (
+  FreezeMonthId INT AUTO_INCREMENT PRIMARY KEY,
+  FreezeDay INT NOT NULL,
+  FreezeMonth INT NOT NULL,
+  FreezeYear INT NOT NULL
+);
+
+-- Seed: the default holiday group (AddEditHolidayGroup keeps it) and the master settings row.
+INSERT INTO HolidayGroups (HolidayGroupId, HolidayGroupName, Description) VALUES (1, 'General Holidays', 'Default group');
+INSERT INTO MasterSettings (ShiftName, ShiftCode, BeginTime, EndTime, AttendanceFormula, FullDayDuration, HalfDayDuration)
+  VALUES ('General', 'GS', '2000-01-01 09:00:00', '2000-01-01 18:00:00', 'First and Last Punch', 240, 480);
