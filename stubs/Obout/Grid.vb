@@ -80,7 +80,7 @@ Namespace Obout.Grid
 
         Public Property AllowPaging As Boolean = True
         Public Property PageSize As Integer = 10
-        Private PageIndex As Integer, EditIndex As Integer = -1, Names As String(), Data As New ArrayList
+        Private PageIndex As Integer, EditIndex As Integer = -1, Names As String(), Data As New ArrayList, Auto As Boolean
 
         ' Paging, the edited row and the bound fields and rows live in ViewState, so Rows, SelectedRecords, paging and the commands work on postback.
         Protected Overrides Function SaveViewState() As Object
@@ -154,6 +154,11 @@ Namespace Obout.Grid
 
         Private Sub Build(bind As Boolean)
             Dim tbl As New DataTable, rows = Data, first = 0, last = rows.Count - 1
+            ' With no declared columns, one column per field (Obout's AutoGenerateColumns).
+            If Auto OrElse Columns.Count = 0 Then
+                Auto = True : Columns.Clear()
+                Columns.AddRange(From n In Names Select New Column With {.DataField = n, .HeaderText = n})
+            End If
             For Each n In Names
                 tbl.Columns.Add(n, GetType(Object))
             Next
