@@ -22,3 +22,95 @@ CREATE TABLE SystemUsers (
 INSERT INTO Roles (RoleId, RoleName, Description, Permissions) VALUES (1, 'Administrator', 'All rights', 'MainAdmin');
 INSERT INTO SystemUsers (UserName, Password, FullName, RoleId, Phone, Email, CompanyAccess)
   VALUES ('Admin', 'yTn2+7FpJw5JGWv48Z6vtQ==', 'Administrator', 1, '', '', '');
+
+-- Employees
+CREATE TABLE Employees (
+  Id INT AUTO_INCREMENT PRIMARY KEY,
+  EmployeeId VARCHAR(50) NOT NULL UNIQUE,
+  EmployeeName VARCHAR(200),
+  EmployeeSex CHAR(1),
+  BloodGroup VARCHAR(20),
+  CompanyId INT DEFAULT 0,
+  DepartmentId INT DEFAULT 0,
+  DesignationId INT DEFAULT 0,
+  EmploymentTypeId INT DEFAULT 0,
+  EmployeeStatus VARCHAR(20),
+  ShiftId INT DEFAULT 0,
+  HolidayGroupId INT DEFAULT 0,
+  OptionalHolidayGroupId1 INT DEFAULT 0,
+  OptionalHolidayGroupId2 INT DEFAULT 0,
+  AttendanceRuleId INT DEFAULT 0,
+  ShiftRosterId INT DEFAULT 0,
+  DOJ DATE DEFAULT '1900-01-01',
+  DOC DATE DEFAULT '1900-01-01',
+  DOR DATE DEFAULT '3000-01-01',
+  DOB DATE DEFAULT '1900-01-01',
+  EMail VARCHAR(200),
+  FacilityCode VARCHAR(20),
+  CardNumber VARCHAR(50),
+  Password VARCHAR(50),
+  AuthenticationMode VARCHAR(50),
+  RecordStatus INT DEFAULT 1,
+  EmployeeImage LONGBLOB,
+  Fingerprint LONGBLOB,
+  NumberOfFingerprint INT DEFAULT 0,
+  Face LONGBLOB,
+  FaceCount INT DEFAULT 0,
+  ESSLogin VARCHAR(100),
+  ESSPassword VARCHAR(100),
+  ESSRole VARCHAR(50),
+  ContactNumber VARCHAR(50),
+  AlternateContactNumber VARCHAR(50),
+  PersonalEMail VARCHAR(200),
+  SpouseName VARCHAR(200),
+  FatherName VARCHAR(200),
+  MotherName VARCHAR(200),
+  NumberOfMaleChildren INT DEFAULT 0,
+  NumberOfFemaleChildren INT DEFAULT 0,
+  PresentAddress TEXT,
+  PermanentAddress TEXT,
+  EmergencyContact VARCHAR(200),
+  ModeOfTransport VARCHAR(100),
+  HealthInsurance VARCHAR(200),
+  PassportDetails VARCHAR(200),
+  FoodPreference VARCHAR(100),
+  NationalID VARCHAR(100),
+  IncomeTax VARCHAR(100),
+  BankAccount VARCHAR(200),
+  DrivingLicense VARCHAR(100),
+  Hobbies VARCHAR(255)
+);
+
+CREATE TABLE EmployeeDocuments (
+  EmployeeDocumentId INT AUTO_INCREMENT PRIMARY KEY,
+  EmployeeId INT NOT NULL,
+  DocumentName VARCHAR(200),
+  FileName VARCHAR(255),
+  DocumentDate DATE,
+  DocumentImage LONGBLOB,
+  Description VARCHAR(255)
+);
+
+CREATE TABLE EmployeePayslips (
+  EmployeePayslipId INT AUTO_INCREMENT PRIMARY KEY,
+  EmployeeId INT NOT NULL,
+  DocumentName VARCHAR(200),
+  FileName VARCHAR(255),
+  DocumentDate DATE,
+  DocumentImage LONGBLOB,
+  Description VARCHAR(255)
+);
+
+CREATE TABLE EmployeeAuditLogs (
+  AuditLogId INT AUTO_INCREMENT PRIMARY KEY,
+  EmployeeId INT NOT NULL,
+  LogDate DATETIME,
+  SystemUserId INT,
+  Action VARCHAR(255)
+);
+
+CREATE TABLE DepartmentHeads (
+  DepartmentId INT NOT NULL,
+  EmployeeId INT NOT NULL,
+  PRIMARY KEY (DepartmentId, EmployeeId)
+);
