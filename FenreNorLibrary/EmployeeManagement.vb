@@ -61,4 +61,118 @@ Partial Public Class EmployeeManagement
         GetEmployeeDetails(Id, ds, ErrorCode)
     End Sub
 
+    ''' <summary>Saves the official details; ErrorNum 1 when another employee has the employee id.</summary>
+    Public Sub EditEmployeeBasicDetails(ByVal Emp As Employee, ByRef ErrorNum As Integer, ByVal SystemUserId As Object, ByVal WithBiometrics As Boolean)
+        ErrorNum = 0
+        If DatabaseOp.Scalar("SELECT COUNT(*) FROM Employees WHERE EmployeeId = ? AND Id <> ?", Emp.EmployeeId, Emp.Id) > 0 Then ErrorNum = 1 : Return
+        DatabaseOp.Execute("UPDATE Employees SET EmployeeId = ?, EmployeeName = ?, EmployeeSex = ?, BloodGroup = ?, CompanyId = " & CompanyOfDepartment & ", " &
+            "DepartmentId = ?, DesignationId = ?, EmploymentTypeId = ?, EmployeeStatus = ?, ShiftId = ?, AttendanceRuleId = ?, ShiftRosterId = ?, " &
+            "OptionalHolidayGroupId1 = ?, OptionalHolidayGroupId2 = ?, EMail = ?, Password = ?, FacilityCode = ?, CardNumber = ?, AuthenticationMode = ?, " &
+            "ESSLogin = ?, ESSPassword = ?, ESSRole = ?, DOJ = ?, DOC = ?, DOR = ?, EmployeeImage = ?, Fingerprint = ?, NumberOfFingerprint = ?, Face = ?, FaceCount = ? WHERE Id = ?",
+            Emp.EmployeeId, Emp.EmployeeName, Emp.EmployeeSex, Emp.BloodGroup, Emp.DepartmentId, Emp.DepartmentId, Emp.DesignationId, Emp.EmploymentTypeId,
+            Emp.EmployeeStatus, Emp.ShiftId, Emp.AttendanceRuleId, Emp.ShiftRosterId, Emp.HolidayGroupId1, Emp.HolidayGroupId2, Emp.EMail, Emp.Password,
+            Emp.FacilityCode, Emp.CardNumber, Emp.AuthenticationMode, Emp.ESSLogin, Emp.ESSPassword, Emp.ESSRole, Emp.DOJ, Emp.DOC, Emp.DOR,
+            Emp.EmployeeImage, Emp.Fingerprint, Emp.NumberOfFingerprint, Emp.Face, Emp.FaceCount, Emp.Id)
+        Audit(Emp.Id, SystemUserId, "Official details edited")
+    End Sub
+
+    Public Sub EditEmployeePersonalDetails(ByVal Emp As Employee, ByRef Result As Integer, ByVal SystemUserId As Object)
+        DatabaseOp.Execute("UPDATE Employees SET ContactNumber = ?, AlternateContactNumber = ?, PersonalEMail = ?, SpouseName = ?, FatherName = ?, MotherName = ?, " &
+            "DOB = ?, NumberOfMaleChildren = ?, NumberOfFemaleChildren = ?, PresentAddress = ?, PermanentAddress = ?, EmergencyContact = ?, ModeOfTransport = ?, " &
+            "HealthInsurance = ?, PassportDetails = ?, FoodPreference = ?, NationalID = ?, IncomeTax = ?, BankAccount = ?, DrivingLicense = ?, Hobbies = ? WHERE Id = ?",
+            Emp.ContactNumber, Emp.AlternateContactNumber, Emp.PersonalEMail, Emp.SpouseName, Emp.FatherName, Emp.MotherName, Emp.DOB, Emp.NumberOfMaleChildren,
+            Emp.NumberOfFemaleChildren, Emp.PresentAddress, Emp.PermanentAddress, Emp.EmergencyContact, Emp.ModeOfTransport, Emp.HealthInsurance,
+            Emp.PassportDetails, Emp.FoodPreference, Emp.NationalID, Emp.IncomeTax, Emp.BankAccount, Emp.DrivingLicense, Emp.Hobbies, Emp.Id)
+        Result = 0
+        Audit(Emp.Id, SystemUserId, "Personal details edited")
+    End Sub
+
+    ''' <summary>Deletes the employees of these employee ids, with their documents, payslips, audit log and department headships.</summary>
+    Public Sub DeleteEmployees(ByVal EmployeeIds As ArrayList)
+        For Each code As String In EmployeeIds
+            Dim id = DatabaseOp.Scalar("SELECT Id FROM Employees WHERE EmployeeId = ?", code)
+            If id Is Nothing Then Continue For
+            For Each t In {"EmployeeDocuments", "EmployeePayslips", "EmployeeAuditLogs", "DepartmentHeads"}
+                DatabaseOp.Execute("DELETE FROM " & t & " WHERE EmployeeId = ?", id)
+            Next
+            DatabaseOp.Execute("DELETE FROM Employees WHERE Id = ?", id)
+        Next
+    End Sub
+
+    Public Sub GetEmployeeAuditLogs(ByVal EmployeeId As Integer, ByRef ds As DataSet)
+        DatabaseOp.Fill(ds, "SELECT a.LogDate, u.UserName, a.Action FROM EmployeeAuditLogs a LEFT JOIN SystemUsers u ON u.SystemUserId = a.SystemUserId " &
+            "WHERE a.EmployeeId = ? ORDER BY a.AuditLogId DESC", EmployeeId)
+    End Sub
+
+    ' Documents and payslips are rows of EmployeeDocuments and EmployeePayslips, keyed EmployeeDocumentId and EmployeePayslipId: Kind is "EmployeeDocument" or "EmployeePayslip".
+    Private Shared Sub SaveFile(ByVal Kind As String, ByVal Name As String, ByVal FileName As String, ByVal DocumentDate As Date, ByVal Content As Byte(),
+            ByVal Description As String, ByVal EmployeeId As Integer, ByRef Id As Integer, ByVal SystemUserId As Object)
+        Dim args = New Object() {Name, FileName, DocumentDate, Content, Description, EmployeeId, Id}
+        If Id = 0 Then
+            Id = DatabaseOp.Insert("INSERT INTO " & Kind & "s (DocumentName, FileName, DocumentDate, DocumentImage, Description, EmployeeId) VALUES (?, ?, ?, ?, ?, ?)", args.Take(6).ToArray())
+        Else
+            DatabaseOp.Execute("UPDATE " & Kind & "s SET DocumentName = ?, FileName = ?, DocumentDate = ?, DocumentImage = ?, Description = ?, EmployeeId = ? WHERE " & Kind & "Id = ?", args)
+        End If
+        Audit(EmployeeId, SystemUserId, Kind.Substring(8) & " " & Name & " saved")
+    End Sub
+
+    Private Shared Sub DeleteFile(ByVal Kind As String, ByVal Id As Integer, ByVal SystemUserId As Object)
+        Dim ds As DataSet = Nothing
+        DatabaseOp.Fill(ds, "SELECT EmployeeId, DocumentName FROM " & Kind & "s WHERE " & Kind & "Id = ?", Id)
+        If ds.Tables(0).Rows.Count = 0 Then Return
+        DatabaseOp.Execute("DELETE FROM " & Kind & "s WHERE " & Kind & "Id = ?", Id)
+        Audit(ds.Tables(0).Rows(0)("EmployeeId"), SystemUserId, Kind.Substring(8) & " " & ds.Tables(0).Rows(0)("DocumentName") & " deleted")
+    End Sub
+
+    Public Sub GetEmployeeDocumentList(ByRef ds As DataSet, ByVal EmployeeId As Integer)
+        DatabaseOp.Fill(ds, "SELECT EmployeeDocumentId, EmployeeId, DocumentName, DocumentDate, FileName, Description FROM EmployeeDocuments WHERE EmployeeId = ? ORDER BY DocumentDate", EmployeeId)
+    End Sub
+
+    Public Sub GetEmployeeDocumentDetails(ByRef ds As DataSet, ByVal Id As Integer)
+        DatabaseOp.Fill(ds, "SELECT * FROM EmployeeDocuments WHERE EmployeeDocumentId = ?", Id)
+    End Sub
+
+    ''' <summary>Adds the document when Id is 0 (Id becomes the new one's), else saves it over document Id.</summary>
+    Public Sub AddEditEmployeeDocument(ByVal Name As String, ByVal FileName As String, ByVal DocumentDate As Date, ByVal Content As Byte(), ByVal Description As String,
+            ByVal EmployeeId As Integer, ByRef Id As Integer, ByVal SystemUserId As Object)
+        SaveFile("EmployeeDocument", Name, FileName, DocumentDate, Content, Description, EmployeeId, Id, SystemUserId)
+    End Sub
+
+    Public Sub DeleteEmployeeDocument(ByVal Id As Integer, ByVal SystemUserId As Object)
+        DeleteFile("EmployeeDocument", Id, SystemUserId)
+    End Sub
+
+    ''' <summary>The employee's payslips of that year.</summary>
+    Public Sub GetEmployeePayslipsList(ByRef ds As DataSet, ByVal EmployeeId As Integer, ByVal Year As String)
+        DatabaseOp.Fill(ds, "SELECT EmployeePayslipId, EmployeeId, DocumentName, DocumentDate, FileName, Description FROM EmployeePayslips " &
+            "WHERE EmployeeId = ? AND YEAR(DocumentDate) = ? ORDER BY DocumentDate", EmployeeId, CInt(Year))
+    End Sub
+
+    Public Sub GetEmployeePayslipDocumentDetails(ByRef ds As DataSet, ByVal Id As Integer)
+        DatabaseOp.Fill(ds, "SELECT * FROM EmployeePayslips WHERE EmployeePayslipId = ?", Id)
+    End Sub
+
+    ''' <summary>The payslip of the month whose first day is PayslipDate.</summary>
+    Public Sub GetEmployeePayslip(ByRef ds As DataSet, ByVal PayslipDate As Date, ByVal EmployeeId As Integer)
+        DatabaseOp.Fill(ds, "SELECT * FROM EmployeePayslips WHERE EmployeeId = ? AND DocumentDate = ?", EmployeeId, PayslipDate)
+    End Sub
+
+    ''' <summary>As AddEditEmployeeDocument, for the payslip of the month DocumentDate starts; OutValue 1, and nothing saved, when the employee has another payslip for it.</summary>
+    Public Sub AddEditEmployeePayslipDocument(ByVal Name As String, ByVal FileName As String, ByVal DocumentDate As Date, ByVal Content As Byte(), ByVal Description As String,
+            ByVal EmployeeId As Integer, ByRef Id As Integer, ByVal SystemUserId As Integer, ByRef OutValue As Integer)
+        OutValue = If(DatabaseOp.Scalar("SELECT COUNT(*) FROM EmployeePayslips WHERE EmployeeId = ? AND DocumentDate = ? AND EmployeePayslipId <> ?", EmployeeId, DocumentDate, Id) > 0, 1, 0)
+        If OutValue = 0 Then SaveFile("EmployeePayslip", Name, FileName, DocumentDate, Content, Description, EmployeeId, Id, SystemUserId)
+    End Sub
+
+    ''' <summary>Stores the payslip of the month PayslipDate starts, over the one the employee has for that month.</summary>
+    Public Sub UploadEmployeePayslip(ByVal Name As String, ByVal FileName As String, ByVal PayslipDate As Date, ByVal Content As Byte(), ByVal Description As String,
+            ByVal EmployeeId As Integer, ByVal SystemUserId As Integer)
+        Dim id = CInt(If(DatabaseOp.Scalar("SELECT EmployeePayslipId FROM EmployeePayslips WHERE EmployeeId = ? AND DocumentDate = ?", EmployeeId, PayslipDate), 0))
+        SaveFile("EmployeePayslip", Name, FileName, PayslipDate, Content, Description, EmployeeId, id, SystemUserId)
+    End Sub
+
+    Public Sub DeleteEmployeePayslipDocument(ByVal Id As Integer, ByVal SystemUserId As Integer)
+        DeleteFile("EmployeePayslip", Id, SystemUserId)
+    End Sub
+
 End Class
