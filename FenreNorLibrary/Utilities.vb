@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.Globalization
 
 ''' <summary>What the pages share: the month and year lists of their drop-downs, and picture resizing.</summary>
-Public Class Utilities
+Partial Public Class Utilities
 
     ''' <summary>Month (1 to 12, unpadded) and MonthLong (its name).</summary>
     Public Sub GetMonthList(ByRef dt As DataTable)
