@@ -37,7 +37,7 @@ Partial Class AddEdit_employee_AddEditEmployeePayslipDocument
                     objEmployee.GetEmployeePayslipDocumentDetails(dsEmployeeDocument, intEmployeeDocumentId)
 
                     If CDate(dsEmployeeDocument.Tables(0).Rows(0).Item("DocumentDate")).Month.ToString.Length = 1 Then
-                        drpPayslipMonth.SelectedValue = "0" & CDate(dsEmployeeDocument.Tables(0).Rows(0).Item("DocumentDate")).Month
+                        drpPayslipMonth.SelectedValue = CDate(dsEmployeeDocument.Tables(0).Rows(0).Item("DocumentDate")).Month
                     Else
                         drpPayslipMonth.SelectedValue = CDate(dsEmployeeDocument.Tables(0).Rows(0).Item("DocumentDate")).Month
                     End If
