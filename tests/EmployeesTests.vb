@@ -32,7 +32,6 @@ Public Class EmployeesTests
         Assert.Contains("Employee details saved successfully.", w.Html)
         w.Get("/EmployeeList.aspx")
         Post(w, "txtId", "'E'" & code, "btnGo", "Go")
-        File.WriteAllText("/tmp/e7.html", w.Html)
         Return Regex.Match(w.Html, "EditEmployee.aspx\?EmployeeId=(\d+)").Groups(1).Value
     End Function
 
@@ -41,6 +40,29 @@ Public Class EmployeesTests
         Dim w = Web.Admin(), code = Unique("E"), id = AddEmployee(w, code, "Ann Filter")
         Assert.NotEqual("", id)
         Assert.Contains("<td>" & code & "</td><td>Ann Filter</td><td>Acme</td><td>Sales</td><td>Clerk</td><td>Permanent</td>", w.Html)
+    End Sub
+
+    <Fact>
+    Public Sub OfficialAndPersonalDetailsAreSavedAndAudited()
+        Dim w = Web.Admin(), code = Unique("E"), id = AddEmployee(w, code, "Bob Edit")
+        w.Get("/AddEdit/employee/EditEmployee.aspx?EmployeeId=" & id)
+        File.WriteAllText("/tmp/e7.html", w.Html)
+        Post(w, "txtEmployeeName", "Bob Edited", "drpDesignation", Opt(w, "drpDesignation", "Manager"), "txtCardNo", "777", "txtESSLoginId", code, "btnOK", "Save")
+        File.WriteAllText("/tmp/e7b.html", w.Html)
+        Assert.Contains("Employee details Saved successfully.", w.Html)
+        w.Get("/AddEdit/employee/EditEmployee.aspx?EmployeeId=" & id)
+        Assert.Contains("value=""Bob Edited""", w.Html)
+        Assert.Contains("value=""777""", w.Html)
+        Assert.Contains("value=""2024-02-03""", w.Html)
+        w.Get("EditEmployeePersonal.aspx?EmployeeId=" & id)
+        Post(w, "txtContactNo", "555-1", "txtDOB", "1990-05-06", "txtHobbies", "Chess", "btnOK", "Save")
+        Assert.Contains("Employee Personal details Saved successfully.", w.Html)
+        w.Get("EditEmployeePersonal.aspx?EmployeeId=" & id)
+        Assert.Contains("value=""555-1""", w.Html)
+        Assert.Contains("value=""1990-05-06""", w.Html)
+        Assert.Contains("value=""Chess""", w.Html)
+        w.Get("EmployeeAuditLog.aspx?EmployeeId=" & id)
+        Assert.Matches("Personal details edited.*Official details edited.*Employee added", w.Html)
     End Sub
 
 End Class

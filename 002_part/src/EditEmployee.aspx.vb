@@ -96,12 +96,10 @@ Partial Class AddEdit_EditEmployee
 
         Dim dsHolidayGroup As New DataSet
         oMaster.GetHolidayGroups(dsHolidayGroup, False)
-        If dsHolidayGroup.Tables(0).Rows.Count > 1 Then
-            drpNewItem = dsHolidayGroup.Tables(0).NewRow
-            drpNewItem("HolidayGroupId") = 0
-            drpNewItem("HolidayGroupName") = "--Select--"
-            dsHolidayGroup.Tables(0).Rows.InsertAt(drpNewItem, 0)
-        End If
+        drpNewItem = dsHolidayGroup.Tables(0).NewRow
+        drpNewItem("HolidayGroupId") = 0
+        drpNewItem("HolidayGroupName") = "--Select--"
+        dsHolidayGroup.Tables(0).Rows.InsertAt(drpNewItem, 0)
 
         drpHolidayGroup1.DataSource = dsHolidayGroup.Tables(0).DefaultView
         drpHolidayGroup1.DataTextField = "HolidayGroupName"
