@@ -1,0 +1,16 @@
+<%@ Page Language="VB" AutoEventWireup="false" MasterPageFile="~/Admin.Master" Inherits="ShiftRosters" %>
+<%@ Register Assembly="Obout" Namespace="Obout.Grid" TagPrefix="obout" %>
+<asp:Content ContentPlaceHolderID="ContentPlaceHolder1" runat="server">
+<obout:Grid ID="grid1" runat="server" AllowPaging="false">
+<Columns>
+<obout:Column DataField="ShiftRosterName" HeaderText="Shift Roster" />
+<obout:Column DataField="Description" HeaderText="Description" />
+<obout:Column DataField="ShiftRosterId" HeaderText="" TemplateId="tplEditBtn" />
+<obout:Column DataField="ShiftRosterId" HeaderText="" TemplateId="tplDeleteBtn" />
+</Columns>
+<Templates>
+<obout:GridTemplate runat="server" ID="tplEditBtn"><Template><a href='AddEdit/AddEditShiftRoster.aspx?Code=<%# Container.Value %>'>Edit</a></Template></obout:GridTemplate>
+<obout:GridTemplate runat="server" ID="tplDeleteBtn"><Template><a href='AddEdit/AddEditShiftRoster.aspx?Code=<%# Container.Value %>&Command=Delete'>Delete</a></Template></obout:GridTemplate>
+</Templates>
+</obout:Grid>
+</asp:Content>
