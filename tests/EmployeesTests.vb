@@ -1,59 +1,135 @@
+Imports System.Net
+Imports System.Text
 Imports System.Text.RegularExpressions
 
 ''' <summary>Employees: add, list filters, official and personal details, documents, payslips, audit log, department heads, delete.</summary>
 Public Class EmployeesTests
 
-    ' Posts the form back with fields named by control id.
-    Private Shared Function Post(ByVal w As Web, ByVal ParamArray pairs() As String) As String
+    ' Masters made once through their pages: a company with two departments, two designations, an employment type.
+    Private Shared ReadOnly Co As String = Unique("Co"), Dept As String = Unique("Dept"), Dept2 As String = Unique("Dept"),
+        Clerk As String = Unique("Clerk"), Manager As String = Unique("Mgr"), Perm As String = Unique("Perm")
+
+    Shared Sub New()
+        Dim w = Web.Admin()
+        w.Get("/AddEdit/AddEditCompany.aspx")
+        Post(w, "txtCompanyName", Co, "btnOK", "Add")
+        For Each d In {Dept, Dept2}
+            w.Get("/AddEdit/AddEditDepartment.aspx")
+            Post(w, "drpCompany", Opt(w, "drpCompany", Co), "txtDepartmentName", d, "txtGrade", "1", "btnOK", "Add")
+        Next
+        For Each g In {Clerk, Manager}
+            w.Get("/AddEdit/AddEditDesignation.aspx")
+            Post(w, "txtDesignation", g, "txtGrade", "1", "btnOK", "Add")
+        Next
+        w.Get("/AddEdit/AddEditEmploymentType.aspx")
+        Post(w, "txtEmploymentType", Perm, "btnOK", "Add")
+    End Sub
+
+    ' The pairs with each control id replaced by the full name the page's form gives it.
+    Private Shared Function Full(ByVal w As Web, ByVal pairs() As String) As String()
         Dim names = Regex.Matches(w.Html, "name=""([^""]+)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
         For i = 0 To pairs.Length - 1 Step 2
-            pairs(i) = If(names.FirstOrDefault(Function(n) n.EndsWith("$" & pairs(i))), pairs(i))
+            Dim id = "$" & pairs(i)
+            pairs(i) = If(names.FirstOrDefault(Function(n) n.EndsWith(id)), pairs(i))
         Next
-        Return w.Post(pairs)
+        Return pairs
     End Function
 
-    ' The value of the option shown as text in the page's select whose name ends with id.
+    Private Shared Function Post(ByVal w As Web, ByVal ParamArray pairs() As String) As String
+        Return w.Post(Full(w, pairs))
+    End Function
+
+    Private Shared Function Upload(ByVal w As Web, ByVal field As String, ByVal fileName As String, ByVal content As String, ByVal ParamArray pairs() As String) As String
+        Return w.Upload(Full(w, {field, ""})(0), fileName, Encoding.ASCII.GetBytes(content), Full(w, pairs))
+    End Function
+
+    ' The value of the option shown as text in the select whose id is id.
     Private Shared Function Opt(ByVal w As Web, ByVal id As String, ByVal text As String) As String
-        Dim sel = Regex.Match(w.Html, "<select[^>]*name=""[^""]*" & id & """.*?</select>", RegexOptions.Singleline).Value
+        Dim sel = Regex.Match(w.Html, "<select[^>]*name=""[^""]*\$" & id & """.*?</select>", RegexOptions.Singleline).Value
         Return Regex.Match(sel, "value=""([^""]*)"">" & text & "<").Groups(1).Value
     End Function
+
+    ' Opens the link called text in the grid row that shows cell.
+    Private Shared Sub Follow(ByVal w As Web, ByVal cell As String, ByVal text As String)
+        Dim row = Regex.Matches(w.Html, "<tr>.*?</tr>", RegexOptions.Singleline).Cast(Of Match)().First(Function(m) m.Value.Contains(">" & cell & "<")).Value
+        w.Get(WebUtility.HtmlDecode(Regex.Match(row, "href=[""']([^""']*)[""']>" & text & "<").Groups(1).Value))
+    End Sub
 
     Private Shared Function Unique(ByVal prefix As String) As String
         Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
     End Function
 
-    ' Adds an employee of company Acme, department Sales; returns its internal Id.
-    Private Shared Function AddEmployee(ByVal w As Web, ByVal code As String, ByVal name As String) As String
+    ' The employee list filtered by the pairs (ids of the filter boxes, and for lists the text of the choice).
+    Private Shared Function List(ByVal w As Web, ByVal ParamArray pairs() As String) As String
+        w.Get("/EmployeeList.aspx")
+        If pairs.Contains("drpDepartment") Then Post(w, "drpCompny", Opt(w, "drpCompny", Co), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
+        For i = 0 To pairs.Length - 1 Step 2
+            If pairs(i).StartsWith("drp") Then pairs(i + 1) = Opt(w, pairs(i), pairs(i + 1))
+        Next
+        Return Post(w, pairs.Concat({"btnGo", "Go"}).ToArray())
+    End Function
+
+    ' Adds an employee from the list's Add button and returns its internal Id.
+    Private Shared Function AddEmployee(ByVal w As Web, ByVal code As String, ByVal name As String, Optional ByVal inDept As String = Nothing, Optional ByVal asDesig As String = Nothing) As String
         w.Get("/EmployeeList.aspx")
         Post(w, "btnAdd", "Add")
-        Post(w, "drpCompny", Opt(w, "drpCompny", "Acme"), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
-        Post(w, "txtEmployeeId", code, "txtEmployeeName", name, "drpDepartment", Opt(w, "drpDepartment", "Sales"), "drpDesignation", Opt(w, "drpDesignation", "Clerk"),
-             "drpEmployment", Opt(w, "drpEmployment", "Permanent"), "txtDOJ", "2024-02-03", "btnOK", "Save")
+        Post(w, "drpCompny", Opt(w, "drpCompny", Co), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
+        Post(w, "txtEmployeeId", code, "txtEmployeeName", name, "drpDepartment", Opt(w, "drpDepartment", If(inDept, Dept)), "drpDesignation", Opt(w, "drpDesignation", If(asDesig, Clerk)),
+             "drpEmployment", Opt(w, "drpEmployment", Perm), "txtDOJ", "2024-02-03", "btnOK", "Save")
         Assert.Contains("Employee details saved successfully.", w.Html)
-        w.Get("/EmployeeList.aspx")
-        Post(w, "txtId", "'E'" & code, "btnGo", "Go")
+        List(w, "txtId", "'E'" & code)
         Return Regex.Match(w.Html, "EditEmployee.aspx\?EmployeeId=(\d+)").Groups(1).Value
     End Function
 
     <Fact>
-    Public Sub EmployeeIsAddedAndFoundByTheFilters()
-        Dim w = Web.Admin(), code = Unique("E"), id = AddEmployee(w, code, "Ann Filter")
-        Assert.NotEqual("", id)
-        Assert.Contains("<td>" & code & "</td><td>Ann Filter</td><td>Acme</td><td>Sales</td><td>Clerk</td><td>Permanent</td>", w.Html)
+    Public Sub EmployeesAreFoundByTheFiltersAndDeleted()
+        Dim w = Web.Admin(), name = Unique("Ann"), a = Unique("E"), b = Unique("E")
+        AddEmployee(w, a, name & " A")
+        AddEmployee(w, b, name & " B", Dept2, Manager)
+        Assert.Contains("of 2 records", List(w, "txtName", name))
+        Assert.Contains("<td>" & a & "</td><td>" & name & " A</td><td>" & Co & "</td><td>" & Dept & "</td><td>" & Clerk & "</td><td>" & Perm & "</td>", w.Html)
+        Assert.Contains("of 0 records", List(w, "txtName", name, "drpStatus", "InActive"))
+        Assert.Contains("of 1 records", List(w, "txtName", name, "drpDesignation", Manager))
+        Assert.Contains(">" & b & "<", w.Html)
+        List(w, "txtName", name, "drpDepartment", Dept)
+        Assert.Contains("of 1 records", w.Html)
+        Follow(w, a, "Delete")
+        Assert.Contains("Are you sure you want to delete?", w.Html)
+        Post(w, "btnOK", "Delete")
+        Assert.Contains("Employee deleted successfully.", w.Html)
+        Assert.Contains("of 1 records", List(w, "txtName", name))
+        Assert.DoesNotContain(">" & a & "<", w.Html)
+    End Sub
+
+    <Fact>
+    Public Sub AddAndEditRefuseMissingFieldsAndDuplicateIds()
+        Dim w = Web.Admin(), code = Unique("E"), other = Unique("E")
+        AddEmployee(w, code, "Dup One")
+        Dim id = AddEmployee(w, other, "Dup Two")
+        w.Get("/AddEdit/employee/Addemployee.aspx")
+        Assert.Contains("Employee id can not be blank.", Post(w, "txtEmployeeName", "No Id", "btnOK", "Save"))
+        Assert.Contains("Please select a company.", Post(w, "txtEmployeeId", Unique("E"), "btnOK", "Save"))
+        Post(w, "drpCompny", Opt(w, "drpCompny", Co), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
+        Assert.Contains("Please select a department.", Post(w, "btnOK", "Save"))
+        Assert.Contains("Please select a Designation.", Post(w, "drpDepartment", Opt(w, "drpDepartment", Dept), "btnOK", "Save"))
+        Post(w, "txtEmployeeId", code, "drpDesignation", Opt(w, "drpDesignation", Clerk), "drpEmployment", Opt(w, "drpEmployment", Perm), "btnOK", "Save")
+        Assert.Contains("Duplicate Employee Id.", w.Html)
+        w.Get("/AddEdit/employee/EditEmployee.aspx?EmployeeId=" & id)
+        Assert.Contains("Duplicate EmployeeId.", Post(w, "txtEmployeeId", code, "btnOK", "Save"))
+        Assert.Contains("Employee ID Cannot be Blank", Post(w, "txtEmployeeId", "", "btnOK", "Save"))
     End Sub
 
     <Fact>
     Public Sub OfficialAndPersonalDetailsAreSavedAndAudited()
         Dim w = Web.Admin(), code = Unique("E"), id = AddEmployee(w, code, "Bob Edit")
-        w.Get("/AddEdit/employee/EditEmployee.aspx?EmployeeId=" & id)
-        File.WriteAllText("/tmp/e7.html", w.Html)
-        Post(w, "txtEmployeeName", "Bob Edited", "drpDesignation", Opt(w, "drpDesignation", "Manager"), "txtCardNo", "777", "txtESSLoginId", code, "btnOK", "Save")
-        File.WriteAllText("/tmp/e7b.html", w.Html)
+        Follow(w, code, "Edit")
+        Post(w, "txtEmployeeName", "Bob Edited", "drpDesignation", Opt(w, "drpDesignation", Manager), "txtCardNo", "777", "txtESSLoginId", code, "btnOK", "Save")
         Assert.Contains("Employee details Saved successfully.", w.Html)
-        w.Get("/AddEdit/employee/EditEmployee.aspx?EmployeeId=" & id)
+        w.Get("EditEmployee.aspx?EmployeeId=" & id)
         Assert.Contains("value=""Bob Edited""", w.Html)
         Assert.Contains("value=""777""", w.Html)
         Assert.Contains("value=""2024-02-03""", w.Html)
+        Assert.Matches("selected=""selected"" value=""\d+"">" & Manager, w.Html)
         w.Get("EditEmployeePersonal.aspx?EmployeeId=" & id)
         Post(w, "txtContactNo", "555-1", "txtDOB", "1990-05-06", "txtHobbies", "Chess", "btnOK", "Save")
         Assert.Contains("Employee Personal details Saved successfully.", w.Html)
@@ -62,7 +138,7 @@ Public Class EmployeesTests
         Assert.Contains("value=""1990-05-06""", w.Html)
         Assert.Contains("value=""Chess""", w.Html)
         w.Get("EmployeeAuditLog.aspx?EmployeeId=" & id)
-        Assert.Matches("Personal details edited.*Official details edited.*Employee added", w.Html)
+        Assert.Matches("Admin</td><td>Personal details edited.*Admin</td><td>Official details edited.*Admin</td><td>Employee added", w.Html)
     End Sub
 
 End Class
