@@ -55,6 +55,13 @@ Public Class EmployeesTests
         w.Get(WebUtility.HtmlDecode(Regex.Match(row, "href=[""']([^""']*)[""']>" & text & "<").Groups(1).Value))
     End Sub
 
+    ' Opens the link called text in the row showing cell of the employee's tab page (its payslips of 2025).
+    Private Shared Sub FollowTab(ByVal w As Web, ByVal page As String, ByVal id As String, ByVal cell As String, ByVal text As String)
+        w.Get("/AddEdit/employee/" & page & ".aspx?EmployeeId=" & id)
+        If page.Contains("Payslip") Then Post(w, "drpPayslipYear", "2025", "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpPayslipYear")
+        Follow(w, cell, text)
+    End Sub
+
     Private Shared Function Unique(ByVal prefix As String) As String
         Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
     End Function
@@ -154,11 +161,9 @@ Public Class EmployeesTests
         Follow(w, "Contract", "Edit")
         Assert.Contains("value=""2025-01-02""", w.Html)
         Assert.Equal("signed", Post(w, "btnDownload", "Download"))
-        w.Get("EmployeeDocuments.aspx?EmployeeId=" & id)
-        Follow(w, "Contract", "Edit")
+        FollowTab(w, "EmployeeDocuments", id, "Contract", "Edit")
         Assert.Contains("Document details saved successfully.", Post(w, "txtDocumentName", "Contract 2", "btnOK", "Save"))
-        w.Get("EmployeeDocuments.aspx?EmployeeId=" & id)
-        Follow(w, "Contract 2", "Delete")
+        FollowTab(w, "EmployeeDocuments", id, "Contract 2", "Delete")
         Assert.Contains("Document Deleted successfully.", Post(w, "btnOK", "Delete"))
         Assert.DoesNotContain("contract.txt", w.Get("EmployeeDocuments.aspx?EmployeeId=" & id))
         w.Get("EmployeeAuditLog.aspx?EmployeeId=" & id)
@@ -183,14 +188,10 @@ Public Class EmployeesTests
         Post(w, "btnAdd", "Add")
         Upload(w, "docFileUpload", "again.pdf", "%PDF-2", month.Concat({"txtDocumentName", "Again", "btnOK", "Add"}).ToArray())
         Assert.Contains("Payslip already exists for selected month and year.", w.Html)
-        w.Get("EmployeePayslipDocuments.aspx?EmployeeId=" & id)
-        Post(w, "drpPayslipYear", "2025", "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpPayslipYear")
-        Follow(w, "March", "Edit")
+        FollowTab(w, "EmployeePayslipDocuments", id, "March", "Edit")
         Assert.Matches("selected=""selected"" value=""3"">March", w.Html)
         Assert.Equal("%PDF-1", Post(w, "btnDownload", "Download"))
-        w.Get("EmployeePayslipDocuments.aspx?EmployeeId=" & id)
-        Post(w, "drpPayslipYear", "2025", "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpPayslipYear")
-        Follow(w, "March", "Delete")
+        FollowTab(w, "EmployeePayslipDocuments", id, "March", "Delete")
         Assert.Contains("Document Deleted successfully.", Post(w, "btnOK", "Delete"))
         w.Get("EmployeePayslipUpload.aspx?EmployeeId=" & id)
         Assert.Contains("Payslip not found.", Post(w, month.Concat({"btnDownload", "Download"}).ToArray()))
