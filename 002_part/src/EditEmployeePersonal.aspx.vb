@@ -83,9 +83,11 @@ Partial Class AddEdit_employee_EditEmployeePersonal
         objEmployee.DOB = DOB.ToString("yyyy-MM-dd")
         If Not Integer.TryParse(txtMaleChildCount.Text, objEmployee.NumberOfMaleChildren) Then
             ltlMessage.Text = "Male children count must be a number."
+            Exit Sub
         End If
         If Not Integer.TryParse(txtFemaleChildCount.Text, objEmployee.NumberOfFemaleChildren) Then
             ltlMessage.Text = "Female children count must be a number."
+            Exit Sub
         End If
 
 
