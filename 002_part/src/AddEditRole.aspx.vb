@@ -143,10 +143,10 @@ Public Class AddEdit_AddEditRole
                 SysSetup.AddEditRole(txtRoleName.Text.Replace("'", "").Replace("#", "@123456"), txtDescription.Text.Replace("'", "").Replace("#", "@123456"), ArrPermissions, RoleId, Result)
 
                 If Result = 1 Then
-                    ltlMessage.Text = "Error: Duplicate Company name."
+                    ltlMessage.Text = "Error: Duplicate Role name."
                     Exit Sub
                 Else
-                    ltlMessage.Text = "Company details added successfully."
+                    ltlMessage.Text = "Role details added successfully."
                     btnOK.Enabled = False
                 End If
             End If

@@ -1,0 +1,16 @@
+<%@ Page Language="VB" AutoEventWireup="false" MasterPageFile="~/Admin.Master" Inherits="Roles" %>
+<%@ Register Assembly="Obout" Namespace="Obout.Grid" TagPrefix="obout" %>
+<asp:Content ContentPlaceHolderID="ContentPlaceHolder1" runat="server">
+<obout:Grid ID="grid1" runat="server" AllowPaging="false">
+<Columns>
+<obout:Column DataField="RoleName" HeaderText="Role Name" />
+<obout:Column DataField="Description" HeaderText="Description" />
+<obout:Column DataField="RoleId" HeaderText="Edit" TemplateId="tplEditBtn" />
+<obout:Column DataField="RoleId" HeaderText="Delete" TemplateId="tplDeleteBtn" />
+</Columns>
+<Templates>
+<obout:GridTemplate runat="server" ID="tplEditBtn"><Template><a href='AddEdit/AddEditRole.aspx?Code=<%# Container.Value %>'>Edit</a></Template></obout:GridTemplate>
+<obout:GridTemplate runat="server" ID="tplDeleteBtn"><Template><a href='AddEdit/AddEditRole.aspx?Code=<%# Container.Value %>&amp;Command=Delete'>Delete</a></Template></obout:GridTemplate>
+</Templates>
+</obout:Grid>
+</asp:Content>
