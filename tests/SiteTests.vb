@@ -11,6 +11,14 @@ Public Class SiteTests
     End Sub
 
     <Fact>
+    Public Sub AdminPagesWithoutASessionGoHome()
+        Dim w As New Web
+        w.Get("Roles.aspx")
+        Assert.EndsWith("/Home.aspx", w.Url)
+        Assert.Contains("not logged in", w.Html)
+    End Sub
+
+    <Fact>
     Public Sub AdminIsRefusedTheLicenceButReachesTheMenuAndLogsOff()
         Dim w = Web.Admin()
         Assert.Contains("Please Update your license key", w.Html)
