@@ -262,6 +262,10 @@ Public Class Masters
     End Sub
 
     ' Attendance freeze: a record freezes its month up to its day.
+    Public Sub GetFreezeMonths(ByRef ds As DataSet)
+        DatabaseOp.Fill(ds, "SELECT FreezeMonthId, FreezeYear, FreezeMonth, FreezeDay FROM FreezeMonths ORDER BY FreezeYear DESC, FreezeMonth DESC")
+    End Sub
+
     Public Sub GetFreezeMonthDetail(ByVal FreezeMonthId As Integer, ByRef ds As DataSet)
         DatabaseOp.Fill(ds, "SELECT FreezeMonthId, FreezeDay, FreezeMonth, FreezeYear FROM FreezeMonths WHERE FreezeMonthId = ?", FreezeMonthId)
     End Sub

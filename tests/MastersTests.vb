@@ -24,7 +24,7 @@ Public Class MastersTests
     ''' <summary>Chooses a Main menu item and opens the page it puts in the frame.</summary>
     Private Shared Function Open(ByVal menu As String, Optional ByVal w As Web = Nothing) As Web
         w = If(w, Web.Admin())
-        w.Get("Main.aspx")
+        w.Get("/Main.aspx")
         w.Post("osm", menu)
         w.Get(WebUtility.HtmlDecode(Regex.Match(w.Html, "<iframe[^>]*src=""([^""]*)""").Groups(1).Value))
         Return w
@@ -40,11 +40,11 @@ Public Class MastersTests
         Return "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
     End Function
 
-    ''' <summary>Adds a record from its list (reached from the menu) by the Add button, finds it, renames it by Edit and deletes it by Delete.</summary>
+    ''' <summary>Adds a record from its list (reached from the menu) by the Add button, finds it, renames it by Edit and deletes it by Delete; a * in the other values stands for the name.</summary>
     Private Shared Function AddEditDelete(ByVal menu As String, ByVal box As String, ByVal ParamArray more() As String) As Web
         Dim name = NewName(), w = Open(menu)
         Click(w, "btnAdd")
-        Click(w, "btnOK", {box, name}.Concat(more).ToArray())
+        Click(w, "btnOK", {box, name}.Concat(more.Select(Function(v) v.Replace("*", name))).ToArray())
         Assert.Contains("added successfully", w.Html)
         Click(w, "btnBack")
         Follow(w, name, "Edit")
@@ -59,12 +59,169 @@ Public Class MastersTests
         Return w
     End Function
 
+    ''' <summary>The value of the option shown as text in the current page's lists.</summary>
+    Private Shared Function Pick(ByVal w As Web, ByVal text As String) As String
+        Return Regex.Match(w.Html, "<option[^>]*value=""([^""]*)""[^>]*>" & text & "<").Groups(1).Value
+    End Function
+
+    ''' <summary>Adds a company through its add page; a leading "0" puts it first in the company lists.</summary>
+    Private Shared Function AddCompany(ByVal w As Web, Optional ByVal name As String = Nothing) As String
+        name = If(name, "0" & NewName())
+        w.Get("/AddEdit/AddEditCompany.aspx")
+        Click(w, "btnOK", "txtCompanyName", name)
+        Return name
+    End Function
+
+    <Theory>
+    <InlineData("Designations", "txtDesignation", "txtGrade", "3")>
+    <InlineData("EmploymentTypes", "txtEmploymentType")>
+    <InlineData("HolidayGroups", "txtHolidayGroupName")>
+    <InlineData("ShiftRosters", "txtShiftRosterName")>
+    <InlineData("Holidays", "txtHolidayName", "txtHolidayDate", "25/Dec/2026")>
+    <InlineData("LeaveTypes", "txtLeaveType", "txtCode", "*", "txtYearlyLimit", "12", "txtCarryForwardLimit", "5", "chkBxPaidLeave", "on")>
+    <InlineData("ShiftTypes", "txtShiftName", "txtCode", "*", "drpInTimeHr", "09", "drpOutTimeHr", "18", "chkBreak1", "on", "drpBreak1InTimeHr", "13", "drpBreak1OutTimeHr", "14")>
+    <InlineData("AttendanceRules", "txtAttendanceRule", "txtLateGrace", "10", "txtEarlyGrace", "5", "txtHalfDayTime", "240", "txtFullDayTime", "120", "ddlWeeklyOff1", "Sunday", "chkW1C1", "on")>
+    Public Sub AddListEditDelete(ByVal menu As String, ByVal box As String, ByVal ParamArray more() As String)
+        AddEditDelete(menu, box, more)
+    End Sub
+
     <Fact>
-    Public Sub DesignationsEmploymentTypesHolidayGroupsShiftRosters()
-        AddEditDelete("Designations", "txtDesignation", "txtGrade", "3")
-        AddEditDelete("EmploymentTypes", "txtEmploymentType")
-        AddEditDelete("HolidayGroups", "txtHolidayGroupName")
-        AddEditDelete("ShiftRosters", "txtShiftRosterName")
+    Public Sub DepartmentsOfACompany()
+        AddCompany(Web.Admin())
+        AddEditDelete("Departments", "txtDepartmentName", "txtGrade", "1", "txtCode", "D1")
+    End Sub
+
+    <Fact>
+    Public Sub CompanyWithLogoAndDocuments()
+        Dim name = NewName(), w = Open("Companies")
+        Click(w, "btnAdd")
+        Click(w, "btnOK", "txtCompanyName", name, "txtDescription", "Head office")
+        Assert.Contains("Company details added successfully.", w.Html)
+        Click(w, "btnBack")
+        Follow(w, name, "Edit")
+        Assert.Contains("noCompanyLogo.jpg", w.Html)
+        Dim png As New MemoryStream
+        Using b As New System.Drawing.Bitmap(4, 4)
+            b.Save(png, System.Drawing.Imaging.ImageFormat.Png)
+        End Using
+        w.Upload(N(w, "fileUploadImg"), "logo.png", png.ToArray(), N(w, "txtCompanyName"), name & "x", N(w, "btnOK"), "Save")
+        Assert.Contains("Company details saved successfully.", w.Html)
+        Click(w, "btnBack")
+        Follow(w, name & "x", "Edit")
+        Assert.Contains("data:image/jpg;base64,", w.Html)
+        Click(w, "btnBack")
+        Follow(w, name & "x", "Documents")
+        Dim docs = w.Url
+        Click(w, "btnOK")
+        w.Upload(N(w, "docFileUpload"), "policy.txt", Text.Encoding.UTF8.GetBytes("leave policy"), N(w, "txtDocumentName"), "Policy", N(w, "txtDocumentDate"), "2026-01-05", N(w, "btnOK"), "Add")
+        Assert.Contains("Document details added successfully.", w.Html)
+        Click(w, "btnBack")
+        Assert.Contains("05/Jan/2026", w.Html)
+        Follow(w, "Policy", "Edit")
+        Click(w, "btnOK", "txtDocumentName", "Rules")
+        Assert.Contains("Document details saved successfully.", w.Html)
+        Click(w, "btnDownload")
+        Assert.Equal("leave policy", w.Html)
+        w.Get(docs)
+        Dim del = Regex.Match(w.Html, "__doPostBack\('([^']*)','(d0)'\)")
+        w.Post("__EVENTTARGET", del.Groups(1).Value, "__EVENTARGUMENT", del.Groups(2).Value)
+        Assert.DoesNotContain("Rules", w.Html)
+        Click(w, "btnBack")
+        Follow(w, name & "x", "Delete")
+        Click(w, "btnOK")
+        Assert.Contains("Company deleted successfully.", w.Html)
+    End Sub
+
+    <Fact>
+    Public Sub MasterSettingsDefaultShiftAndRule()
+        Dim w = Open("MasterSettings")
+        Click(w, "btnShiftSave", "txtShiftName", "Day shift", "drpInTimeHr", "08")
+        Assert.Contains("Shift details saved successfully.", w.Html)
+        w.Get(w.Url)
+        Assert.Contains("value=""Day shift""", w.Html)
+        Assert.Contains("<option selected=""selected"" value=""08"">", w.Html)
+        w.Get(WebUtility.HtmlDecode(Regex.Match(w.Html, "href=""([^""]*)"">Default Attendance Rule").Groups(1).Value))
+        Click(w, "btnAttRulesSave", "txtLateGrace", "15", "ddlWeeklyOff1", "Sunday")
+        Assert.Contains("Attendance Rule details saved successfully.", w.Html)
+        w.Get(w.Url)
+        Assert.Contains("value=""15""", w.Html)
+        Assert.Contains("<option selected=""selected"" value=""Sunday"">", w.Html)
+    End Sub
+
+    <Fact>
+    Public Sub FreezeAndUnfreezeAMonth()
+        Dim w = Open("FreezeAttendance"), year = (Now.Year - 20).ToString()
+        Click(w, "btnAdd")
+        w.Post(N(w, "drpMonth"), "02", N(w, "drpYear"), year, "__EVENTTARGET", N(w, "drpMonth"))
+        Click(w, "btnOK", "drpDay", "15")
+        Assert.Contains("Record details added successfully.", w.Html)
+        Click(w, "btnBack")
+        Follow(w, year, "Edit")
+        Assert.Contains("<option selected=""selected"" value=""15"">", w.Html)
+        Click(w, "btnOK", "drpDay", "20")
+        Assert.Contains("Record saved successfully.", w.Html)
+        Click(w, "btnBack")
+        Assert.Contains(">20<", w.Html)
+        Follow(w, year, "Delete")
+        Click(w, "btnOK")
+        Assert.Contains("Record deleted successfully.", w.Html)
+        Click(w, "btnBack")
+        Assert.DoesNotContain(">" & year & "<", w.Html)
+    End Sub
+
+    <Fact>
+    Public Sub BlankNamesAreRefused()
+        Dim w = Web.Admin()
+        w.Get("/AddEdit/AddEditCompany.aspx")
+        Click(w, "btnOK", "txtDescription", "no name")
+        Assert.Contains("Company name cannot be blank.", w.Html)
+        AddCompany(w)
+        w.Get("/AddEdit/AddEditDepartment.aspx")
+        Click(w, "btnOK", "txtDepartmentName", "  ", "txtGrade", "1")
+        Assert.Contains("Department Name cannot be Blank", w.Html)
+        w.Get("/AddEdit/AddEditShiftType.aspx")
+        Click(w, "btnOK", "txtShiftName", "Night", "drpOutTimeHr", "18")
+        Assert.Contains("Shift Code cannot be blank", w.Html)
+    End Sub
+
+    <Fact>
+    Public Sub DuplicatesAreRefused()
+        Dim w = Web.Admin(), company = AddCompany(w), name = NewName()
+        AddCompany(w, company)
+        Assert.Contains("Error: Duplicate Company name.", w.Html)
+        For Each expected In {"Department details added successfully.", "Error: Duplicate Department name."}
+            w.Get("/AddEdit/AddEditDepartment.aspx")
+            Click(w, "btnOK", "txtDepartmentName", name, "txtGrade", "1")
+            Assert.Contains(expected, w.Html)
+        Next
+        For Each shift In {"First", "Second"}
+            w.Get("/AddEdit/AddEditShiftType.aspx")
+            Click(w, "btnOK", "txtShiftName", shift & name, "txtCode", name, "drpOutTimeHr", "18")
+        Next
+        Assert.Contains("Error: Duplicate Shift.", w.Html)
+    End Sub
+
+    <Fact>
+    Public Sub RecordsInUseAreKept()
+        Dim w = Web.Admin(), company = AddCompany(w), group = NewName()
+        w.Get("/AddEdit/AddEditDepartment.aspx")
+        Click(w, "btnOK", "txtDepartmentName", "Sales", "txtGrade", "1", "drpCompany", Pick(w, company))
+        Open("Companies", w)
+        Follow(w, company, "Delete")
+        Click(w, "btnOK")
+        Assert.Contains("Records with this Company exist. Unable to delete.", w.Html)
+        w.Get("/AddEdit/AddEditHolidayGroup.aspx")
+        Click(w, "btnOK", "txtHolidayGroupName", group)
+        w.Get("/AddEdit/AddEditHoliday.aspx")
+        Click(w, "btnOK", "txtHolidayName", "Founders", "txtHolidayDate", "01/May/2026", "drpHolidayGroup", Pick(w, group))
+        Assert.Contains("Holiday details added successfully.", w.Html)
+        Open("HolidayGroups", w)
+        Follow(w, group, "Delete")
+        Click(w, "btnOK")
+        Assert.Contains("Holidays in this Holiday Group exist. Unable to delete.", w.Html)
+        Click(w, "btnBack")
+        Follow(w, "General Holidays", "Delete")
+        Assert.Contains("Cannot edit/delete this default group.", w.Html)
     End Sub
 
 End Class
