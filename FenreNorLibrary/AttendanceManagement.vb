@@ -101,8 +101,9 @@ Public Class AttendanceManagement
             ' A night shift's day is the 24 hours centred on the shift, so its punches after midnight belong to it; any other day is the calendar day.
             Dim start = If(night, begin.AddMinutes(-(1440 - Minutes([end] - begin)) / 2), d)
             Dim times As New List(Of DateTime), devices As New List(Of String)
-            For Each p As DataRow In punches.Rows
-                If CDate(p("LogDate")) >= start AndAlso CDate(p("LogDate")) < start.AddDays(1) Then times.Add(CDate(p("LogDate"))) : devices.Add(p("DeviceId").ToString())
+            ' A punch counts for one day only: a night shift's morning punches are not the next day's.
+            For Each p In punches.Rows.Cast(Of DataRow)().Where(Function(x) CDate(x("LogDate")) >= start AndAlso CDate(x("LogDate")) < start.AddDays(1)).ToList()
+                times.Add(CDate(p("LogDate"))) : devices.Add(p("DeviceId").ToString()) : punches.Rows.Remove(p)
             Next
             ' An on-duty day counts as punched in and out at the record's times.
             Dim onDuty = duties.Select("FromDate <= " & key & " AND ToDate >= " & key)
