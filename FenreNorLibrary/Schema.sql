@@ -215,3 +215,60 @@ CREATE TABLE EmployeeOnDutyRecords (
   ApprovedDate DATE,
   Remark VARCHAR(500) NOT NULL DEFAULT ''
 );
+
+-- devices
+-- Terminals; the three timestamps tell a terminal on each ping what the site already holds.
+CREATE TABLE Devices (
+  DeviceId INT AUTO_INCREMENT PRIMARY KEY,
+  DeviceName VARCHAR(100) NOT NULL,
+  IPAddress VARCHAR(50) NOT NULL DEFAULT '',
+  SerialNumber VARCHAR(50) NOT NULL DEFAULT '',
+  CommPassword VARCHAR(50) NOT NULL DEFAULT '',
+  Location VARCHAR(100) NOT NULL DEFAULT '',
+  Direction VARCHAR(20) NOT NULL DEFAULT '',
+  PingDelay INT NOT NULL DEFAULT 10,
+  TransactionTimestamp DATETIME(3) NOT NULL DEFAULT '1900-01-01',
+  UserTimestamp DATETIME(3) NOT NULL DEFAULT '1900-01-01',
+  DeleteTimestamp DATETIME(3) NOT NULL DEFAULT '1900-01-01',
+  IsAttendance INT NOT NULL DEFAULT 1,
+  TimeZoneDiffMins INT NOT NULL DEFAULT 0,
+  LastPingTime DATETIME
+);
+
+-- The users a terminal reported holding.
+CREATE TABLE DeviceUsers (
+  DeviceId INT NOT NULL,
+  UserId VARCHAR(50) NOT NULL,
+  UserName VARCHAR(200) NOT NULL DEFAULT '',
+  Card VARCHAR(50) NOT NULL DEFAULT '',
+  FpCount INT NOT NULL DEFAULT 0,
+  FaceCount INT NOT NULL DEFAULT 0,
+  AuthMode VARCHAR(50) NOT NULL DEFAULT '',
+  UpdatedDate DATETIME,
+  PRIMARY KEY (DeviceId, UserId)
+);
+
+-- Queued commands for terminals; OpValue holds ";"-separated Base64 fields.
+CREATE TABLE DeviceOperations (
+  OpId INT AUTO_INCREMENT PRIMARY KEY,
+  DeviceId INT NOT NULL,
+  OpName VARCHAR(50) NOT NULL,
+  OpValue TEXT,
+  OpStatus VARCHAR(200) NOT NULL DEFAULT 'Pending',
+  CreatedDate DATETIME NOT NULL,
+  UpdatedDate DATETIME
+);
+
+-- Backed-up punches (BackupRestoreLogs).
+CREATE TABLE BackupLogs (
+  BackupLogId INT AUTO_INCREMENT PRIMARY KEY,
+  DeviceId INT NOT NULL DEFAULT 0,
+  UserId VARCHAR(50) NOT NULL,
+  LogDate DATETIME NOT NULL,
+  FunctionCode VARCHAR(50) NOT NULL DEFAULT '',
+  DownloadDate DATETIME,
+  IsManual INT NOT NULL DEFAULT 0,
+  IsAttendance INT NOT NULL DEFAULT 1,
+  AuthenticationMode VARCHAR(50) NOT NULL DEFAULT '',
+  Direction VARCHAR(20) NOT NULL DEFAULT ''
+);
