@@ -209,7 +209,7 @@ Partial Class AddEdit_AddDeviceOperations
         HttpContext.Current.Session("OperationType") = OperationType
         'InvokeEnrolUser allows a single device only; other operations accept multiple devices.
 
-        If OperationType = "AddUser" OrElse OperationType = "DeleteUser" Then
+        If OperationType = "AddUser" OrElse OperationType = "UpdateUser" OrElse OperationType = "DeleteUser" Then
           Response.Redirect("~/AddEdit/SelectEmployees.aspx")
         ElseIf OperationType = "InvokeEnrolUser" Then
           If Devicelist.Count > 1 Then
