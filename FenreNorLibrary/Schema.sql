@@ -344,3 +344,4 @@ CREATE TABLE Attendance (
   Status VARCHAR(100),
   ShortStatus VARCHAR(30),
   PRIMARY KEY (EmployeeId, AttendanceDate)
+);

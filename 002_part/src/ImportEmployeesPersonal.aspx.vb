@@ -122,7 +122,7 @@ Partial Class ImportEmployeesPersonal
 
             Dim sDateFormat As String = ""
 
-            sDateFormat = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern
+            sDateFormat = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern
 
             Dim LineS() As String = System.IO.File.ReadAllLines(SaveLocation)
             Dim Count As Integer = LineS.Length - 1
