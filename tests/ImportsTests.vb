@@ -96,4 +96,32 @@ Public Class ImportsTests
         Assert.Contains(vbLf & "X104" & vbTab & "555-0104" & vbTab & vbTab & "mina@home.test" & vbTab & vbTab & "Raj Das" & vbTab & vbTab & "1995-04-20" & vbTab & "0" & vbTab & "1" & vbTab & "2 Lake Rd", w.Html)
     End Sub
 
+    <Fact>
+    Public Sub MonthShiftsAreImportedFromExcelAndExported()
+        Dim w = Web.Admin(), c = NewCompany(w)
+        ImportCsv(w, c, "SL,EmployeeId" & vbLf & "1,X101" & vbLf)
+        w.Get("/AddEdit/AddEditShiftType.aspx")
+        w.Post(P & "txtShiftName", "General", P & "txtCode", "GS", P & "drpInTimeHr", "09", P & "drpOutTimeHr", "18", P & "btnOK", "Add")
+        w.Get("/ImportEmployeesShift.aspx?Month=2&Year=2026")
+        w.Upload(P & "fileUpload", "EmployeeShift.xlsx", Data("EmployeeShift.xlsx"), P & "btnOK", "OK")
+        Assert.Contains("Total 2 Employee shift details imported.Some error occured", w.Html)
+        Assert.Contains("<td>X101</td><td>1</td><td>2026-02-03</td><td>NS</td><td>Shiftcode not found</td>", w.Html)
+        Assert.Contains("<td>X999</td><td>2</td><td>&nbsp;</td><td>&nbsp;</td><td>EmployeeId not found in database</td>", w.Html)
+        Export(w, "/ExportEmployeesShift.aspx?CompanyId=" & c & "&Year=2026&Month=2", Nothing, "s.xls")
+        Assert.Equal("EmployeeId" & vbTab & String.Join(vbTab, Enumerable.Range(1, 31)) & vbLf & "X101" & vbTab & "GS" & vbTab & "GS" & New String(vbTab(0), 29) & vbLf, w.Html)
+    End Sub
+
+    <Fact>
+    Public Sub LeaveBalancesAreAddedToTheYearlyLimit()
+        Dim w = Web.Admin(), c = NewCompany(w), code = "L" & Unique().Substring(0, 5), emp = CStr(New Random().Next(100000, 999999))
+        w.Get("/AddEdit/AddEditLeaveType.aspx")
+        w.Post(P & "txtCode", code, P & "txtLeaveType", code, P & "txtYearlyLimit", "12", P & "txtCarryForwardLimit", "0", P & "btnOK", "Add")
+        ImportCsv(w, c, "SL,EmployeeId" & vbLf & "1," & emp & vbLf)
+        w.Get("/ImportEmployeesLeaveBalance.aspx?Year=2026")
+        w.Upload(P & "fileUpload", "balance.csv", Text.Encoding.ASCII.GetBytes("EmployeeId,EmployeeName," & code & vbLf & emp & ",Num," & "2.5" & vbLf), P & "btnOK", "OK")
+        Assert.Contains("alert('Total 1employees Leave balance Imported Successfully')", w.Html)
+        w.Upload(P & "fileUpload", "balance.csv", Text.Encoding.ASCII.GetBytes("EmployeeId,Days" & vbLf & emp & ",1" & vbLf), P & "btnOK", "OK")
+        Assert.Contains("alert('File Header does not Valid.')", w.Html)
+    End Sub
+
 End Class
