@@ -252,6 +252,7 @@ CREATE TABLE DepartmentHeads (
   EmployeeId INT NOT NULL,
   PRIMARY KEY (DepartmentId, EmployeeId)
 );
+
 -- Records: punches (terminals' uploads and manual ones), leave and on-duty records, the yearly leave balance
 -- UserId is the employee's code (Employees.EmployeeId); IsManual 1 for punches added by hand.
 CREATE TABLE DeviceLogs (
