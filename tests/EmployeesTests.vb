@@ -55,6 +55,13 @@ Public Class EmployeesTests
         w.Get(WebUtility.HtmlDecode(Regex.Match(row, "href=[""']([^""']*)[""']>" & text & "<").Groups(1).Value))
     End Sub
 
+    ' Opens the link called text in the row showing cell of the employee's tab page (its payslips of 2025).
+    Private Shared Sub FollowTab(ByVal w As Web, ByVal page As String, ByVal id As String, ByVal cell As String, ByVal text As String)
+        w.Get("/AddEdit/employee/" & page & ".aspx?EmployeeId=" & id)
+        If page.Contains("Payslip") Then Post(w, "drpPayslipYear", "2025", "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpPayslipYear")
+        Follow(w, cell, text)
+    End Sub
+
     Private Shared Function Unique(ByVal prefix As String) As String
         Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
     End Function
@@ -139,6 +146,72 @@ Public Class EmployeesTests
         Assert.Contains("value=""Chess""", w.Html)
         w.Get("EmployeeAuditLog.aspx?EmployeeId=" & id)
         Assert.Matches("Admin</td><td>Personal details edited.*Admin</td><td>Official details edited.*Admin</td><td>Employee added", w.Html)
+    End Sub
+
+    <Fact>
+    Public Sub DocumentIsUploadedListedDownloadedEditedAndDeleted()
+        Dim w = Web.Admin(), id = AddEmployee(w, Unique("E"), "Cat Docs")
+        w.Get("/AddEdit/employee/EmployeeDocuments.aspx?EmployeeId=" & id)
+        Post(w, "btnAdd", "Add")
+        Assert.Contains("Please select a File.", Post(w, "txtDocumentName", "Contract", "btnOK", "Add"))
+        Upload(w, "docFileUpload", "contract.txt", "signed", "txtDocumentName", "Contract", "txtDocumentDate", "2025-01-02", "btnOK", "Add")
+        Assert.Contains("Document details added successfully.", w.Html)
+        Post(w, "btnBack", "Back")
+        Assert.Contains("<td>Contract</td><td>2025-01-02</td><td>contract.txt</td>", w.Html)
+        Follow(w, "Contract", "Edit")
+        Assert.Contains("value=""2025-01-02""", w.Html)
+        Assert.Equal("signed", Post(w, "btnDownload", "Download"))
+        FollowTab(w, "EmployeeDocuments", id, "Contract", "Edit")
+        Assert.Contains("Document details saved successfully.", Post(w, "txtDocumentName", "Contract 2", "btnOK", "Save"))
+        FollowTab(w, "EmployeeDocuments", id, "Contract 2", "Delete")
+        Assert.Contains("Document Deleted successfully.", Post(w, "btnOK", "Delete"))
+        Assert.DoesNotContain("contract.txt", w.Get("EmployeeDocuments.aspx?EmployeeId=" & id))
+        w.Get("EmployeeAuditLog.aspx?EmployeeId=" & id)
+        Assert.Matches("Document Contract 2 deleted.*Document Contract 2 saved.*Document Contract saved", w.Html)
+    End Sub
+
+    <Fact>
+    Public Sub PayslipIsUploadedAsPdfOnlyListedDownloadedAndDeleted()
+        Dim w = Web.Admin(), id = AddEmployee(w, Unique("E"), "Dan Pay")
+        w.Get("/AddEdit/employee/EmployeePayslipUpload.aspx?EmployeeId=" & id)
+        Dim month = {"drpPayslipMonth", "3", "drpPayslipYear", "2025"}
+        Upload(w, "fileUpload", "march.doc", "%PDF-1", month.Concat({"txtPayslipName", "March", "btnOK", "Upload"}).ToArray())
+        Assert.Contains("Select only .pdf files", w.Html)
+        Upload(w, "fileUpload", "march.pdf", "%PDF-1", month.Concat({"txtPayslipName", "March", "btnOK", "Upload"}).ToArray())
+        Assert.Contains("Payslip uploaded.", w.Html)
+        Assert.Equal("%PDF-1", Post(w, month.Concat({"btnDownload", "Download"}).ToArray()))
+        w.Get("EmployeePayslipUpload.aspx?EmployeeId=" & id)
+        Assert.Contains("Payslip not found.", Post(w, "drpPayslipMonth", "4", "drpPayslipYear", "2025", "btnDownload", "Download"))
+        w.Get("EmployeePayslipDocuments.aspx?EmployeeId=" & id)
+        Post(w, "drpPayslipYear", "2025", "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpPayslipYear")
+        Assert.Contains("<td>March</td><td>2025-03-01</td><td>march.pdf</td>", w.Html)
+        Post(w, "btnAdd", "Add")
+        Upload(w, "docFileUpload", "again.pdf", "%PDF-2", month.Concat({"txtDocumentName", "Again", "btnOK", "Add"}).ToArray())
+        Assert.Contains("Payslip already exists for selected month and year.", w.Html)
+        FollowTab(w, "EmployeePayslipDocuments", id, "March", "Edit")
+        Assert.Matches("selected=""selected"" value=""3"">March", w.Html)
+        Assert.Equal("%PDF-1", Post(w, "btnDownload", "Download"))
+        FollowTab(w, "EmployeePayslipDocuments", id, "March", "Delete")
+        Assert.Contains("Document Deleted successfully.", Post(w, "btnOK", "Delete"))
+        w.Get("EmployeePayslipUpload.aspx?EmployeeId=" & id)
+        Assert.Contains("Payslip not found.", Post(w, month.Concat({"btnDownload", "Download"}).ToArray()))
+    End Sub
+
+    <Fact>
+    Public Sub EmployeeIsMadeHeadOfADepartmentAndRemoved()
+        Dim w = Web.Admin(), code = Unique("E")
+        AddEmployee(w, code, "Eve Head")
+        w.Get("/Departments.aspx")
+        Post(w, "drpCompny", Opt(w, "drpCompny", Co), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
+        w.Get(WebUtility.HtmlDecode(Regex.Match(w.Html, "href='([^']*AddEditDepartmentHeads[^']*Name=" & Dept & ")'").Groups(1).Value))
+        Post(w, "btnOK", "Add Heads")
+        Post(w, "txtId", code, "btnGo", "Go")
+        Assert.Contains("Please select atleast one employee", Post(w, "btnOK", "Make Heads"))
+        Assert.Contains("Department heads added.", Post(w, "Dg_Employees", "0", "btnOK", "Make Heads"))
+        Post(w, "btnBack", "Back")
+        Assert.Contains("<td>" & code & "</td><td>Eve Head</td>", w.Html)
+        w.Post("__EVENTTARGET", "ctl00$ContentPlaceHolder1$grid1", "__EVENTARGUMENT", "d0")
+        Assert.DoesNotContain(code, w.Html)
     End Sub
 
 End Class
