@@ -1,0 +1,2 @@
+Partial Public Class AddEdit_AddEditLeaveRecord
+End Class
