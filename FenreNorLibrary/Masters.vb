@@ -194,7 +194,7 @@ Public Class Masters
     End Sub
 
     Public Sub DeleteShift(ByVal ShiftId As Integer, ByRef Result As Integer)
-        Remove("Shifts", "ShiftId", ShiftId, Result, "Employees WHERE ShiftId = ?")
+        Remove("Shifts", "ShiftId", ShiftId, Result, "Employees e WHERE e.ShiftId = ? OR EXISTS (SELECT 1 FROM EmployeeShifts s WHERE s.EmployeeId = e.Id AND s.ShiftId = ?)")
     End Sub
 
     Public Sub GetShiftRosters(ByRef ds As DataSet)
