@@ -150,7 +150,7 @@ Public Class MastersTests
 
     <Fact>
     Public Sub FreezeAndUnfreezeAMonth()
-        Dim w = Open("FreezeAttendance"), year = (Now.Year - 20).ToString()
+        Dim w = Open("FreezeAttendance"), year = (Now.Year - 20 + New Random().Next(40)).ToString()
         Click(w, "btnAdd")
         w.Post(N(w, "drpMonth"), "02", N(w, "drpYear"), year, "__EVENTTARGET", N(w, "drpMonth"))
         Click(w, "btnOK", "drpDay", "15")
