@@ -42,7 +42,8 @@ Public Class Masters
     End Sub
 
     Public Sub DeleteCompany(ByVal CompanyId As Integer, ByRef Result As Integer)
-        Remove("Companies", "CompanyId", CompanyId, Result, "Departments WHERE CompanyId = ?")
+        Remove("Companies", "CompanyId", CompanyId, Result, "Companies c WHERE c.CompanyId = ? AND (EXISTS (SELECT 1 FROM Departments d WHERE d.CompanyId = c.CompanyId) " &
+               "OR EXISTS (SELECT 1 FROM Employees e WHERE e.CompanyId = c.CompanyId))")
     End Sub
 
     Public Sub GetCompanyDocumentList(ByRef ds As DataSet, ByVal CompanyId As Integer)
