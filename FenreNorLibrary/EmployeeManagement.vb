@@ -26,7 +26,7 @@ Partial Public Class EmployeeManagement
         Audit(Id, SystemUserId, "Employee added")
     End Sub
 
-    ''' <summary>One page of the employees that pass the filters (0 or "" = any; a code starting 'E' is an exact match), with the columns Columns names.</summary>
+    ''' <summary>One page of the employees that pass the filters (0 or "" = any; EmployeeId "'E'" &amp; code = exactly that code, else a part of it), with the columns Columns names.</summary>
     Public Sub GetEmployeesList(ByRef ds As DataSet, ByVal CompanyId As Integer, ByVal DepartmentId As Integer, ByVal DesignationId As Integer,
             ByVal EmploymentTypeId As Integer, ByVal EmployeeId As String, ByVal EmployeeName As String, ByVal Status As String, ByVal PageSize As Integer,
             ByVal PageNumber As Integer, ByRef TotalRecords As Integer, ByVal SystemUserId As Object, ByVal Columns As String)

@@ -91,6 +91,8 @@ Public Class EmployeesTests
     <Fact>
     Public Sub EmployeesAreFoundByTheFiltersAndDeleted()
         Dim w = Web.Admin(), name = Unique("Ann"), a = Unique("E"), b = Unique("E")
+        w.Get("Main.aspx")
+        Assert.Contains("src=""EmployeeList.aspx""", w.Post("osm", "EmployeeList"))
         AddEmployee(w, a, name & " A")
         AddEmployee(w, b, name & " B", Dept2, Manager)
         Assert.Contains("of 2 records", List(w, "txtName", name))
