@@ -153,7 +153,7 @@ Partial Public Class EmployeeList
 
     Protected Sub drpCompny_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles drpCompny.SelectedIndexChanged
         If drpCompny.SelectedValue = 0 Then
-            drpDepartment.DataSource = Nothing
+            drpDepartment.Items.Clear()
             Exit Sub
         End If
 
