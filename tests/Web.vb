@@ -79,7 +79,7 @@ Public Class Web
             f(pairs(i)) = pairs(i + 1)
         Next
         Dim action = Attr(Regex.Match(Html, "<form\b[^>]*>", RegexOptions.IgnoreCase).Value, "action")
-        Dim body = String.Join("&", f.Select(Function(kv) Uri.EscapeDataString(kv.Key) & "=" & Uri.EscapeDataString(If(kv.Value, ""))))
+        Dim body = String.Join("&", f.Select(Function(kv) WebUtility.UrlEncode(kv.Key) & "=" & WebUtility.UrlEncode(If(kv.Value, ""))))
         Return Send(action, Text.Encoding.UTF8.GetBytes(body), "application/x-www-form-urlencoded")
     End Function
 
