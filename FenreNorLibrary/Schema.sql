@@ -252,6 +252,7 @@ CREATE TABLE Attendance (
   Status VARCHAR(100),
   ShortStatus VARCHAR(30),
   PRIMARY KEY (EmployeeId, AttendanceDate)
+);
 
 -- Employees
 CREATE TABLE Employees (

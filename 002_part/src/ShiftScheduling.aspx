@@ -29,7 +29,7 @@
 </obout:Grid>
 <asp:Button ID="btnFirst" runat="server" Text="|&lt;" /> <asp:Button ID="btnPrev" runat="server" Text="&lt;" />
 <asp:Button ID="btnNext" runat="server" Text="&gt;" /> <asp:Button ID="btnLast" runat="server" Text="&gt;|" />
-Page size <asp:TextBox ID="txtPageSize" runat="server" Text="100" /> <asp:Button ID="btnPageSize" runat="server" Text="Set" />
+Page size <asp:TextBox ID="txtPageSize" runat="server" Text="20" /> <asp:Button ID="btnPageSize" runat="server" Text="Set" />
 <asp:Literal ID="lblPage" runat="server" />
 <ofly:Flyout ID="flyoutEdit" runat="server">
 <table id="tableEdit" runat="server">
