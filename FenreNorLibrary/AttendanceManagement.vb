@@ -77,7 +77,8 @@ Public Class AttendanceManagement
         Dim absentBelow = CInt(rule("FullDayDuration")), halfBelow = CInt(rule("HalfDayDuration"))
         Dim groups = String.Join(",", {emp("HolidayGroupId"), emp("OptionalHolidayGroupId1"), emp("OptionalHolidayGroupId2"), -1}.Select(Function(g) CInt(g)))
         Dim schedule = Table("s", "SELECT AttendanceDate, ShiftId FROM EmployeeShifts WHERE EmployeeId = ? AND AttendanceDate BETWEEN ? AND ?", Id, FromDate, ToDate)
-        Dim punches = Table("p", "SELECT LogDate, DeviceId FROM DeviceLogs WHERE UserId = ? AND LogDate BETWEEN ? AND ? ORDER BY LogDate",
+        Dim punches = Table("p", "SELECT d.LogDate, IFNULL(v.DeviceName, d.DeviceId) AS Device FROM DeviceLogs d LEFT JOIN Devices v ON v.DeviceId = d.DeviceId " &
+            "WHERE d.UserId = ? AND d.LogDate BETWEEN ? AND ? ORDER BY d.LogDate",
             emp("EmployeeId"), FromDate.AddDays(-1), ToDate.AddDays(2))
         Dim leaves = Table("l", "SELECT l.FromDate, l.ToDate, l.TotalLeave / (DATEDIFF(l.ToDate, l.FromDate) + 1) AS DayValue, t.LeaveTypeCode FROM EmployeeLeaves l " &
             "JOIN LeaveTypes t ON t.LeaveTypeId = l.LeaveTypeId WHERE l.EmployeeId = ? AND l.Status = 'Approved' AND l.FromDate <= ? AND l.ToDate >= ?", Id, ToDate, FromDate)
@@ -103,7 +104,7 @@ Public Class AttendanceManagement
             Dim times As New List(Of DateTime), devices As New List(Of String)
             ' A punch counts for one day only: a night shift's morning punches are not the next day's.
             For Each p In punches.Rows.Cast(Of DataRow)().Where(Function(x) CDate(x("LogDate")) >= start AndAlso CDate(x("LogDate")) < start.AddDays(1)).ToList()
-                times.Add(CDate(p("LogDate"))) : devices.Add(p("DeviceId").ToString()) : punches.Rows.Remove(p)
+                times.Add(CDate(p("LogDate"))) : devices.Add(p("Device").ToString()) : punches.Rows.Remove(p)
             Next
             ' An on-duty day counts as punched in and out at the record's times.
             Dim onDuty = duties.Select("FromDate <= " & key & " AND ToDate >= " & key)
