@@ -136,7 +136,7 @@ Public Class AttendanceTests
     End Function
 
     <Fact>
-    Public Sub LogsFilterByStatusAndPage()
+    Public Sub LogsAndTheEmployeesTabFilterByStatusAndTheLogsPage()
         Dim dept As Integer, comp = Company(dept), shiftCode = Shift("09:00-18:00")
         Dim emp = Employee(comp, dept, shiftCode, Rule(0, 0), "2031-04-01 09:30", "2031-04-01 18:00", "2031-04-02 09:00", "2031-04-02 17:00", "2031-04-03 09:00", "2031-04-03 18:00")
         Dim leaveType = Add("LeaveTypes", "LeaveType, LeaveTypeCode", "Sick " & Tag, "SL")
@@ -159,6 +159,8 @@ Public Class AttendanceTests
         w.Post(P & "btnNext", "&gt;")
         Assert.Contains("Displaying 4 to 6 of 7 records", w.Html)
         Assert.Equal("04", Grid(w.Html)(0)(0).Substring(8))
+        w.Get("AddEdit/employee/EmployeeAttendanceLogs.aspx?EmployeeId=" & emp.Item1 & "&EmpODYear=2031&EmpODMonth=4")
+        Assert.Equal("04", String.Join(",", Grid(w.Post(P & "drpAttStatus", "On Leave", P & "btnGo", "Go")).Select(Function(r) r(0).Substring(8))))
     End Sub
 
     ' The calculation's rules, against the database.
