@@ -124,6 +124,47 @@ Partial Public Class GenerateReport
         SelectAllDepartments(False)
     End Sub
 
+    Protected Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
+        CompanyId = CInt(drpCompany.SelectedValue)
+        Dim selected As List(Of String) = lstDepartments.Items.Cast(Of ListItem).Where(Function(i) i.Selected).Select(Function(i) i.Value).ToList()
+        If selected.Count = 0 Then
+            ltlMessage.Text = "Please select a department"
+            Return
+        ElseIf selected.Count < lstDepartments.Items.Count Then
+            If selected.Count > 25 Then
+                ltlMessage.Text = "Maximum 25 departments can be selected"
+                Return
+            End If
+            DepartmentIds = "(" & String.Join(",", selected) & ",0)"
+        End If
+        Select Case Request.QueryString("ReportType")
+            Case "YearlyReports"
+                StartDate = New Date(CInt(DTFromDate.Text), 1, 1)
+                EndDate = StartDate.AddYears(1).AddDays(-1)
+            Case "PunchReportbyDateTimeReport"
+                EndDate = Date.ParseExact(txtAttDate.Text & " " & drpTimeHr.SelectedValue & ":" & drpTimeMin.SelectedValue, "dd/MMM/yyyy HH:mm", CultureInfo.InvariantCulture)
+                Dim interval As Integer
+                StartDate = EndDate.AddMinutes(If(Integer.TryParse(txtInterval.Text, interval), -interval, defaultIntervals))
+            Case Else
+                StartDate = Date.ParseExact(DTFromDate.Text, "dd/MMM/yyyy", CultureInfo.InvariantCulture)
+                EndDate = Date.ParseExact(DTToDate.Text, "dd/MMM/yyyy", CultureInfo.InvariantCulture)
+        End Select
+        If StartDate > EndDate Then
+            ltlMessage.Text = "From date cannot be greater than To Date."
+            Return
+        End If
+        If chkEmployeeIdExact.Checked Then EmployeeIdExact = 1
+        If chkEmployeeNameExact.Checked Then EmployeeNameExact = 1
+        Dim objAttendance As New FenreNorLibrary.AttendanceManagement
+        objAttendance.LoadAttendanceDataSet(CompanyId, DepartmentIds, txtEmployeeId.Text.Replace("'", "").Replace("#", "@123456"), EmployeeIdExact, txtEmployeeName.Text.Replace("'", "").Replace("#", "@123456"), EmployeeNameExact, AttendanceDataSet, StartDate, EndDate)
+        If chkRecalculate.Checked Then
+            For Each row As DataRow In AttendanceDataSet.Tables("Employees").Rows
+                objAttendance.CalculateEmployeeAttendance(row("Id"), AttendanceDataSet, StartDate, EndDate, True, True)
+            Next
+        End If
+        Generate_Report()
+    End Sub
+
     ''' <summary>
     ''' The item texts added here are the keys that Generate_Report switches on, so renaming one
     ''' means changing the matching Case there. A ReportType not listed here leaves the list empty.
@@ -250,7 +291,7 @@ Partial Public Class GenerateReport
                             ReportProcessingRow.DurationInt = durationTime
                             ReportProcessingRow.Shift = tmpView(0)("ShiftCode")
                             ReportProcessingRow.InTime = CDate(tmpView(0)("InTime")).ToString("HH:mm")
-                            ReportProcessingRow.OutTime = CDate(tmpView(0)("OutTime")).ToString("HH.mm")
+                            ReportProcessingRow.OutTime = CDate(tmpView(0)("OutTime")).ToString("HH:mm")
                             ReportProcessingRow.Status = tmpView(0)("Status").ToString
                             ReportProcessingRow.InDevice = tmpView(0)("InDevice").ToString
                             ReportProcessingRow.OutDevice = tmpView(0)("OutDevice").ToString
