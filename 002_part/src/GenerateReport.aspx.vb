@@ -665,7 +665,7 @@ Partial Public Class GenerateReport
                     ReportProcessingRow1.Remark = FilterDatatable.Tables(0).Rows(intLoop)("Remark").ToString
                     ReportProcessingRow1.Status = FilterDatatable.Tables(0).Rows(intLoop)("Status").ToString
                     ReportProcessingRow1.ApprovedBy = FilterDatatable.Tables(0).Rows(intLoop)("ApprovedBy").ToString
-                    ReportProcessingRow1.ApprovedDate = CDate(FilterDatatable.Tables(0).Rows(intLoop)("ApprovedDate").ToString)
+                    If Not IsDBNull(FilterDatatable.Tables(0).Rows(intLoop)("ApprovedDate")) Then ReportProcessingRow1.ApprovedDate = CDate(FilterDatatable.Tables(0).Rows(intLoop)("ApprovedDate").ToString)
                     ReportDataSet1.Records.Rows.Add(ReportProcessingRow1)
                 Next
                 If cmbReportType.Text = "Employee Wise Report" Then
@@ -703,7 +703,7 @@ Partial Public Class GenerateReport
                     ReportProcessingRow1.Remark = FilterDatatable.Tables(0).Rows(intLoop)("Remark").ToString
                     ReportProcessingRow1.Status = FilterDatatable.Tables(0).Rows(intLoop)("Status").ToString
                     ReportProcessingRow1.ApprovedBy = FilterDatatable.Tables(0).Rows(intLoop)("ApprovedBy").ToString
-                    ReportProcessingRow1.ApprovedDate = CDate(FilterDatatable.Tables(0).Rows(intLoop)("ApprovedDate").ToString)
+                    If Not IsDBNull(FilterDatatable.Tables(0).Rows(intLoop)("ApprovedDate")) Then ReportProcessingRow1.ApprovedDate = CDate(FilterDatatable.Tables(0).Rows(intLoop)("ApprovedDate").ToString)
                     ReportDataSet1.Records.Rows.Add(ReportProcessingRow1)
                 Next
                 If cmbReportType.Text = "Employee Wise Report" Then
