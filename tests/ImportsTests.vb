@@ -124,4 +124,13 @@ Public Class ImportsTests
         Assert.Contains("alert('File Header does not Valid.')", w.Html)
     End Sub
 
+    <Fact>
+    Public Sub PagesWithoutCodeOpen()
+        Dim w = Web.Admin()
+        For Each page In {"ImportEmployeesPictures", "ImportEmployeeExcel", "ExportEmployeeProfiles"}
+            w.Get("/" & page & ".aspx")
+            Assert.Contains(Regex.Replace(page, "(?<=.)([A-Z])", " $1"), w.Html)
+        Next
+    End Sub
+
 End Class
