@@ -34,11 +34,9 @@ Partial Public Class EmployeeManagement
         Audit(Id, SystemUserId, If(Result = 1, "Employee imported", "Employee updated by import"))
     End Sub
 
-    ''' <summary>The employee of an employee id (code), its optional holiday groups also as OptionalHolidayGroup1/2; ErrorCode 1 when there is none.</summary>
-    Public Sub GetEmployee(ByVal EmployeeId As String, ByRef ds As DataSet, ByRef ErrorCode As Integer)
-        ds = Nothing
-        DatabaseOp.Fill(ds, "SELECT *, OptionalHolidayGroupId1 AS OptionalHolidayGroup1, OptionalHolidayGroupId2 AS OptionalHolidayGroup2 FROM Employees WHERE EmployeeId = ?", EmployeeId)
-        ErrorCode = If(ds.Tables(0).Rows.Count = 0, 1, 0)
+    ''' <summary>The employee of an employee id (code), as ImportEmployeesPersonal and ImportEmployeesLeaveBalance look it up.</summary>
+    Public Sub GetEmployee(ByVal EmployeeCode As String, ByRef ds As DataSet, ByRef ErrorCode As Integer)
+        GetEmployeeDetails(EmployeeCode, ds, ErrorCode)
     End Sub
 
     ''' <summary>A department's employees in the columns ImportEmployees reads, numbered in SL, dates as yyyy-MM-dd.</summary>
