@@ -196,8 +196,8 @@ Public Class DeviceManagement
     ' The punches of a table between two days (both whole), with the device's attendance flag and direction.
     Private Shared Sub GetLogs(ByVal table As String, ByVal FromDate As String, ByVal ToDate As String, ByRef ds As DataSet)
         Dim own = table = "BackupLogs"
-        DatabaseOp.Fill(ds, "SELECT l.UserId, l.LogDate, l.DownloadDate, l.FunctionCode, l.DeviceId, l.IsManual, " & If(own, "l", "COALESCE(d.IsAttendance, 1)") & " AS IsAttendance, " &
-            "l.AuthenticationMode, " & If(own, "l", "COALESCE(d.Direction, '')") & " AS Direction FROM " & table & " l LEFT JOIN Devices d ON d.DeviceId = l.DeviceId " &
+        DatabaseOp.Fill(ds, "SELECT l.UserId, l.LogDate, l.DownloadDate, l.FunctionCode, l.DeviceId, l.IsManual, " & If(own, "l.IsAttendance", "COALESCE(d.IsAttendance, 1)") & " AS IsAttendance, " &
+            "l.AuthenticationMode, " & If(own, "l.Direction", "COALESCE(d.Direction, '')") & " AS Direction FROM " & table & " l LEFT JOIN Devices d ON d.DeviceId = l.DeviceId " &
             "WHERE l.LogDate >= DATE(?) AND l.LogDate < DATE(?) + INTERVAL 1 DAY ORDER BY l.LogDate", FromDate, ToDate)
     End Sub
 
