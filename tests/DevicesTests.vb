@@ -92,6 +92,8 @@ Public Class DevicesTests
         Post(w, "drpDevice", id, "__EVENTTARGET", Form & "drpDevice")
         Post(w, "btnFilter", "Go")
         Assert.Equal(3, Regex.Matches(w.Html, "<td>" & user & "</td><td></td><td>" & name & "</td>").Count)
+        w.Get("/PunchRecords.aspx")
+        Assert.Contains("<td>" & user & "</td><td></td><td>03/04/2025 17:30:00</td><td>0</td><td>" & name & "</td><td>No</td>", Post(w, "txtId", user, "txtFrom", "2025-03-04", "txtTo", "2025-03-05", "btnGo", "Go"))
         Assert.Contains(name & "|" & user & "||2025-03-04|08:01:00|17:30:00|", New WebClient().DownloadString(Web.Root & "GetTransactions.aspx?TDate=2025-03-04"))
     End Sub
 
