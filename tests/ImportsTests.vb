@@ -116,12 +116,16 @@ Public Class ImportsTests
         Dim w = Web.Admin(), c = NewCompany(w), code = "L" & Unique().Substring(0, 5), emp = CStr(New Random().Next(100000, 999999))
         w.Get("/AddEdit/AddEditLeaveType.aspx")
         w.Post(P & "txtCode", code, P & "txtLeaveType", code, P & "txtYearlyLimit", "12", P & "txtCarryForwardLimit", "0", P & "btnOK", "Add")
-        ImportCsv(w, c, "SL,EmployeeId" & vbLf & "1," & emp & vbLf)
-        w.Get("/ImportEmployeesLeaveBalance.aspx?Year=2026")
-        w.Upload(P & "fileUpload", "balance.csv", Text.Encoding.ASCII.GetBytes("EmployeeId,EmployeeName," & code & vbLf & emp & ",Num," & "2.5" & vbLf), P & "btnOK", "OK")
+        ImportCsv(w, c, "SL,EmployeeId,EmployeeName" & vbLf & "1," & emp & ",Num One" & vbLf)
+        w.Get("/ImportEmployeesLeaveBalance.aspx?Year=" & Date.Today.Year)
+        w.Upload(P & "fileUpload", "balance.csv", Text.Encoding.ASCII.GetBytes("EmployeeId,EmployeeName," & code & vbLf & emp & ",Num One,2.5" & vbLf), P & "btnOK", "OK")
         Assert.Contains("alert('Total 1employees Leave balance Imported Successfully')", w.Html)
         w.Upload(P & "fileUpload", "balance.csv", Text.Encoding.ASCII.GetBytes("EmployeeId,Days" & vbLf & emp & ",1" & vbLf), P & "btnOK", "OK")
         Assert.Contains("alert('File Header does not Valid.')", w.Html)
+        w.Get("/EmployeeList.aspx")
+        w.Post(P & "txtId", "'E'" & emp, P & "btnGo", "Go")
+        w.Get("/AddEdit/employee/EmployeeLeaveSummary.aspx?EmployeeId=" & Regex.Match(w.Html, "EditEmployee.aspx\?EmployeeId=(\d+)").Groups(1).Value)
+        Assert.Contains("<td>" & code & "</td><td>" & code & "</td><td>14.5</td><td>0</td><td>14.5</td>", w.Html)
     End Sub
 
     <Fact>
