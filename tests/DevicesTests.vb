@@ -151,6 +151,17 @@ Public Class DevicesTests
     End Sub
 
     <Fact>
+    Public Sub OperationsAndUsbPunchesRefuseAMissingChoice()
+        Dim w = Web.Admin()
+        w.Get("/AddEdit/AddDeviceOperations.aspx")
+        Assert.Contains("Please select operation type.", Post(w, "btnOK", "Next"))
+        Assert.Contains("Please select atleast one device", Post(w, "drpOperationType", "AddUser", "btnOK", "Next"))
+        w.Get("/ImportTransactionfromUSB.aspx")
+        w.Upload(Form & "fileUpload", "punches.txt", Encoding.ASCII.GetBytes("UserId=X" & vbLf & "TDate=2025-01-01 08:00:00" & vbLf), Form & "btnLoad", "Load")
+        Assert.Contains("Please select a device.", Post(w, "btnDownload", "Import"))
+    End Sub
+
+    <Fact>
     Public Sub UsersAndPunchesAreImportedFromUsbFiles()
         Dim w = Web.Admin(), name = Unique("Dev"), code = Unique("E"), co = Unique("Co"), dept = Unique("Dept")
         AddDevice(w, name, Unique("SN"))
