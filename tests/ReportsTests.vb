@@ -18,7 +18,7 @@ Public Class ReportsTests
         Company = Add("Companies", "CompanyName", "Co " & Tag)
         Dim dept = Add("Departments", "CompanyId, DepartmentName, Grade", Company, "Sales " & Tag, 4)
         Dim device = Add("Devices", "DeviceName", "Gate " & Tag)
-        Dim leaveType = Add("LeaveTypes", "LeaveType, LeaveTypeCode", "Casual " & Tag, "CL")
+        Dim leaveType = Add("LeaveTypes", "LeaveType, LeaveTypeCode", "Casual " & Tag, "R" & Tag)
         Dim id1 = Add("Employees", "EmployeeId, EmployeeName, CompanyId, DepartmentId", E1, "Ann " & Tag, Company, dept)
         Dim id2 = Add("Employees", "EmployeeId, EmployeeName, CompanyId, DepartmentId", E2, "Bob " & Tag, Company, dept)
         For Each punch In {E1 & " 03 09:05", E1 & " 03 18:10", E2 & " 03 08:40", E2 & " 03 17:30", E1 & " 04 09:00", E1 & " 04 18:00"}
