@@ -1,0 +1,20 @@
+<%@ Page Language="VB" AutoEventWireup="false" Inherits="OtherHolidayPage" %>
+<!DOCTYPE html>
+<html>
+<head id="Head1" runat="server"><title>Other Holidays</title></head>
+<body>
+<form id="form1" runat="server">
+<h3><asp:Label ID="lblHeader" runat="server" /></h3>
+<table><tr><td id="tdempid" runat="server">Year <asp:DropDownList ID="drpYears" runat="server" /> <asp:Button ID="btnGo" runat="server" Text="Go" /></td>
+<td id="td1" runat="server"><a href="HolidayPage.aspx">Holidays</a></td></tr></table>
+<asp:GridView ID="grvList" runat="server" AutoGenerateColumns="false" AllowPaging="true" PageSize="20" EmptyDataText="No Records Found" OnPageIndexChanging="grvList_PageIndexChanging">
+<Columns>
+  <asp:BoundField DataField="HolidayDate" HeaderText="Date" />
+  <asp:BoundField DataField="HolidayDay" HeaderText="Day" />
+  <asp:BoundField DataField="Holiday" HeaderText="Holiday" />
+  <asp:BoundField DataField="HolidayGroup" HeaderText="Holiday Group" />
+</Columns>
+</asp:GridView>
+</form>
+</body>
+</html>

@@ -1,0 +1,39 @@
+''' <summary>What an employee enters or a department head acts on in self-service: profile fields, a leave, an on-duty entry or a shift day.</summary>
+Public Class EssEmployee
+    Public Property EmployeeId As String
+    Public Property EmployeeName As String
+    Public Property DOB As String
+    Public Property Gender As String
+    Public Property BloodGroup As String
+    Public Property FatherName As String
+    Public Property MotherName As String
+    Public Property SpouseName As String
+    Public Property EmploymentType As String
+    Public Property DOJ As String
+    Public Property DepartmentName As String
+    Public Property Designation As String
+    Public Property ContactNo As String
+    Public Property AltCNumber As String
+    Public Property EmergencyContact As String
+    Public Property OffEmail As String
+    Public Property PerEmail As String
+    Public Property PermanentAddress As String
+    Public Property PresentAddress As String
+    Public Property EmployeeImage As Byte()
+    Public Property EmployeeLeaveId As String
+    Public Property LeaveTypeId As String
+    Public Property Leavevalue As String
+    Public Property Duration As String
+    Public Property Totaldays As String
+    Public Property FromDate As String
+    Public Property ToDate As String
+    Public Property EMail As String
+    Public Property Reason As String
+    Public Property Remarks As String
+    Public Property Status As String
+    Public Property AttendanceDate As DateTime
+    Public Property EmployeeODEntryId As String
+    Public Property Intime As String
+    Public Property OutTime As String
+    Public Property ShiftId As Integer
+End Class
