@@ -94,11 +94,11 @@ Public Class EssManagement
         DatabaseOp.Fill(ds, "SELECT LeaveTypeId, LeaveType FROM LeaveTypes ORDER BY LeaveType")
     End Sub
 
-    ''' <summary>This year's allocation of the leave type and the approved days taken of it.</summary>
+    ''' <summary>This year's allocation of the leave type (its yearly limit until one is set) and the approved days taken of it.</summary>
     Public Sub GetLeaveBalance(ByRef ds As DataSet, ByVal EmployeeId As String, ByVal LeaveTypeId As String)
-        DatabaseOp.Fill(ds, "SELECT s.LeavesAllocated, (SELECT COALESCE(SUM(l.Duration * l.TotalDays), 0) FROM EmployeeLeaves l WHERE l.EmployeeId = s.EmployeeId " &
-            "AND l.LeaveTypeId = s.LeaveTypeId AND l.Status = 'Approved' AND YEAR(l.FromDate) = s.Year) AS LeavesTaken " &
-            "FROM EmployeeLeaveSummary s WHERE s.EmployeeId = ? AND s.LeaveTypeId = ? AND s.Year = YEAR(CURDATE())", EmployeeId, LeaveTypeId)
+        DatabaseOp.Fill(ds, "SELECT IFNULL(a.LeavesAllocated, t.YearlyLimit) AS LeavesAllocated, (SELECT IFNULL(SUM(l.TotalLeave), 0) FROM EmployeeLeaves l " &
+            "WHERE l.EmployeeId = ? AND l.LeaveTypeId = t.LeaveTypeId AND YEAR(l.FromDate) = YEAR(CURDATE()) AND l.Status = 'Approved') AS LeavesTaken FROM LeaveTypes t " &
+            "LEFT JOIN EmployeeLeaveTypes a ON a.LeaveTypeId = t.LeaveTypeId AND a.EmployeeId = ? AND a.Year = YEAR(CURDATE()) WHERE t.LeaveTypeId = ?", EmployeeId, EmployeeId, LeaveTypeId)
     End Sub
 
     ''' <summary>Saves a leave application; result 1 when it overlaps one not rejected, or asks more days than the balance holds.</summary>
@@ -111,24 +111,24 @@ Public Class EssManagement
         GetLeaveBalance(ds, Leave.EmployeeId, Leave.LeaveTypeId)
         If ds.Tables(0).Rows.Count = 0 Then Return
         Dim row = ds.Tables(0).Rows(0)
-        If CDbl(Leave.Duration) * CDbl(Leave.Totaldays) > CDbl(row("LeavesAllocated")) - CDbl(row("LeavesTaken")) Then Return
-        Result = Run("INSERT INTO EmployeeLeaves (EmployeeId, LeaveTypeId, FromDate, ToDate, Duration, TotalDays, LeaveValue, Reason, Remarks, Status) " &
-            "VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", Leave.EmployeeId, Leave.LeaveTypeId, fromD, toD, Leave.Duration, Leave.Totaldays, Leave.Leavevalue,
-            Leave.Reason, Leave.Remarks, Leave.Status)
+        Dim days = CDbl(Leave.Duration) * CDbl(Leave.Totaldays)
+        If days > CDbl(row("LeavesAllocated")) - CDbl(row("LeavesTaken")) Then Return
+        Result = Run("INSERT INTO EmployeeLeaves (EmployeeId, LeaveTypeId, FromDate, ToDate, LeaveValue, TotalLeave, Reason, Remark, Status) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)",
+            Leave.EmployeeId, Leave.LeaveTypeId, fromD, toD, Leave.Leavevalue, days, Leave.Reason, Leave.Remarks, Leave.Status)
     End Sub
 
     Public Sub GetLeaveList(ByRef ds As DataSet, ByVal Filter As String)
         DatabaseOp.Fill(ds, "SELECT EmployeeLeaves.EmployeeLeaveId, Employees.Id, Employees.EmployeeId, Employees.EmployeeName, Employees.EMail, " &
             "EmployeeLeaves.LeaveTypeId, LeaveTypes.LeaveType, DATE_FORMAT(EmployeeLeaves.FromDate, '%Y-%m-%d') AS FromDate, " &
-            "DATE_FORMAT(EmployeeLeaves.ToDate, '%Y-%m-%d') AS ToDate, EmployeeLeaves.Duration, EmployeeLeaves.TotalDays, EmployeeLeaves.LeaveValue, " &
-            "EmployeeLeaves.Reason, EmployeeLeaves.Remarks, EmployeeLeaves.Status, EmployeeLeaves.ApprovedBy FROM EmployeeLeaves " &
+            "DATE_FORMAT(EmployeeLeaves.ToDate, '%Y-%m-%d') AS ToDate, EmployeeLeaves.TotalLeave AS Duration, DATEDIFF(EmployeeLeaves.ToDate, EmployeeLeaves.FromDate) + 1 AS TotalDays, " &
+            "EmployeeLeaves.LeaveValue, EmployeeLeaves.Reason, EmployeeLeaves.Remark AS Remarks, EmployeeLeaves.Status, EmployeeLeaves.ApprovedBy FROM EmployeeLeaves " &
             "JOIN Employees ON Employees.Id = EmployeeLeaves.EmployeeId LEFT JOIN Companies ON Companies.CompanyId = Employees.CompanyId " &
             "LEFT JOIN LeaveTypes ON LeaveTypes.LeaveTypeId = EmployeeLeaves.LeaveTypeId" & Where(Filter) & " ORDER BY EmployeeLeaves.FromDate DESC")
     End Sub
 
     ''' <summary>Approves or rejects an applied leave.</summary>
     Public Sub UpdateEmployeeLeaves(ByVal Leave As EssEmployee, ByRef Result As Integer)
-        Result = Run("UPDATE EmployeeLeaves SET Status = ?, ApprovedBy = ? WHERE EmployeeLeaveId = ? AND Status = 'Applied'", Leave.Status, Leave.EmployeeName, Leave.EmployeeLeaveId)
+        Result = Run("UPDATE EmployeeLeaves SET Status = ?, ApprovedBy = ?, ApprovedDate = CURDATE() WHERE EmployeeLeaveId = ? AND Status = 'Applied'", Leave.Status, Leave.EmployeeName, Leave.EmployeeLeaveId)
     End Sub
 
     ''' <summary>Withdraws an applied leave.</summary>
@@ -137,26 +137,26 @@ Public Class EssManagement
     End Sub
 
     Public Sub AddODEntry(ByVal OD As EssEmployee, ByRef Result As Integer)
-        Result = Run("INSERT INTO EmployeeOnDutyRecords (EmployeeId, FromDate, ToDate, InTime, OutTime, Duration, Reason, Remarks, Status) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)",
+        Result = Run("INSERT INTO EmployeeOnDutyRecords (EmployeeId, FromDate, ToDate, InTime, OutTime, Duration, Reason, Remark, Status) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)",
             OD.EmployeeId, ToDate(OD.FromDate), ToDate(OD.ToDate), ToDate(OD.Intime), ToDate(OD.OutTime), OD.Duration, OD.Reason, OD.Remarks, OD.Status)
     End Sub
 
     Public Sub GetODEntries(ByRef ds As DataSet, ByVal Filter As String)
-        DatabaseOp.Fill(ds, "SELECT EmployeeOnDutyRecords.EmployeeODEntryId, Employees.Id, Employees.EmployeeId, Employees.EmployeeName, Employees.EMail, " &
+        DatabaseOp.Fill(ds, "SELECT EmployeeOnDutyRecords.EmployeeOnDutyRecordId AS EmployeeODEntryId, Employees.Id, Employees.EmployeeId, Employees.EmployeeName, Employees.EMail, " &
             "DATE_FORMAT(EmployeeOnDutyRecords.FromDate, '%Y-%m-%d') AS FromDate, DATE_FORMAT(EmployeeOnDutyRecords.ToDate, '%Y-%m-%d') AS ToDate, " &
             "DATE_FORMAT(EmployeeOnDutyRecords.InTime, '%H:%i') AS InTime, DATE_FORMAT(EmployeeOnDutyRecords.OutTime, '%H:%i') AS OutTime, " &
-            "EmployeeOnDutyRecords.Duration, EmployeeOnDutyRecords.Reason, EmployeeOnDutyRecords.Remarks, EmployeeOnDutyRecords.Status, " &
+            "EmployeeOnDutyRecords.Duration, EmployeeOnDutyRecords.Reason, EmployeeOnDutyRecords.Remark AS Remarks, EmployeeOnDutyRecords.Status, " &
             "EmployeeOnDutyRecords.ApprovedBy FROM EmployeeOnDutyRecords JOIN Employees ON Employees.Id = EmployeeOnDutyRecords.EmployeeId " &
             "LEFT JOIN Companies ON Companies.CompanyId = Employees.CompanyId" & Where(Filter) & " ORDER BY EmployeeOnDutyRecords.FromDate DESC")
     End Sub
 
     ''' <summary>Approves or rejects an applied on-duty entry.</summary>
     Public Sub UpdateEmployeeODEntry(ByVal OD As EssEmployee, ByRef Result As Integer)
-        Result = Run("UPDATE EmployeeOnDutyRecords SET Status = ?, ApprovedBy = ? WHERE EmployeeODEntryId = ? AND Status = 'Applied'", OD.Status, OD.EmployeeName, OD.EmployeeODEntryId)
+        Result = Run("UPDATE EmployeeOnDutyRecords SET Status = ?, ApprovedBy = ?, ApprovedDate = CURDATE() WHERE EmployeeOnDutyRecordId = ? AND Status = 'Applied'", OD.Status, OD.EmployeeName, OD.EmployeeODEntryId)
     End Sub
 
     Public Sub DeleteEmployeeODEntry(ByVal OD As EssEmployee, ByRef Result As Integer)
-        Result = Run("DELETE FROM EmployeeOnDutyRecords WHERE EmployeeODEntryId = ? AND Status = 'Applied'", OD.EmployeeODEntryId)
+        Result = Run("DELETE FROM EmployeeOnDutyRecords WHERE EmployeeOnDutyRecordId = ? AND Status = 'Applied'", OD.EmployeeODEntryId)
     End Sub
 
     ''' <summary>The days of the shift schedule with their shifts.</summary>
@@ -191,19 +191,19 @@ Public Class EssManagement
 
     Private Shared Sub Holidays(ByRef ds As DataSet, ByVal Filter As String, ByVal Groups As String, ByVal ParamArray args() As Object)
         DatabaseOp.Fill(ds, "SELECT Holidays.HolidayId, DATE_FORMAT(Holidays.HolidayDate, '%d-%b-%Y') AS HolidayDate, DAYNAME(Holidays.HolidayDate) AS HolidayDay, " &
-            "Holidays.Holiday, HolidayGroups.HolidayGroup FROM Holidays LEFT JOIN HolidayGroups ON HolidayGroups.HolidayGroupId = Holidays.HolidayGroupId" &
+            "Holidays.Holiday, HolidayGroups.HolidayGroupName FROM Holidays LEFT JOIN HolidayGroups ON HolidayGroups.HolidayGroupId = Holidays.HolidayGroupId" &
             Where(Filter) & Groups & " ORDER BY Holidays.HolidayDate", args)
     End Sub
 
     Public Sub GetAttLogs(ByRef ds As DataSet, ByVal Filter As String)
         DatabaseOp.Fill(ds, "SELECT DATE_FORMAT(Attendance.AttendanceDate, '%d-%b-%Y') AS AttendanceDate, Employees.EmployeeId, Employees.EmployeeName, " &
-            "Attendance.InTime, Attendance.OutTime, Attendance.WorkTime, Attendance.Status FROM Attendance JOIN Employees ON Employees.Id = Attendance.EmployeeId " &
+            "DATE_FORMAT(Attendance.InTime, '%H:%i') AS InTime, DATE_FORMAT(Attendance.OutTime, '%H:%i') AS OutTime, Attendance.WorkDuration, Attendance.Status FROM Attendance JOIN Employees ON Employees.Id = Attendance.EmployeeId " &
             "LEFT JOIN Companies ON Companies.CompanyId = Employees.CompanyId" & Where(Filter) & " ORDER BY Attendance.AttendanceDate, Employees.EmployeeId")
     End Sub
 
     Public Sub GetPunchRecords(ByRef ds As DataSet, ByVal Filter As String)
-        DatabaseOp.Fill(ds, "SELECT DATE_FORMAT(DeviceLogs.LogDate, '%d-%b-%Y %H:%i:%s') AS LogDate, Employees.EmployeeId, Employees.EmployeeName, DeviceLogs.Direction, " &
-            "DeviceLogs.DeviceId FROM DeviceLogs JOIN Employees ON Employees.Id = DeviceLogs.EmployeeId LEFT JOIN Companies ON Companies.CompanyId = Employees.CompanyId" &
+        DatabaseOp.Fill(ds, "SELECT DATE_FORMAT(DeviceLogs.LogDate, '%d-%b-%Y %H:%i:%s') AS LogDate, Employees.EmployeeId, Employees.EmployeeName, DeviceLogs.FunctionCode, " &
+            "DeviceLogs.DeviceId FROM DeviceLogs JOIN Employees ON Employees.EmployeeId = DeviceLogs.UserId LEFT JOIN Companies ON Companies.CompanyId = Employees.CompanyId" &
             Where(Filter) & " ORDER BY DeviceLogs.LogDate")
     End Sub
 
@@ -214,8 +214,8 @@ Public Class EssManagement
 
     ''' <summary>The employee's payslips of the month, the document id first.</summary>
     Public Sub GetPayslipDocuments(ByRef ds As DataSet, ByVal Month As Date, ByVal EmployeeId As String)
-        DatabaseOp.Fill(ds, "SELECT EmployeePayslipDocumentId, EmployeeId, DocumentName, FileName FROM EmployeePayslipDocuments " &
-            "WHERE EmployeeId = ? AND YEAR(PayslipMonth) = ? AND MONTH(PayslipMonth) = ?", EmployeeId, Month.Year, Month.Month)
+        DatabaseOp.Fill(ds, "SELECT EmployeePayslipId, EmployeeId, DocumentName, FileName FROM EmployeePayslips " &
+            "WHERE EmployeeId = ? AND YEAR(DocumentDate) = ? AND MONTH(DocumentDate) = ?", EmployeeId, Month.Year, Month.Month)
     End Sub
 
     ''' <summary>Sends a mail through web.config's mail settings to the comma-separated addresses; returns "" or the error.</summary>

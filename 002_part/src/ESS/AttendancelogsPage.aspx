@@ -20,7 +20,7 @@
   <asp:BoundField DataField="EmployeeName" HeaderText="Name" />
   <asp:BoundField DataField="InTime" HeaderText="In Time" />
   <asp:BoundField DataField="OutTime" HeaderText="Out Time" />
-  <asp:BoundField DataField="WorkTime" HeaderText="Work Time" />
+  <asp:BoundField DataField="WorkDuration" HeaderText="Work Minutes" />
   <asp:BoundField DataField="Status" HeaderText="Status" />
 </Columns>
 </asp:GridView>

@@ -10,7 +10,7 @@ Month <asp:DropDownList ID="drpMonth" runat="server" /> Year <asp:DropDownList I
 <table id="tblMyProfile" runat="server"><tr><td>
 <asp:GridView ID="grdPayslip" runat="server" AutoGenerateColumns="false" AllowPaging="true" PageSize="20" EmptyDataText="No Records Found">
 <Columns>
-  <asp:BoundField DataField="EmployeePayslipDocumentId" HeaderText="Id" />
+  <asp:BoundField DataField="EmployeePayslipId" HeaderText="Id" />
   <asp:BoundField DataField="EmployeeId" HeaderText="Employee" />
   <asp:BoundField DataField="DocumentName" HeaderText="Document" />
   <asp:BoundField DataField="FileName" HeaderText="File" />

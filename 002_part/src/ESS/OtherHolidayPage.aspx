@@ -12,7 +12,7 @@
   <asp:BoundField DataField="HolidayDate" HeaderText="Date" />
   <asp:BoundField DataField="HolidayDay" HeaderText="Day" />
   <asp:BoundField DataField="Holiday" HeaderText="Holiday" />
-  <asp:BoundField DataField="HolidayGroup" HeaderText="Holiday Group" />
+  <asp:BoundField DataField="HolidayGroupName" HeaderText="Holiday Group" />
 </Columns>
 </asp:GridView>
 </form>

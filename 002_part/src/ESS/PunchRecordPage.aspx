@@ -18,7 +18,7 @@
   <asp:BoundField DataField="LogDate" HeaderText="Punch Time" />
   <asp:BoundField DataField="EmployeeId" HeaderText="Employee Id" />
   <asp:BoundField DataField="EmployeeName" HeaderText="Name" />
-  <asp:BoundField DataField="Direction" HeaderText="Direction" />
+  <asp:BoundField DataField="FunctionCode" HeaderText="Function" />
   <asp:BoundField DataField="DeviceId" HeaderText="Device" />
 </Columns>
 </asp:GridView>
