@@ -345,3 +345,4 @@ CREATE TABLE Attendance (
   Status VARCHAR(100),
   ShortStatus VARCHAR(30),
   PRIMARY KEY (EmployeeId, AttendanceDate)
+);
