@@ -76,12 +76,17 @@ Public Class EssManagement
 
     ''' <summary>Saves the fields an employee may change on the profile page.</summary>
     Public Sub UpdateEmployeeDetailsById(ByVal Employee As EssEmployee, ByRef Status As Integer)
-        With Employee
-            Status = Run("UPDATE Employees SET DOB = ?, EmployeeSex = ?, BloodGroup = ?, FatherName = ?, MotherName = ?, SpouseName = ?, ContactNumber = ?, " &
-                "AlternateContactNumber = ?, EmergencyContact = ?, EMail = ?, PersonalEMail = ?, PermanentAddress = ?, PresentAddress = ?, EmployeeImage = ? WHERE Id = ?",
-                ToDate(.DOB), .Gender, .BloodGroup, .FatherName, .MotherName, .SpouseName, .ContactNo, .AltCNumber, .EmergencyContact, .OffEmail, .PerEmail,
-                .PermanentAddress, .PresentAddress, .EmployeeImage, .EmployeeId)
-        End With
+        Status = 0
+        Try
+            With Employee
+                DatabaseOp.Execute("UPDATE Employees SET DOB = ?, EmployeeSex = ?, BloodGroup = ?, FatherName = ?, MotherName = ?, SpouseName = ?, ContactNumber = ?, " &
+                    "AlternateContactNumber = ?, EmergencyContact = ?, EMail = ?, PersonalEMail = ?, PermanentAddress = ?, PresentAddress = ?, EmployeeImage = ? WHERE Id = ?",
+                    ToDate(.DOB), .Gender, .BloodGroup, .FatherName, .MotherName, .SpouseName, .ContactNo, .AltCNumber, .EmergencyContact, .OffEmail, .PerEmail,
+                    .PermanentAddress, .PresentAddress, .EmployeeImage, .EmployeeId)
+            End With
+        Catch
+            Status = 1
+        End Try
     End Sub
 
     ''' <summary>The mail addresses of the department's heads.</summary>

@@ -19,7 +19,7 @@
 <tr><td>Employee Id</td><td><asp:TextBox ID="txtEmpId" runat="server" ReadOnly="true" /><asp:HiddenField ID="hdntxtId" runat="server" /></td></tr>
 <tr><td>Date of Birth</td><td><asp:TextBox ID="txtDOB" runat="server" /><obout2:Calendar ID="calDOB" runat="server" TextBoxId="txtDOB" DateFormat="MM-dd-yyyy" /></td></tr>
 <tr><td>Gender</td><td><asp:DropDownList ID="drpGender" runat="server">
-  <asp:ListItem Value="Male">Male</asp:ListItem><asp:ListItem Value="Female">Female</asp:ListItem></asp:DropDownList></td></tr>
+  <asp:ListItem Value="M">Male</asp:ListItem><asp:ListItem Value="F">Female</asp:ListItem></asp:DropDownList></td></tr>
 <tr><td>Blood Group</td><td><asp:TextBox ID="txtBG" runat="server" /></td></tr>
 <tr><td>Father Name</td><td><asp:TextBox ID="txtFatherName" runat="server" /></td></tr>
 <tr><td>Mother Name</td><td><asp:TextBox ID="txtMotherName" runat="server" /></td></tr>
