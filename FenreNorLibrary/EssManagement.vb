@@ -223,20 +223,20 @@ Public Class EssManagement
             "WHERE EmployeeId = ? AND YEAR(DocumentDate) = ? AND MONTH(DocumentDate) = ?", EmployeeId, Month.Year, Month.Month)
     End Sub
 
-    ''' <summary>Sends a mail through web.config's mail settings to the comma-separated addresses; returns "" or the error.</summary>
+    ''' <summary>Sends a mail through web.config's mail settings to the comma-separated addresses; returns "", or the error when ReturnError (else it throws).</summary>
     Public Shared Function Sendmail(ByVal ToAddress As String, ByVal Subject As String, ByVal Body As String, ByVal IsBodyHtml As Boolean,
-                                    ByVal UseDefaultCredentials As Boolean, ByVal EnableSsl As Boolean) As String
+                                    ByVal ReturnError As Boolean, ByVal EnableSsl As Boolean) As String
         Try
             Using msg As New MailMessage()
                 msg.To.Add(ToAddress)
                 msg.Subject = Subject
                 msg.Body = Body
                 msg.IsBodyHtml = IsBodyHtml
-                Dim client As New SmtpClient() With {.UseDefaultCredentials = UseDefaultCredentials, .EnableSsl = EnableSsl}
-                client.Send(msg)
+                msg.BodyEncoding = System.Text.Encoding.UTF8
+                Call New SmtpClient() With {.EnableSsl = EnableSsl}.Send(msg)
             End Using
             Return ""
-        Catch ex As Exception
+        Catch ex As Exception When ReturnError
             Return ex.Message
         End Try
     End Function
