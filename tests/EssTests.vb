@@ -45,10 +45,11 @@ Public Class EssTests
         Return w
     End Function
 
-    ''' <summary>The mail the sink received for the address whose text holds every one of the given parts.</summary>
-    Private Shared Function Mail(ByVal address As String, ByVal ParamArray parts() As String) As String
-        Return Directory.GetFiles(Path.Combine(MailDir, "new")).Select(Function(f) File.ReadAllText(f)).
-            FirstOrDefault(Function(m) Regex.IsMatch(m, "^To: .*" & Regex.Escape(address), RegexOptions.Multiline) AndAlso parts.All(Function(p) m.Contains(p)))
+    ''' <summary>The body of the mail the sink received for the address under the subject, or Nothing.</summary>
+    Private Shared Function Mail(ByVal address As String, ByVal subject As String) As String
+        Dim m = Directory.GetFiles(Path.Combine(MailDir, "new")).OrderBy(Function(f) File.GetLastWriteTimeUtc(f)).Select(Function(f) File.ReadAllText(f)).
+            LastOrDefault(Function(t) t.Contains("X-RcptTo: " & address) AndAlso t.Contains("Subject: " & subject))
+        Return If(m Is Nothing, Nothing, Text.Encoding.UTF8.GetString(Convert.FromBase64String(Regex.Split(m, "\r?\n\r?\n", RegexOptions.None)(1))))
     End Function
 
     Private Shared Function Range(ByVal page As String) As String
@@ -70,6 +71,53 @@ Public Class EssTests
         Assert.Contains("Ess Sales", w.Html)
         Assert.Contains("Invalid Login Details", Login("ess.asha", "nope").Html)
         Assert.Contains("You Don't have Permission to access", Login("ess.asha", "pw1", "Department Head").Html)
+    End Sub
+
+    <Fact>
+    Public Sub ProfileIsShownAndUpdated()
+        Dim w = Login("ess.asha", "pw1")
+        w.Get("ProfilePage.aspx")
+        Assert.Contains("value=""ESS1""", w.Html)
+        Assert.Contains("value=""05-01-1990""", w.Html)
+        w.Post("txtContactNumber", "98450 11111", "txtPersentAddress", "12 Lake Road", "btnupdate", "Update")
+        Assert.Contains("Employee details Updated Successfully.", w.Html)
+        w.Get("ProfilePage.aspx")
+        Assert.Contains("value=""98450 11111""", w.Html)
+        Assert.Contains("12 Lake Road</textarea>", w.Html)
+        w = Login("ess.bala", "pw2", "Department Head")
+        w.Get("ProfilePage.aspx")
+        Assert.Contains("<td>ESS1</td><td>Asha Rao</td>", w.Html)
+    End Sub
+
+    ' Applies, as Asha, for on duty on the day at the hours; the head Bala gets the mail.
+    Private Shared Function ApplyOD(ByVal day As String, ByVal fromHour As String) As Web
+        Dim w = Login("ess.asha", "pw1")
+        w.Get("ApplyOD.aspx")
+        w.Post("txt_FromDate", day, "txt_ToDate", day, "drpBeginHR", fromHour, "drpEndHR", "17", "lstHeads", "bala@ess.test", "txtReason", "Client visit", "btn_Apply", "Apply")
+        Assert.Contains("Added Successfully.", w.Html)
+        Assert.Contains("OD Application", Mail("bala@ess.test", $"OD Applied By Employee 'Asha Rao' from {day} {fromHour}:0:00"))
+        Return w
+    End Function
+
+    <Fact>
+    Public Sub OnDutyIsAppliedThenApprovedOrRejectedWithMail()
+        Dim w = ApplyOD($"{Y}/03/10", "10")
+        w.Get(Range("UnapprovedOD"))
+        Assert.Contains($"<td>{Y}-03-10</td><td>{Y}-03-10</td><td>10:00</td><td>17:00</td>", w.Html)
+        Dim head = Login("ess.bala", "pw2", "Department Head")
+        head.Get(Range("UnapprovedOD"))
+        head.Post("__EVENTTARGET", "grvODList", "__EVENTARGUMENT", "Approve$0")
+        Assert.Contains("OD Approved Successfully.", head.Html)
+        Assert.Contains("Bala Head", Mail("asha@ess.test", "Your OD request has been Approved"))
+        ApplyOD($"{Y}/03/11", "9")
+        head.Get(Range("UnapprovedOD"))
+        head.Post("__EVENTTARGET", "grvODList", "__EVENTARGUMENT", "Reject$0")
+        Assert.Contains("OD Rejected Successfully.", head.Html)
+        Assert.NotNull(Mail("asha@ess.test", "Your OD request has been Rejected"))
+        w.Get(Range("ApprovedOD"))
+        Assert.Contains($"<td>{Y}-03-10</td><td>{Y}-03-10</td><td>10:00</td><td>17:00</td><td>Client visit</td><td>Approved</td><td>Bala Head</td>", w.Html)
+        w.Get(Range("RejectedOD"))
+        Assert.Contains($"<td>{Y}-03-11</td><td>{Y}-03-11</td><td>09:00</td><td>17:00</td><td>Client visit</td><td>Rejected</td><td>Bala Head</td>", w.Html)
     End Sub
 
 End Class
