@@ -120,4 +120,63 @@ Public Class EssTests
         Assert.Contains($"<td>{Y}-03-11</td><td>{Y}-03-11</td><td>09:00</td><td>17:00</td><td>Client visit</td><td>Rejected</td><td>Bala Head</td>", w.Html)
     End Sub
 
+    <Fact>
+    Public Sub ShiftsAreShownAndAppliedByTheHead()
+        Dim w = Login("ess.asha", "pw1")
+        w.Get("ShiftPage.aspx")
+        w.Post("drpYears", Y.ToString(), "drpMonth", "6", "btnGo", "Go")
+        Assert.Contains($"src=""SelfshiftPage.aspx?SpecificMonth=01-June-{Y}""", w.Html)
+        w.Get($"SelfshiftPage.aspx?SpecificMonth=01-June-{Y}")
+        Assert.Matches("10<br/>.*? Shift :Ess General <br/>From : 09:00  To : 18:00", w.Html)
+        Dim head = Login("ess.bala", "pw2", "Department Head")
+        head.Get($"AllShiftPage.aspx?SpecificMonth=01-June-{Y}")
+        head.Post("__EVENTTARGET", "grv_EmpList", "__EVENTARGUMENT", "Select$0")
+        Assert.Contains("Shift Details Of Asha Rao", head.Html)
+        Assert.Contains("Shift :Ess General", head.Html)
+        head.Get("ApplyShift.aspx")
+        head.Post("drp_EmpName", "1301", "__EVENTTARGET", "drp_EmpName")
+        head.Post("drp_ShiftName", "1301", "__EVENTTARGET", "drp_ShiftName")
+        Assert.Contains("value=""09:00""", head.Html)
+        head.Post("txt_FromDate", $"{Y}/06/15", "txt_ToDate", $"{Y}/06/16", "btn_Apply", "Apply")
+        Assert.Contains("Successfully assign shifts.", head.Html)
+        w.Get($"SelfshiftPage.aspx?SpecificMonth=01-June-{Y}")
+        Assert.Matches("16<br/>.*? Shift :Ess General", w.Html)
+    End Sub
+
+    <Fact>
+    Public Sub HolidaysAndOptionalHolidays()
+        Dim w = Login("ess.asha", "pw1")
+        w.Get("HolidayPage.aspx")
+        Assert.Matches($"<td>02-Jan-{Y}</td><td>\w+day</td><td>Ess Founders Day</td>", w.Html)
+        w.Post("__EVENTTARGET", "OtherHolidays")
+        Assert.EndsWith("/ESS/OtherHolidayPage.aspx", w.Url)
+        Assert.Contains("Ess Harvest Day", w.Html)
+        Assert.DoesNotContain("Ess Founders Day", w.Html)
+    End Sub
+
+    <Fact>
+    Public Sub AttendanceLogsAndPunchRecordsForADateRange()
+        Dim w = Login("ess.asha", "pw1")
+        w.Get("AttendancelogsPage.aspx")
+        w.Post("txt_FromDate", $"{Y}/06/01", "txt_ToDate", $"{Y}/06/30", "btnGo", "Go")
+        Assert.Contains($"<td>10-Jun-{Y}</td><td>09:05</td><td>18:01</td><td>536</td><td>Present</td>", w.Html)
+        w.Get("PunchRecordPage.aspx")
+        w.Post("txt_FromDate", $"{Y}/06/01", "txt_ToDate", $"{Y}/06/30", "btnGo", "Go")
+        Assert.Contains($"<td>10-Jun-{Y} 09:05:00</td><td>ESS1</td><td>Asha Rao</td><td>IN</td>", w.Html)
+        w.Post("txt_FromDate", $"{Y}/07/01", "txt_ToDate", $"{Y}/07/31", "btnGo", "Go")
+        Assert.DoesNotContain("ESS1", w.Html)
+    End Sub
+
+    <Fact>
+    Public Sub CompanyDocumentAndPayslipAreDownloaded()
+        Dim w = Login("ess.asha", "pw1")
+        w.Get("CompanyDocument.aspx")
+        w.Post("__EVENTTARGET", "grdCompDoc", "__EVENTARGUMENT", "Download$0")
+        Assert.Equal("handbook text", w.Html)
+        w.Get("DownloadPayslip.aspx")
+        w.Post("drpMonth", "6", "drpYear", Y.ToString(), "btnGo", "Go")
+        w.Post("__EVENTTARGET", "grdPayslip", "__EVENTARGUMENT", "Download$0")
+        Assert.Equal("june pay text", w.Html)
+    End Sub
+
 End Class
