@@ -6,36 +6,65 @@ Public Class EssTests
     Private Shared ReadOnly Y As Integer = Now.Year
     Private Shared ReadOnly MailDir As String = If(Environment.GetEnvironmentVariable("MAIL_DIR"), "/tmp/attendance-mail")
 
-    ' Masters, and three employees of company 1301: Asha (Normal User, Sales), Bala (Normal User heading Sales), Chitra (HR Executive, Stores).
+    Private Shared AshaId As String
+
+    ' Masters of company 1301 (by SQL), and three employees made and given their ESS logins on the admin pages: Asha (Normal User, Sales),
+    ' Bala (Normal User, made head of Sales), Chitra (HR Executive, Stores). Then Asha's shifts, attendance, punches and payslip.
     Shared Sub New()
-        Dim ids = "(1301, 1302, 1303)"
-        Sql("DELETE FROM Companies WHERE CompanyId = 1301; DELETE FROM Departments WHERE DepartmentId IN (1301, 1302); DELETE FROM LeaveTypes WHERE LeaveTypeId = 1301;" &
-            "DELETE FROM Shifts WHERE ShiftId = 1301; DELETE FROM HolidayGroups WHERE HolidayGroupId IN (1301, 1302); DELETE FROM Holidays WHERE HolidayGroupId IN (1301, 1302);" &
-            "DELETE FROM CompanyDocuments WHERE CompanyId = 1301; DELETE FROM DeviceLogs WHERE UserId = 'ESS1';" &
-            String.Join("", {"Employees WHERE Id", "DepartmentHeads WHERE EmployeeId", "EmployeeLeaves WHERE EmployeeId", "EmployeeOnDutyRecords WHERE EmployeeId",
-                             "EmployeeShifts WHERE EmployeeId", "Attendance WHERE EmployeeId", "EmployeePayslips WHERE EmployeeId", "EmployeeLeaveTypes WHERE EmployeeId"}.Select(Function(t) "DELETE FROM " & t & " IN " & ids & ";")) &
+        Dim mine = "IN (SELECT Id FROM Employees WHERE CompanyId = 1301)"
+        Sql(String.Join("", {"EmployeeLeaves", "EmployeeOnDutyRecords", "EmployeeShifts", "Attendance", "EmployeePayslips", "DepartmentHeads"}.Select(Function(t) $"DELETE FROM {t} WHERE EmployeeId {mine};")) &
+            "DELETE FROM DeviceLogs WHERE UserId = 'ESS1'; DELETE FROM Employees WHERE CompanyId = 1301; DELETE FROM Companies WHERE CompanyId = 1301;" &
+            "DELETE FROM Departments WHERE DepartmentId IN (1301, 1302); DELETE FROM Designations WHERE DesignationId = 1301; DELETE FROM EmploymentTypes WHERE EmploymentTypeId = 1301;" &
+            "DELETE FROM LeaveTypes WHERE LeaveTypeId = 1301; DELETE FROM Shifts WHERE ShiftId = 1301; DELETE FROM HolidayGroups WHERE HolidayGroupId IN (1301, 1302);" &
+            "DELETE FROM Holidays WHERE HolidayGroupId IN (1301, 1302); DELETE FROM CompanyDocuments WHERE CompanyId = 1301;" &
             "INSERT INTO Companies (CompanyId, CompanyName) VALUES (1301, 'Ess Co');" &
             "INSERT INTO Departments (DepartmentId, CompanyId, DepartmentName) VALUES (1301, 1301, 'Ess Sales'), (1302, 1301, 'Ess Stores');" &
+            "INSERT INTO Designations (DesignationId, Designation) VALUES (1301, 'Ess Clerk'); INSERT INTO EmploymentTypes (EmploymentTypeId, EmploymentType) VALUES (1301, 'Ess Permanent');" &
             "INSERT INTO LeaveTypes (LeaveTypeId, LeaveType, LeaveTypeCode, YearlyLimit) VALUES (1301, 'Ess Casual', 'ECL', 3);" &
             "INSERT INTO Shifts (ShiftId, Shift, ShiftCode, BeginTime, EndTime) VALUES (1301, 'Ess General', 'EG', '2000-01-01 09:00', '2000-01-01 18:00');" &
             "INSERT INTO HolidayGroups (HolidayGroupId, HolidayGroupName) VALUES (1301, 'Ess Regular'), (1302, 'Ess Optional');" &
             $"INSERT INTO Holidays (Holiday, HolidayDate, HolidayGroupId) VALUES ('Ess Founders Day', '{Y}-01-02', 1301), ('Ess Harvest Day', '{Y}-03-03', 1302);" &
-            "INSERT INTO Employees (Id, EmployeeId, EmployeeName, EmployeeSex, CompanyId, DepartmentId, OptionalHolidayGroupId1, DOB, DOJ, EMail, ESSLogin, ESSPassword, ESSRole) VALUES " &
-            "(1301, 'ESS1', 'Asha Rao', 'F', 1301, 1301, 1302, '1990-05-01', '2020-01-01', 'asha@ess.test', 'ess.asha', 'pw1', 'Normal User')," &
-            "(1302, 'ESS2', 'Bala Head', 'M', 1301, 1301, 0, '1985-05-01', '2019-01-01', 'bala@ess.test', 'ess.bala', 'pw2', 'Normal User')," &
-            "(1303, 'ESS3', 'Chitra Hr', 'F', 1301, 1302, 0, '1980-05-01', '2018-01-01', 'chitra@ess.test', 'ess.chitra', 'pw3', 'HR Executive');" &
-            "INSERT INTO DepartmentHeads (DepartmentId, EmployeeId) VALUES (1301, 1302);" &
-            $"INSERT INTO EmployeeShifts (EmployeeId, AttendanceDate, ShiftId) VALUES (1301, '{Y}-06-10', 1301);" &
-            $"INSERT INTO Attendance (EmployeeId, AttendanceDate, InTime, OutTime, WorkDuration, Status) VALUES (1301, '{Y}-06-10', '{Y}-06-10 09:05', '{Y}-06-10 18:01', 536, 'Present');" &
+            "INSERT INTO CompanyDocuments (CompanyId, DocumentName, FileName, DocumentImage) VALUES (1301, 'Handbook', 'handbook.txt', 'handbook text');")
+        Dim w = Web.Admin()
+        AshaId = AddEmployee(w, "ESS1", "Asha Rao", "1301", "asha@ess.test", "ess.asha", "pw1", "Normal User")
+        AddEmployee(w, "ESS2", "Bala Head", "1301", "bala@ess.test", "ess.bala", "pw2", "Normal User")
+        AddEmployee(w, "ESS3", "Chitra Hr", "1302", "chitra@ess.test", "ess.chitra", "pw3", "HR Executive")
+        w.Get("/AddEdit/AddEditDepartmentHeads.aspx?Code=1301&Name=Ess%20Sales")
+        w.Post(C & "btnOK", "Add Heads")
+        w.Post(C & "txtId", "ESS2", C & "btnGo", "Go")
+        Assert.Contains("Department heads added.", w.Post(C & "Dg_Employees", "0", C & "btnOK", "Make Heads"))
+        Sql($"UPDATE Employees SET OptionalHolidayGroupId1 = 1302, DOB = '1990-05-01' WHERE Id = {AshaId};" &
+            $"INSERT INTO EmployeeShifts (EmployeeId, AttendanceDate, ShiftId) VALUES ({AshaId}, '{Y}-06-10', 1301);" &
+            $"INSERT INTO Attendance (EmployeeId, AttendanceDate, InTime, OutTime, WorkDuration, Status) VALUES ({AshaId}, '{Y}-06-10', '{Y}-06-10 09:05', '{Y}-06-10 18:01', 536, 'Present');" &
             $"INSERT INTO DeviceLogs (DeviceId, UserId, LogDate, FunctionCode) VALUES (7, 'ESS1', '{Y}-06-10 09:05:00', 'IN');" &
-            "INSERT INTO CompanyDocuments (CompanyId, DocumentName, FileName, DocumentImage) VALUES (1301, 'Handbook', 'handbook.txt', 'handbook text');" &
-            $"INSERT INTO EmployeePayslips (EmployeeId, DocumentName, FileName, DocumentDate, DocumentImage) VALUES (1301, 'June pay', 'june.txt', '{Y}-06-01', 'june pay text');")
+            $"INSERT INTO EmployeePayslips (EmployeeId, DocumentName, FileName, DocumentDate, DocumentImage) VALUES ({AshaId}, 'June pay', 'june.txt', '{Y}-06-01', 'june pay text');")
     End Sub
 
-    Private Shared Sub Sql(ByVal text As String)
-        Dim p = Process.Start(New ProcessStartInfo("mariadb", If(Environment.GetEnvironmentVariable("DB_NAME"), "attendance")) With {.UseShellExecute = False, .RedirectStandardInput = True})
-        p.StandardInput.Write(text) : p.StandardInput.Close() : p.WaitForExit()
-    End Sub
+    Private Const C As String = "ctl00$ContentPlaceHolder1$"
+
+    ' Adds the employee of company 1301 on the admin pages, gives the mail and ESS login on the edit page, and returns its internal Id.
+    Private Shared Function AddEmployee(ByVal w As Web, ByVal code As String, ByVal name As String, ByVal dept As String, ByVal mail As String,
+                                        ByVal login As String, ByVal password As String, ByVal role As String) As String
+        w.Get("/EmployeeList.aspx")
+        w.Post("ctl00$btnAdd", "Add")
+        w.Post(C & "drpCompny", "1301", "__EVENTTARGET", C & "drpCompny")
+        w.Post(C & "txtEmployeeId", code, C & "txtEmployeeName", name, C & "drpDepartment", dept, C & "drpDesignation", "1301", C & "drpEmployment", "1301",
+               C & "txtDOJ", "2020-01-01", C & "btnOK", "Save")
+        Assert.Contains("Employee details saved successfully.", w.Html)
+        Dim id = Sql($"SELECT Id FROM Employees WHERE EmployeeId = '{code}'").Trim()
+        w.Get("/AddEdit/employee/EditEmployee.aspx?EmployeeId=" & id)
+        w.Post(C & "txtOfficialEmail", mail, C & "txtESSLoginId", login, C & "txtESSPassword", password, C & "drpESSRole", role, C & "btnOK", "Save")
+        Assert.Contains("Employee details Saved successfully.", w.Html)
+        Return id
+    End Function
+
+    Private Shared Function Sql(ByVal text As String) As String
+        Dim p = Process.Start(New ProcessStartInfo("mariadb", "-N " & If(Environment.GetEnvironmentVariable("DB_NAME"), "attendance")) With {
+            .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+        p.StandardInput.Write(text) : p.StandardInput.Close()
+        Dim out = p.StandardOutput.ReadToEnd() : p.WaitForExit()
+        Return out
+    End Function
 
     Private Shared Function Login(ByVal user As String, ByVal password As String, Optional ByVal role As String = "Normal User") As Web
         Dim w As New Web
@@ -134,7 +163,7 @@ Public Class EssTests
         Assert.Contains("Shift Details Of Asha Rao", head.Html)
         Assert.Contains("Shift :Ess General", head.Html)
         head.Get("ApplyShift.aspx")
-        head.Post("drp_EmpName", "1301", "__EVENTTARGET", "drp_EmpName")
+        head.Post("drp_EmpName", AshaId, "__EVENTTARGET", "drp_EmpName")
         head.Post("drp_ShiftName", "1301", "__EVENTTARGET", "drp_ShiftName")
         Assert.Contains("value=""09:00""", head.Html)
         head.Post("txt_FromDate", $"{Y}/06/15", "txt_ToDate", $"{Y}/06/16", "btn_Apply", "Apply")
