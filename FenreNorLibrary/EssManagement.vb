@@ -131,9 +131,14 @@ Public Class EssManagement
             "LEFT JOIN LeaveTypes ON LeaveTypes.LeaveTypeId = EmployeeLeaves.LeaveTypeId" & Where(Filter) & " ORDER BY EmployeeLeaves.FromDate DESC")
     End Sub
 
-    ''' <summary>Approves or rejects an applied leave.</summary>
+    ''' <summary>Approves or rejects an applied leave, and counts the employee's leave taken of that year again.</summary>
     Public Sub UpdateEmployeeLeaves(ByVal Leave As EssEmployee, ByRef Result As Integer)
         Result = Run("UPDATE EmployeeLeaves SET Status = ?, ApprovedBy = ?, ApprovedDate = CURDATE() WHERE EmployeeLeaveId = ? AND Status = 'Applied'", Leave.Status, Leave.EmployeeName, Leave.EmployeeLeaveId)
+        If Result = 0 Then
+            Dim ds As DataSet = Nothing
+            DatabaseOp.Fill(ds, "SELECT EmployeeId, YEAR(FromDate) FROM EmployeeLeaves WHERE EmployeeLeaveId = ?", Leave.EmployeeLeaveId)
+            Call New EmployeeManagement().RecalculateLeaves(CInt(ds.Tables(0).Rows(0)(1)), CInt(ds.Tables(0).Rows(0)(0)))
+        End If
     End Sub
 
     ''' <summary>Withdraws an applied leave.</summary>
