@@ -36,10 +36,10 @@ Partial Public Class ApprovedLeave
 
 
                 If (Request.QueryString("fdate").ToString() <> "" AndAlso Request.QueryString("Todate").ToString() <> "") Then
-                    Dim toDateLiteral As String = ToDateLiteral(Request.QueryString("Todate").ToString())
+                    Dim toLiteral As String = ToDateLiteral(Request.QueryString("Todate").ToString())
                     Dim fromDateLiteral As String = ToDateLiteral(Request.QueryString("fdate").ToString())
-                    If (toDateLiteral IsNot Nothing AndAlso fromDateLiteral IsNot Nothing) Then
-                        FilterCondition = FilterCondition & " and EmployeeLeaves.FromDate <= " & toDateLiteral & " and EmployeeLeaves.ToDate >=  " & fromDateLiteral & " and EmployeeLeaves.Status = 'Approved' "
+                    If (toLiteral IsNot Nothing AndAlso fromDateLiteral IsNot Nothing) Then
+                        FilterCondition = FilterCondition & " and EmployeeLeaves.FromDate <= " & toLiteral & " and EmployeeLeaves.ToDate >=  " & fromDateLiteral & " and EmployeeLeaves.Status = 'Approved' "
                     End If
                 End If
 

@@ -219,7 +219,7 @@ Partial Public Class AssignLeavePage
             ' The mail reads the selected leave type, the employee name and the remarks straight
             ' from the controls, so it has to be sent before the form is reset below.
             SendMailToDepartmentHead(ObjLeaveentryNew, EmailIds)
-            drp_LeaveType.SelectedItem.Text = "Select"
+            drp_LeaveType.SelectedIndex = 0
             txt_LeaveBalance.Text = ""
             txt_FromDate.Text = ""
             cal_FromDate.SelectedDate = New DateTime()
