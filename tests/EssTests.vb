@@ -25,6 +25,7 @@ Public Class EssTests
             "INSERT INTO HolidayGroups (HolidayGroupId, HolidayGroupName) VALUES (1301, 'Ess Regular'), (1302, 'Ess Optional');" &
             $"INSERT INTO Holidays (Holiday, HolidayDate, HolidayGroupId) VALUES ('Ess Founders Day', '{Y}-01-02', 1301), ('Ess Harvest Day', '{Y}-03-03', 1302);" &
             "INSERT INTO CompanyDocuments (CompanyId, DocumentName, FileName, DocumentImage) VALUES (1301, 'Handbook', 'handbook.txt', 'handbook text');")
+        If Directory.Exists(Path.Combine(MailDir, "new")) Then Array.ForEach(Directory.GetFiles(Path.Combine(MailDir, "new")), AddressOf File.Delete)
         Dim w = Web.Admin()
         AshaId = AddEmployee(w, "ESS1", "Asha Rao", "1301", "asha@ess.test", "ess.asha", "pw1", "Normal User")
         AddEmployee(w, "ESS2", "Bala Head", "1301", "bala@ess.test", "ess.bala", "pw2", "Normal User")
@@ -147,6 +148,41 @@ Public Class EssTests
         Assert.Contains($"<td>{Y}-03-10</td><td>{Y}-03-10</td><td>10:00</td><td>17:00</td><td>Client visit</td><td>Approved</td><td>Bala Head</td>", w.Html)
         w.Get(Range("RejectedOD"))
         Assert.Contains($"<td>{Y}-03-11</td><td>{Y}-03-11</td><td>09:00</td><td>17:00</td><td>Client visit</td><td>Rejected</td><td>Bala Head</td>", w.Html)
+    End Sub
+
+    ' Applies, as Asha, for the leave type with the dates; returns the page's alert.
+    Private Shared Function ApplyLeave(ByVal w As Web, ByVal fromDate As String, ByVal toDate As String) As String
+        w.Get("AssignLeavePage.aspx")
+        w.Post("drp_LeaveType", "1301", "__EVENTTARGET", "drp_LeaveType")
+        w.Post("txt_FromDate", fromDate, "txt_ToDate", toDate, "lstHeads", "bala@ess.test", "txtReason", "Family function", "btn_Apply", "Apply")
+        Return Regex.Match(w.Html, "alert\('([^']*)'\)").Groups(1).Value
+    End Function
+
+    <Fact>
+    Public Sub LeaveIsAppliedThenApprovedOrRejectedWithMailAndCounted()
+        Dim w = Login("ess.asha", "pw1")
+        w.Get("AssignLeavePage.aspx")
+        w.Post("drp_LeaveType", "1301", "__EVENTTARGET", "drp_LeaveType")
+        Assert.Contains("value=""3"" readonly", w.Html)
+        Assert.Equal("Added Successfully.", ApplyLeave(w, $"{Y}/01/05", $"{Y}/01/06"))
+        Assert.Contains("Leave Application", Mail("bala@ess.test", $"Ess Casual Applied By Employee 'Asha Rao' from {Y}/01/05 To {Y}/01/06"))
+        Assert.Equal("Could not able to Add. Please contact admin.", ApplyLeave(w, $"{Y}/01/06", $"{Y}/01/06"))
+        Assert.Equal("Could not able to Add. Please contact admin.", ApplyLeave(w, $"{Y}/02/01", $"{Y}/02/04"))
+        Dim head = Login("ess.bala", "pw2", "Department Head")
+        head.Get(Range("UnapprovedLeave"))
+        head.Post("__EVENTTARGET", "grv_LaeveList", "__EVENTARGUMENT", "Approve$0")
+        Assert.Contains("Leave Approved Successfully.", head.Html)
+        Assert.Contains("Bala Head", Mail("asha@ess.test", "Your leave request has been Approved"))
+        Assert.Equal("Added Successfully.", ApplyLeave(w, $"{Y}/03/02", $"{Y}/03/02"))
+        head.Get(Range("UnapprovedLeave"))
+        head.Post("__EVENTTARGET", "grv_LaeveList", "__EVENTARGUMENT", "Reject$0")
+        Assert.NotNull(Mail("asha@ess.test", "Your leave request has been Rejected"))
+        w.Get(Range("ApprovedLeave"))
+        Assert.Contains($"<td>Ess Casual</td><td>{Y}-01-05</td><td>{Y}-01-06</td><td>2</td><td>2</td><td>Family function</td><td>Approved</td><td>Bala Head</td>", w.Html)
+        w.Get(Range("RejectedLeave"))
+        Assert.Contains($"<td>Ess Casual</td><td>{Y}-03-02</td><td>{Y}-03-02</td><td>1</td><td>1</td><td>Family function</td><td>Rejected</td>", w.Html)
+        w.Get("LeaveSummaryESS.aspx")
+        Assert.Contains("<td>ECL</td><td>3</td><td>2</td>", w.Html)
     End Sub
 
     <Fact>
