@@ -42,7 +42,8 @@ Public Class Masters
     End Sub
 
     Public Sub DeleteCompany(ByVal CompanyId As Integer, ByRef Result As Integer)
-        Remove("Companies", "CompanyId", CompanyId, Result, "Departments WHERE CompanyId = ?")
+        Remove("Companies", "CompanyId", CompanyId, Result, "Companies c WHERE c.CompanyId = ? AND (EXISTS (SELECT 1 FROM Departments d WHERE d.CompanyId = c.CompanyId) " &
+               "OR EXISTS (SELECT 1 FROM Employees e WHERE e.CompanyId = c.CompanyId))")
     End Sub
 
     Public Sub GetCompanyDocumentList(ByRef ds As DataSet, ByVal CompanyId As Integer)
@@ -194,7 +195,7 @@ Public Class Masters
     End Sub
 
     Public Sub DeleteShift(ByVal ShiftId As Integer, ByRef Result As Integer)
-        Remove("Shifts", "ShiftId", ShiftId, Result, "Employees WHERE ShiftId = ?")
+        Remove("Shifts", "ShiftId", ShiftId, Result, "Employees e WHERE e.ShiftId = ? OR EXISTS (SELECT 1 FROM EmployeeShifts s WHERE s.EmployeeId = e.Id AND s.ShiftId = ?)")
     End Sub
 
     Public Sub GetShiftRosters(ByRef ds As DataSet)
