@@ -101,6 +101,10 @@ Public Class EssTests
         Assert.Contains("Ess Sales", w.Html)
         Assert.Contains("Invalid Login Details", Login("ess.asha", "nope").Html)
         Assert.Contains("You Don't have Permission to access", Login("ess.asha", "pw1", "Department Head").Html)
+        w = New Web
+        w.Get("ESS/Default.aspx")
+        w.Post("txt_UserName", "ess.asha", "txt_Password", "pw1", "btnLogin", "Login")
+        Assert.EndsWith("/ESS/HomePage.aspx", w.Url)
     End Sub
 
     <Fact>
