@@ -187,6 +187,11 @@ Public Class EssTests
         Assert.Contains($"<td>Ess Casual</td><td>{Y}-03-02</td><td>{Y}-03-02</td><td>1</td><td>1</td><td>Family function</td><td>Rejected</td>", w.Html)
         w.Get("LeaveSummaryESS.aspx")
         Assert.Contains("<td>ECL</td><td>3</td><td>2</td>", w.Html)
+        ApplyLeave(w, $"{Y}/04/06", $"{Y}/04/06")
+        w.Get(Range("UnapprovedLeave"))
+        w.Post("__EVENTTARGET", "grdselfleave", "__EVENTARGUMENT", "Delete$0")
+        Assert.Contains("Leave Deleted Successfully.", w.Html)
+        Assert.Contains("No Records Found", w.Html)
     End Sub
 
     <Fact>

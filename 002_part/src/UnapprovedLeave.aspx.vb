@@ -143,11 +143,11 @@ Public Class UnapprovedLeave
             End If
         End If
 
-        BindLeaveList(FilterCondition)
+        If e.CommandName <> "Delete" Then BindLeaveList(FilterCondition)
     End Sub
 
     Protected Sub grdselfleave_RowDeleting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewDeleteEventArgs)
-
+        BindLeaveList(FilterCondition)
     End Sub
 
 

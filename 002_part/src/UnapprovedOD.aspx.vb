@@ -104,9 +104,10 @@ Partial Public Class UnapprovedOD
         End If
 
 
-        BindODList(FilterCondition)
+        If e.CommandName <> "Delete" Then BindODList(FilterCondition)
     End Sub
     Protected Sub grdselfOD_RowDeleting(sender As Object, e As GridViewDeleteEventArgs)
+        BindODList(FilterCondition)
     End Sub
 
     Protected Sub grvODList_PageIndexChanging(sender As Object, e As GridViewPageEventArgs)
