@@ -139,7 +139,7 @@ Public Class AttendanceTests
     Public Sub LogsAndTheEmployeesTabFilterByStatusAndTheLogsPage()
         Dim dept As Integer, comp = Company(dept), shiftCode = Shift("09:00-18:00")
         Dim emp = Employee(comp, dept, shiftCode, Rule(0, 0), "2031-04-01 09:30", "2031-04-01 18:00", "2031-04-02 09:00", "2031-04-02 17:00", "2031-04-03 09:00", "2031-04-03 18:00")
-        Dim leaveType = Add("LeaveTypes", "LeaveType, LeaveTypeCode", "Sick " & Tag, "SL")
+        Dim leaveType = Add("LeaveTypes", "LeaveType, LeaveTypeCode", "Sick " & Tag, "S" & Tag)
         Add("EmployeeLeaves", "EmployeeId, LeaveTypeId, FromDate, ToDate, TotalLeave, Status", emp.Item1, leaveType, CDate("2031-04-04"), CDate("2031-04-04"), 1, "Approved")
         Add("EmployeeOnDutyRecords", "EmployeeId, FromDate, ToDate, InTime, OutTime, Status", emp.Item1, CDate("2031-04-07"), CDate("2031-04-07"), At("2000-01-01 09:00"), At("2000-01-01 18:00"), "Approved")
         Calculate(comp, emp.Item2, "2031-04-01", "2031-04-07")
