@@ -1,7 +1,3 @@
-Imports System.Data.Odbc
-Imports System.IO
-Imports System.Text.RegularExpressions
-
 ''' <summary>Opens the database that DBConfig's db.dat names and runs the library's SQL on it.</summary>
 Public Class DatabaseOp
 
@@ -56,9 +52,10 @@ Public Class DatabaseOp
         End Using
     End Function
 
-    ''' <summary>Turns the Access-style date literals (#yyyy-MM-dd#, #yyyy/MM/dd#) of a filter the pages build into MariaDB's quoted dates.</summary>
+    ''' <summary>Turns the Access-style date literals (#yyyy-MM-dd#, #yyyy/MM/dd#, #MM/dd/yyyy#) of a filter the pages build into MariaDB's quoted dates.</summary>
     Public Shared Function Filter(ByVal fragment As String) As String
         If fragment Is Nothing Then Return ""
+        fragment = Regex.Replace(fragment, "#(\d{1,2})/(\d{1,2})/(\d{4})", "#$3-$1-$2")
         Return Regex.Replace(fragment, "#([0-9/\- :]+)#", Function(m) "'" & m.Groups(1).Value.Replace("/", "-") & "'")
     End Function
 

@@ -1,6 +1,3 @@
-Imports System.Security.Cryptography
-Imports System.Text
-
 ''' <summary>Encrypts short texts (passwords) with DES and carries them as Base64 text.</summary>
 Public Class Encryption64
 

@@ -1,16 +1,12 @@
-Imports System.Globalization
-Imports System.Net.Mail
-Imports System.Text.RegularExpressions
-
 ''' <summary>Employee self-service: what employees do for themselves, and what their department heads approve.</summary>
 Public Class EssManagement
 
     Private Const EmployeesFrom As String = " FROM Employees LEFT JOIN Companies ON Companies.CompanyId = Employees.CompanyId " &
         "LEFT JOIN Departments ON Departments.DepartmentId = Employees.DepartmentId "
 
-    ''' <summary>A page's filter as MariaDB runs it: its #MM/dd/yyyy ...# literals turned to #yyyy-MM-dd ...# first, then DatabaseOp.Filter.</summary>
+    ''' <summary>A page's filter as MariaDB runs it.</summary>
     Private Shared Function Where(ByVal filter As String) As String
-        Return " WHERE 1 = 1 " & DatabaseOp.Filter(Regex.Replace(If(filter, ""), "#(\d{1,2})/(\d{1,2})/(\d{4})", "#$3-$1-$2"))
+        Return " WHERE 1 = 1 " & DatabaseOp.Filter(filter)
     End Function
 
     ''' <summary>Dates as the pages write them (yyyy/MM/dd, MM-dd-yyyy, or the server's own form).</summary>

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>The typed DataSet GenerateReport fills for its reports: one table per row class below, one column per property of the row.</summary>
 Public Class ReportDataSet
     Inherits DataSet

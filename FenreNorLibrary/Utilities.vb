@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Globalization
-
 ''' <summary>What the pages share: the month and year lists of their drop-downs, and picture resizing.</summary>
 Partial Public Class Utilities
 

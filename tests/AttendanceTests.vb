@@ -1,7 +1,3 @@
-Imports System.Globalization
-Imports System.Text.RegularExpressions
-Imports FenreNorLibrary
-
 ''' <summary>Shift scheduling, attendance calculation and the attendance logs: the jobs over HTTP, and the calculation's rules against the database.</summary>
 Public Class AttendanceTests
 

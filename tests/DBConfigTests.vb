@@ -1,7 +1,3 @@
-Imports System.Reflection
-Imports System.Threading
-Imports DBConfig
-
 ''' <summary>DBSettings1 as a user drives it, on a thread of its own; message boxes are read and closed as they show.</summary>
 Public Class DBConfigTests
 

@@ -1,7 +1,3 @@
-Imports System.Net
-Imports System.Text
-Imports System.Text.RegularExpressions
-
 ''' <summary>Terminals: the device pages, the endpoints a terminal calls (sent here as the stand-in terminal sends them), queued operations, USB files, log backup.</summary>
 Public Class DevicesTests
 

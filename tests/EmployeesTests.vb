@@ -1,7 +1,3 @@
-Imports System.Net
-Imports System.Text
-Imports System.Text.RegularExpressions
-
 ''' <summary>Employees: add, list filters, official and personal details, documents, payslips, audit log, department heads, delete.</summary>
 Public Class EmployeesTests
 

@@ -1,5 +1,3 @@
-Imports System.Text.RegularExpressions
-
 ''' <summary>Employee self-service: logins, profile, leave and on-duty with mail, shifts, holidays, attendance, documents and payslips.</summary>
 Public Class EssTests
 

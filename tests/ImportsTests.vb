@@ -1,5 +1,3 @@
-Imports System.Text.RegularExpressions
-
 ''' <summary>Imports of employees (CSV and Excel), shifts and leave balances, and the exports that list what they wrote.</summary>
 Public Class ImportsTests
 

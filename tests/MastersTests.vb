@@ -1,6 +1,3 @@
-Imports System.Net
-Imports System.Text.RegularExpressions
-
 ''' <summary>The master pages, reached from the main menu: add, list, edit and delete, and the rules they check.</summary>
 Public Class MastersTests
 

@@ -1,6 +1,3 @@
-Imports System.Net
-Imports System.Text.RegularExpressions
-
 ''' <summary>Punch, leave and on-duty records of employees made through the pages, the leave summaries, and the refusals.</summary>
 Public Class RecordsTests
 

@@ -1,5 +1,3 @@
-Imports FenreNorLibrary
-
 ''' <summary>GenerateReport: each report type downloaded as CSV over HTTP from employees, punches, leave and on-duty records of March 2025 made here, and the limits on its form.</summary>
 Public Class ReportsTests
 

@@ -1,5 +1,3 @@
-Imports System.Text.RegularExpressions
-
 ''' <summary>Roles and their permissions, system users, the menu's gating by role, and change password.</summary>
 Public Class SystemUsersTests
 

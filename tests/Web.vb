@@ -1,6 +1,3 @@
-Imports System.Net
-Imports System.Text.RegularExpressions
-
 ''' <summary>A browser-like client of the running site: it keeps the cookie and posts forms back with their fields.</summary>
 Public Class Web
 
