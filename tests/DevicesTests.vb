@@ -97,6 +97,20 @@ Public Class DevicesTests
     End Sub
 
     <Fact>
+    Public Sub TheLiveViewShowsTheDeviceAndCountChosenOnItsParameters()
+        Dim w = Web.Admin(), name = Unique("Dev"), serial = Unique("SN"), other = Unique("SN"), user = Unique("U")
+        AddDevice(w, name, serial)
+        AddDevice(w, Unique("Dev"), other)
+        Terminal("Transactions.aspx?Tdate=2025-03-07%2009:00:00&SNo=" & serial, "UserId=" & user, "TDate=2025-03-07 08:00:00", "FunCode=0", "UserId=" & user, "TDate=2025-03-07 09:00:00", "FunCode=0")
+        Terminal("Transactions.aspx?Tdate=2025-03-07%2010:00:00&SNo=" & other, "UserId=" & user, "TDate=2025-03-07 10:00:00", "FunCode=0")
+        Dim id = DeviceId(w, name)
+        w.Get("/LiveTransactionsParameters.aspx")
+        Post(w, "drpDevice", id, "txtRecordCount", "1", "drpLocation", "Gate", "btnGo", "Go")
+        Assert.Equal({"03/07/2025 09:00:00"}, Regex.Matches(w.Html, "<td>" & user & "</td><td></td><td>" & name & "</td><td>([^<]*)</td>").Cast(Of Match).Select(Function(m) m.Groups(1).Value))
+        Assert.DoesNotContain("03/07/2025 10:00:00", w.Html)
+    End Sub
+
+    <Fact>
     Public Sub UploadedUsersShowInTheDeviceUsersUntilTheTerminalDeletesThem()
         Dim w = Web.Admin(), name = Unique("Dev"), serial = Unique("SN")
         AddDevice(w, name, serial)

@@ -41,6 +41,17 @@ Partial Class DeviceTransactions
                 HttpContext.Current.Session.Remove("DeviceId")
             End If
 
+            ' LiveTransactionsParameters hands its choices on in the query string.
+            If Request.QueryString("DeviceId") IsNot Nothing Then
+                drpDevice.SelectedValue = Request.QueryString("DeviceId")
+                HttpContext.Current.Session("DeviceId") = drpDevice.SelectedValue
+            End If
+            If Request.QueryString("Location") IsNot Nothing Then
+                drpLocation.SelectedValue = Request.QueryString("Location")
+                HttpContext.Current.Session("Location") = drpLocation.SelectedValue
+            End If
+            If Request.QueryString("RecordCount") IsNot Nothing Then txtRecordCount.Text = Request.QueryString("RecordCount")
+
             HttpContext.Current.Session("RecordCount") = txtRecordCount.Text
             HttpContext.Current.Session("PageSize") = txtPageSize.Text
             CreateGrid()
