@@ -126,17 +126,6 @@ Partial Public Class GenerateReport
 
     Protected Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
         CompanyId = CInt(drpCompany.SelectedValue)
-        Dim selected As List(Of String) = lstDepartments.Items.Cast(Of ListItem).Where(Function(i) i.Selected).Select(Function(i) i.Value).ToList()
-        If selected.Count = 0 Then
-            ltlMessage.Text = "Please select a department"
-            Return
-        ElseIf selected.Count < lstDepartments.Items.Count Then
-            If selected.Count > 25 Then
-                ltlMessage.Text = "Maximum 25 departments can be selected"
-                Return
-            End If
-            DepartmentIds = "(" & String.Join(",", selected) & ",0)"
-        End If
         Select Case Request.QueryString("ReportType")
             Case "YearlyReports"
                 StartDate = New Date(CInt(DTFromDate.Text), 1, 1)
@@ -146,13 +135,36 @@ Partial Public Class GenerateReport
                 Dim interval As Integer
                 StartDate = EndDate.AddMinutes(If(Integer.TryParse(txtInterval.Text, interval), -interval, defaultIntervals))
             Case Else
-                StartDate = Date.ParseExact(DTFromDate.Text, "dd/MMM/yyyy", CultureInfo.InvariantCulture)
-                EndDate = Date.ParseExact(DTToDate.Text, "dd/MMM/yyyy", CultureInfo.InvariantCulture)
+                StartDate = calFromDate.SelectedDate
+                EndDate = CalToDate.SelectedDate
+                If StartDate > EndDate Then
+                    Dim dtmTemp As Date = StartDate
+                    StartDate = EndDate
+                    EndDate = dtmTemp
+                End If
         End Select
-        If StartDate > EndDate Then
-            ltlMessage.Text = "From date cannot be greater than To Date."
-            Return
+
+        Dim intItemCounter As Integer
+        Dim intSelectedCounts As Integer
+        DepartmentIds = "("
+        intItemCounter = 0
+        intSelectedCounts = 0
+        While intItemCounter < lstDepartments.Items.Count
+            If lstDepartments.Items(intItemCounter).Selected = True Then
+                intSelectedCounts = intSelectedCounts + 1
+                DepartmentIds = DepartmentIds & lstDepartments.Items(intItemCounter).Value & ","
+            End If
+            intItemCounter = intItemCounter + 1
+        End While
+        DepartmentIds = DepartmentIds & "0)"
+        If Not (intSelectedCounts = lstDepartments.Items.Count) And Not (intSelectedCounts = 0) Then
+            If intSelectedCounts > 25 Then
+                ltlMessage.Text = "Maximum 25 departments can be selected"
+                Exit Sub
+            End If
         End If
+        If intSelectedCounts = lstDepartments.Items.Count Then DepartmentIds = ""
+
         If chkEmployeeIdExact.Checked Then EmployeeIdExact = 1
         If chkEmployeeNameExact.Checked Then EmployeeNameExact = 1
         Dim objAttendance As New FenreNorLibrary.AttendanceManagement
