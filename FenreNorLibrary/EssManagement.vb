@@ -70,9 +70,13 @@ Public Class EssManagement
             "LEFT JOIN EmploymentTypes ON EmploymentTypes.EmploymentTypeId = Employees.EmploymentTypeId WHERE Employees.Id = ?", Id)
     End Sub
 
-    ''' <summary>Saves the fields an employee may change on the profile page.</summary>
+    ''' <summary>Saves the fields an employee may change on the profile page; status 1, and nothing written, for an unreadable date of birth.</summary>
     Public Sub UpdateEmployeeDetailsById(ByVal Employee As EssEmployee, ByRef Status As Integer)
         Status = 0
+        If ToDate(Employee.DOB) Is DBNull.Value Then
+            Status = 1
+            Return
+        End If
         Try
             With Employee
                 DatabaseOp.Execute("UPDATE Employees SET DOB = ?, EmployeeSex = ?, BloodGroup = ?, FatherName = ?, MotherName = ?, SpouseName = ?, ContactNumber = ?, " &
@@ -102,18 +106,13 @@ Public Class EssManagement
             "LEFT JOIN EmployeeLeaveTypes a ON a.LeaveTypeId = t.LeaveTypeId AND a.EmployeeId = ? AND a.Year = YEAR(CURDATE()) WHERE t.LeaveTypeId = ?", EmployeeId, EmployeeId, LeaveTypeId)
     End Sub
 
-    ''' <summary>Saves a leave application; result 1 when it overlaps one not rejected, or asks more days than the balance holds.</summary>
+    ''' <summary>Saves a leave application; result 1 when it overlaps one not rejected.</summary>
     Public Sub AddEmpLeaveEntry(ByVal Leave As EssEmployee, ByRef Result As Integer)
         Result = 1
         Dim fromD = ToDate(Leave.FromDate), toD = ToDate(Leave.ToDate)
         If CInt(DatabaseOp.Scalar("SELECT COUNT(*) FROM EmployeeLeaves WHERE EmployeeId = ? AND Status <> 'Rejected' AND FromDate <= ? AND ToDate >= ?",
             Leave.EmployeeId, toD, fromD)) > 0 Then Return
-        Dim ds As DataSet = Nothing
-        GetLeaveBalance(ds, Leave.EmployeeId, Leave.LeaveTypeId)
-        If ds.Tables(0).Rows.Count = 0 Then Return
-        Dim row = ds.Tables(0).Rows(0)
         Dim days = CDbl(Leave.Duration) * CDbl(Leave.Totaldays)
-        If days > CDbl(row("LeavesAllocated")) - CDbl(row("LeavesTaken")) Then Return
         Result = Run("INSERT INTO EmployeeLeaves (EmployeeId, LeaveTypeId, FromDate, ToDate, LeaveValue, TotalLeave, Reason, Remark, Status) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)",
             Leave.EmployeeId, Leave.LeaveTypeId, fromD, toD, Leave.Leavevalue, days, Leave.Reason, Leave.Remarks, Leave.Status)
     End Sub

@@ -177,7 +177,7 @@ Partial Class AddEdit_AddEditAttendanceRule
             End If
         Else
             Dim ErrorStatus As Integer = 0
-            objMasters.AddEditAttendanceRule(txtAttendanceRule.Text.Replace("'", "").Replace("#", "@123456"), LComing, EGoing, ddlFormula.Text, WOD1, WOD2, WHD, AbDuration, HfDuration, AttendanceRuleId, blnDedBrk, ErrorStatus)
+            objMasters.AddEditAttendanceRule(txtAttendanceRule.Text.Replace("'", "").Replace("#", "@123456"), LComing, EGoing, ddlFormula.Text, WOD1, WOD2, WHD, AbDuration, HfDuration, AttendanceRuleId, CInt(chkDeductBreakHrs.Checked), ErrorStatus)
             If ErrorStatus = 1 Then
                 ltlMessage.Text = "Error: Duplicate Attendance Rule name."
                 Exit Sub
