@@ -41,7 +41,8 @@ Public Class AttendanceManagement
         ds.Tables.Add(Table("Shifts", "SELECT * FROM Shifts"))
         ds.Tables.Add(Table("AttendanceRules", "SELECT * FROM AttendanceRules"))
         Dim settings As DataSet = Nothing
-        Call New Masters().GetMasterSettings(settings)
+        Dim objMasters As New Masters
+        objMasters.GetMasterSettings(settings)
         Dim s = settings.Tables(0)
         settings.Tables.Remove(s)
         s.TableName = "MasterSettings"

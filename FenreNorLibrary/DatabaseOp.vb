@@ -28,7 +28,8 @@ Public Class DatabaseOp
     Public Shared Sub Fill(ByRef ds As DataSet, ByVal sql As String, ByVal ParamArray args() As Object)
         If ds Is Nothing Then ds = New DataSet
         Using con As OdbcConnection = Open()
-            Call New OdbcDataAdapter(Command(con, sql, args)).Fill(ds)
+            Dim objAdapter As New OdbcDataAdapter(Command(con, sql, args))
+            objAdapter.Fill(ds)
         End Using
     End Sub
 

@@ -65,15 +65,6 @@ Partial Public Class EmployeeManagement
             New Date(MonthEnd.Year, MonthEnd.Month, 1), MonthEnd, CompanyId, CompanyId, DepartmentId, DepartmentId)
     End Sub
 
-    ''' <summary>Sets the employee's (internal Id) shift of each day in Shifts ("ShiftId'yyyy-MM-dd"); ShiftId 0 clears the day.</summary>
-    Public Sub UpdateEmployeeShiftByEmployeeId(ByVal Id As Integer, ByVal Shifts As IEnumerable, ByVal SystemUserId As Object)
-        For Each s As String In Shifts
-            Dim p = s.Split("'"c)
-            DatabaseOp.Execute("DELETE FROM EmployeeShifts WHERE EmployeeId = ? AND AttendanceDate = ?", Id, p(1))
-            If CInt(p(0)) <> 0 Then DatabaseOp.Execute("INSERT INTO EmployeeShifts (EmployeeId, AttendanceDate, ShiftId) VALUES (?, ?, ?)", Id, p(1), CInt(p(0)))
-        Next
-    End Sub
-
     ''' <summary>Balance: the leaves allocated to the employee (internal Id) of the type in the year, -1 when none are.</summary>
     Public Sub GetEmployeeLeaveLimitByLeaveTypeID(ByVal Id As Integer, ByVal LeaveTypeId As Integer, ByVal Year As String, ByRef ErrorText As String, ByRef Balance As Double)
         Balance = CDbl(If(DatabaseOp.Scalar("SELECT LeavesAllocated FROM EmployeeLeaveTypes WHERE EmployeeId = ? AND LeaveTypeId = ? AND Year = ?", Id, LeaveTypeId, Year), -1))

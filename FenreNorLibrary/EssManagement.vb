@@ -20,7 +20,7 @@ Public Class EssManagement
     Private Shared Function Run(ByVal sql As String, ByVal ParamArray args() As Object) As Integer
         Try
             Return If(DatabaseOp.Execute(sql, args) > 0, 0, 1)
-        Catch
+        Catch ex As Exception
             Return 1
         End Try
     End Function
@@ -84,7 +84,7 @@ Public Class EssManagement
                     ToDate(.DOB), .Gender, .BloodGroup, .FatherName, .MotherName, .SpouseName, .ContactNo, .AltCNumber, .EmergencyContact, .OffEmail, .PerEmail,
                     .PermanentAddress, .PresentAddress, .EmployeeImage, .EmployeeId)
             End With
-        Catch
+        Catch ex As Exception
             Status = 1
         End Try
     End Sub
@@ -132,7 +132,8 @@ Public Class EssManagement
         If Result = 0 Then
             Dim ds As DataSet = Nothing
             DatabaseOp.Fill(ds, "SELECT EmployeeId, YEAR(FromDate) FROM EmployeeLeaves WHERE EmployeeLeaveId = ?", Leave.EmployeeLeaveId)
-            Call New EmployeeManagement().RecalculateLeaves(CInt(ds.Tables(0).Rows(0)(1)), CInt(ds.Tables(0).Rows(0)(0)))
+            Dim objEmployee As New EmployeeManagement
+            objEmployee.RecalculateLeaves(CInt(ds.Tables(0).Rows(0)(1)), CInt(ds.Tables(0).Rows(0)(0)))
         End If
     End Sub
 
@@ -179,7 +180,7 @@ Public Class EssManagement
     Public Sub AddEmpshift(ByVal Shift As EssEmployee, ByRef Result As Integer)
         Try
             DatabaseOp.Execute("DELETE FROM EmployeeShifts WHERE EmployeeId = ? AND AttendanceDate = ?", Shift.EmployeeId, Shift.AttendanceDate.Date)
-        Catch
+        Catch ex As Exception
         End Try
         Result = Run("INSERT INTO EmployeeShifts (EmployeeId, AttendanceDate, ShiftId) VALUES (?, ?, ?)", Shift.EmployeeId, Shift.AttendanceDate.Date, Shift.ShiftId)
     End Sub
@@ -233,7 +234,8 @@ Public Class EssManagement
                 msg.Body = Body
                 msg.IsBodyHtml = IsBodyHtml
                 msg.BodyEncoding = System.Text.Encoding.UTF8
-                Call New SmtpClient() With {.EnableSsl = EnableSsl}.Send(msg)
+                Dim objSmtp As New SmtpClient With {.EnableSsl = EnableSsl}
+                objSmtp.Send(msg)
             End Using
             Return ""
         Catch ex As Exception When ReturnError

@@ -24,8 +24,8 @@ Public Class SystemUsersManagement
 
     ''' <summary>Adds (SystemUserId 0) or edits a system user, the password already encrypted; Flag 1 = another user has that name.</summary>
     Public Sub AddEditSystemUser(ByVal UserName As String, ByVal Password As String, ByVal FullName As String, ByVal RoleId As Integer, ByVal Phone As String,
-            ByVal Email As String, ByVal CompanyAccess As String, ByVal Unused1 As String, ByVal Unused2 As String, ByVal Unused3 As Integer,
-            ByVal Unused4 As String, ByVal Unused5 As String, ByRef SystemUserId As Integer, ByRef Flag As Integer)
+            ByVal Email As String, ByVal CompanyAccess As String, ByVal Blank1 As String, ByVal Blank2 As String, ByVal Zero As Integer,
+            ByVal Blank3 As String, ByVal Blank4 As String, ByRef SystemUserId As Integer, ByRef Flag As Integer)
         Flag = Count("SELECT COUNT(*) FROM SystemUsers WHERE UserName = ? AND SystemUserId <> ?", UserName, SystemUserId)
         If Flag = 1 Then Return
         If SystemUserId = 0 Then

@@ -6,7 +6,8 @@ Public Class FreezeAttendance
 
     Protected Sub RebindGrid(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim ds As New DataSet
-        Call New FenreNorLibrary.Masters().GetFreezeMonths(ds)
+        Dim objMasters As New FenreNorLibrary.Masters
+        objMasters.GetFreezeMonths(ds)
         grid1.DataSource = ds
         grid1.DataBind()
     End Sub
