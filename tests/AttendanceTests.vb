@@ -3,7 +3,6 @@ Public Class AttendanceTests
 
     Private Const P As String = "ctl00$ContentPlaceHolder1$"
     Private Shared ReadOnly Tag As String = Guid.NewGuid().ToString("N").Substring(0, 6)
-    Private Shared Serial As Integer
 
     Shared Sub New()
         ' The library reads the site's db.dat beside the test assembly.
@@ -22,11 +21,6 @@ Public Class AttendanceTests
         Return DateTime.ParseExact(s, "yyyy-MM-dd HH:mm", CultureInfo.InvariantCulture)
     End Function
 
-    Private Shared Function Unique(ByVal prefix As String) As String
-        Serial += 1
-        Return prefix & Tag & Serial
-    End Function
-
     ''' <summary>The shift (made once) of "HH:mm-HH:mm", night flag and optional break "HH:mm-HH:mm"; returns its code.</summary>
     Private Shared Function Shift(ByVal times As String, Optional ByVal night As Integer = 0, Optional ByVal break As String = "") As String
         Dim code = "AT" & Regex.Replace(times & night & break, "[^0-9]", ""), t = times.Split("-"c), b = If(break = "", t, break.Split("-"c))
@@ -38,12 +32,12 @@ Public Class AttendanceTests
     Private Shared Function Rule(ByVal late As Integer, ByVal early As Integer, Optional ByVal formula As String = "First and Last Punch", Optional ByVal absentBelow As Integer = 0,
             Optional ByVal halfBelow As Integer = 0, Optional ByVal deduct As Integer = 0, Optional ByVal weeklyOff As String = "", Optional ByVal halfDay As String = "") As Integer
         Return Add("AttendanceRules", "AttendanceRule, LateComingGraceTime, EarlyGoingGraceTime, AttendanceFormula, FullDayDuration, HalfDayDuration, DeductBreakHrs, WeeklyOff1, WeeklyHalfDay",
-            Unique("R"), late, early, formula, absentBelow, halfBelow, deduct, weeklyOff, halfDay)
+            Web.Unique("R"), late, early, formula, absentBelow, halfBelow, deduct, weeklyOff, halfDay)
     End Function
 
     ''' <summary>An employee of the company's department on the shift and rule, with punches ("yyyy-MM-dd HH:mm"); returns Id and code.</summary>
     Private Shared Function Employee(ByVal company As Integer, ByVal dept As Integer, ByVal shiftCode As String, ByVal rule As Integer, ByVal ParamArray punches() As String) As Tuple(Of Integer, String)
-        Dim code = Unique("E")
+        Dim code = Web.Unique("E")
         Dim id = Add("Employees", "EmployeeId, EmployeeName, CompanyId, DepartmentId, EmployeeStatus, ShiftId, AttendanceRuleId", code, "Name " & code, company, dept, "Active",
             DatabaseOp.Scalar("SELECT ShiftId FROM Shifts WHERE ShiftCode = ?", shiftCode), rule)
         For Each punch In punches
@@ -53,8 +47,8 @@ Public Class AttendanceTests
     End Function
 
     Private Shared Function Company(ByRef dept As Integer) As Integer
-        Dim id = Add("Companies", "CompanyName", Unique("C"))
-        dept = Add("Departments", "CompanyId, DepartmentName", id, Unique("D"))
+        Dim id = Add("Companies", "CompanyName", Web.Unique("C"))
+        dept = Add("Departments", "CompanyId, DepartmentName", id, Web.Unique("D"))
         Return id
     End Function
 
@@ -94,11 +88,11 @@ Public Class AttendanceTests
 
     <Fact>
     Public Sub CalculatesACompanysDepartmentOverARangeAndRefusesAFrozenMonth()
-        Dim dept As Integer, comp = Company(dept), other = Add("Departments", "CompanyId, DepartmentName", comp, Unique("D"))
+        Dim dept As Integer, comp = Company(dept), other = Add("Departments", "CompanyId, DepartmentName", comp, Web.Unique("D"))
         Dim shiftCode = Shift("09:00-18:00"), rl = Rule(5, 5, absentBelow:=240, halfBelow:=480, weeklyOff:="Sunday;True;True;True;True;True;")
         Dim emp = Employee(comp, dept, shiftCode, rl, "2031-03-03 09:20", "2031-03-03 12:00", "2031-03-03 17:30")
         Employee(comp, other, shiftCode, rl, "2031-03-03 09:00")
-        Dim group = Add("HolidayGroups", "HolidayGroupName", Unique("G"))
+        Dim group = Add("HolidayGroups", "HolidayGroupName", Web.Unique("G"))
         DatabaseOp.Execute("UPDATE Employees SET OptionalHolidayGroupId1 = ? WHERE Id = ?", group, emp.Item1)
         Add("Holidays", "Holiday, HolidayDate, HolidayGroupId", "Feast", CDate("2031-03-05"), group)
         Dim leaveType = Add("LeaveTypes", "LeaveType, LeaveTypeCode", "Casual " & Tag, "C" & Tag)

@@ -3,11 +3,6 @@ Public Class DevicesTests
 
     Private Const Form As String = "ctl00$ContentPlaceHolder1$"
 
-    ' Posts the page's form with the content controls' ids (those not starting "__") given short.
-    Private Shared Function Post(ByVal w As Web, ByVal ParamArray pairs() As String) As String
-        Return w.Post(pairs.Select(Function(p, i) If(i Mod 2 = 1 OrElse p.StartsWith("__"), p, Form & p)).ToArray())
-    End Function
-
     ' A terminal's request: a raw Key=Value body.
     Private Shared Function Terminal(ByVal path As String, ByVal ParamArray lines() As String) As String
         Using c As New WebClient
@@ -16,20 +11,16 @@ Public Class DevicesTests
         End Using
     End Function
 
-    Private Shared Function Unique(ByVal prefix As String) As String
-        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
-
     ' Adds a device named name with that serial through its page; returns the reply shown.
     Private Shared Function AddDevice(ByVal w As Web, ByVal name As String, ByVal serial As String) As String
         w.Get("/AddEdit/AddEditDevice.aspx")
-        Return Post(w, "txtDeviceName", name, "txtSerialNumber", serial, "txtLocation", "Gate", "btnOK", "Add")
+        Return w.Post("txtDeviceName", name, "txtSerialNumber", serial, "txtLocation", "Gate", "btnOK", "Add")
     End Function
 
     ' The device list filtered by name.
     Private Shared Function DeviceRow(ByVal w As Web, ByVal name As String) As String
         w.Get("/DeviceList.aspx")
-        Post(w, "txtDeviceName", name, "btnGo", "Go")
+        w.Post("txtDeviceName", name, "btnGo", "Go")
         Return Regex.Match(w.Html, "<tr><td>" & name & "</td>.*?</tr>", RegexOptions.Singleline).Value
     End Function
 
@@ -43,76 +34,76 @@ Public Class DevicesTests
         Dim id = DeviceId(w, device)
         w.Get("/ImportTransactionfromUSB.aspx")
         w.Upload(Form & "fileUpload", "punches.txt", Encoding.ASCII.GetBytes(file), Form & "btnLoad", "Load")
-        Post(w, "drpDevice", id, "btnDownload", "Import")
+        w.Post("drpDevice", id, "btnDownload", "Import")
     End Sub
 
     <Fact>
     Public Sub DevicesAreAddedListedWithTheirLastPingEditedAndDeleted()
-        Dim w = Web.Admin(), name = Unique("Dev"), serial = Unique("SN")
+        Dim w = Web.Admin(), name = Web.Unique("Dev"), serial = Web.Unique("SN")
         Assert.Contains("Device details added successfully.", AddDevice(w, name, serial))
-        Assert.Contains("Error: Duplicate Serial Number.", AddDevice(w, Unique("Dev"), serial))
+        Assert.Contains("Error: Duplicate Serial Number.", AddDevice(w, Web.Unique("Dev"), serial))
         Assert.Contains("<td>" & serial & "</td>", DeviceRow(w, name))
         Assert.Contains("Never", DeviceRow(w, name))
-        Post(w, "__EVENTTARGET", "ob_post", "__EVENTARGUMENT", "UpdateGridAutomatically")
+        w.Post("__EVENTTARGET", "ob_post", "__EVENTARGUMENT", "UpdateGridAutomatically")
         Assert.Contains("ob_post('DoNothing');},10000", w.Html)
         Terminal("PingServer.aspx", "SerialNo=" & serial, "Cmd=Ping")
-        Post(w, "__EVENTTARGET", "ob_post", "__EVENTARGUMENT", "DoNothing")
+        w.Post("__EVENTTARGET", "ob_post", "__EVENTARGUMENT", "DoNothing")
         Assert.Matches("<td>" & name & "</td>.*<td>\d+/\d+/\d{4} \d", w.Html)
         Dim id = DeviceId(w, name)
         w.Get("/AddEdit/AddEditDevice.aspx?DeviceId=" & id)
-        Assert.Contains("Device details saved successfully.", Post(w, "txtDeviceName", name & "X", "btnOK", "Save"))
+        Assert.Contains("Device details saved successfully.", w.Post("txtDeviceName", name & "X", "btnOK", "Save"))
         Assert.Contains("<td>" & serial & "</td>", DeviceRow(w, name & "X"))
         w.Get("/AddEdit/AddEditDevice.aspx?DeviceId=" & id & "&Command=Delete")
-        Assert.Contains("Deleted successfully.", Post(w, "btnOK", "Delete"))
+        Assert.Contains("Deleted successfully.", w.Post("btnOK", "Delete"))
         Assert.Equal("", DeviceRow(w, name & "X"))
     End Sub
 
     <Fact>
     Public Sub APingGetsTheServerTimeAndTheTimestampsAndAnUnknownSerialIsRefused()
-        Dim w = Web.Admin(), serial = Unique("SN")
-        AddDevice(w, Unique("Dev"), serial)
+        Dim w = Web.Admin(), serial = Web.Unique("SN")
+        AddDevice(w, Web.Unique("Dev"), serial)
         Dim reply = Terminal("PingServer.aspx", "SerialNo=" & serial, "Cmd=Ping")
         Assert.StartsWith("Begin" & vbLf & "Cmd=Ping" & vbLf & "SerialNo=" & serial, reply)
         Assert.Contains("ServerDateTime=" & Now.ToString("yyyy-MM-dd HH:"), reply)
         Assert.Contains("TransactionTimeStamp=1900-01-01 00:00:00.000", reply)
         Assert.Contains("PingDelay=10000", reply)
-        Assert.Equal("Device Not Found", Terminal("PingServer.aspx", "SerialNo=" & Unique("SN"), "Cmd=Ping"))
+        Assert.Equal("Device Not Found", Terminal("PingServer.aspx", "SerialNo=" & Web.Unique("SN"), "Cmd=Ping"))
     End Sub
 
     <Fact>
     Public Sub UploadedPunchesShowInTheTransactionsAndGiveTheDaysFirstAndLastPunch()
-        Dim w = Web.Admin(), name = Unique("Dev"), serial = Unique("SN"), user = Unique("U")
+        Dim w = Web.Admin(), name = Web.Unique("Dev"), serial = Web.Unique("SN"), user = Web.Unique("U")
         AddDevice(w, name, serial)
         Dim body = String.Concat({"08:01:00", "12:00:00", "17:30:00"}.Select(Function(t) "UserId=" & user & vbLf & "TDate=2025-03-04 " & t & vbLf & "FunCode=0" & vbLf))
         Terminal("Transactions.aspx?Tdate=2025-03-04%2017:30:00&SNo=" & serial, body)
         Assert.Contains("TransactionTimeStamp=2025-03-04 17:30:00.000", Terminal("PingServer.aspx", "SerialNo=" & serial, "Cmd=Ping"))
         Dim id = DeviceId(w, name)
         w.Get("/DeviceTransactions.aspx")
-        Post(w, "drpDevice", id, "__EVENTTARGET", Form & "drpDevice")
-        Post(w, "btnFilter", "Go")
+        w.Post("drpDevice", id, "__EVENTTARGET", Form & "drpDevice")
+        w.Post("btnFilter", "Go")
         Assert.Equal(3, Regex.Matches(w.Html, "<td>" & user & "</td><td></td><td>" & name & "</td>").Count)
         w.Get("/PunchRecords.aspx")
-        Assert.Contains("<td>" & user & "</td><td></td><td>03/04/2025 17:30:00</td><td>0</td><td>" & name & "</td><td>No</td>", Post(w, "txtId", user, "txtFrom", "2025-03-04", "txtTo", "2025-03-05", "btnGo", "Go"))
+        Assert.Contains("<td>" & user & "</td><td></td><td>03/04/2025 17:30:00</td><td>0</td><td>" & name & "</td><td>No</td>", w.Post("txtId", user, "txtFrom", "2025-03-04", "txtTo", "2025-03-05", "btnGo", "Go"))
         Assert.Contains(name & "|" & user & "||2025-03-04|08:01:00|17:30:00|", New WebClient().DownloadString(Web.Root & "GetTransactions.aspx?TDate=2025-03-04"))
     End Sub
 
     <Fact>
     Public Sub TheLiveViewShowsTheDeviceAndCountChosenOnItsParameters()
-        Dim w = Web.Admin(), name = Unique("Dev"), serial = Unique("SN"), other = Unique("SN"), user = Unique("U")
+        Dim w = Web.Admin(), name = Web.Unique("Dev"), serial = Web.Unique("SN"), other = Web.Unique("SN"), user = Web.Unique("U")
         AddDevice(w, name, serial)
-        AddDevice(w, Unique("Dev"), other)
+        AddDevice(w, Web.Unique("Dev"), other)
         Terminal("Transactions.aspx?Tdate=2025-03-07%2009:00:00&SNo=" & serial, "UserId=" & user, "TDate=2025-03-07 08:00:00", "FunCode=0", "UserId=" & user, "TDate=2025-03-07 09:00:00", "FunCode=0")
         Terminal("Transactions.aspx?Tdate=2025-03-07%2010:00:00&SNo=" & other, "UserId=" & user, "TDate=2025-03-07 10:00:00", "FunCode=0")
         Dim id = DeviceId(w, name)
         w.Get("/LiveTransactionsParameters.aspx")
-        Post(w, "drpDevice", id, "txtRecordCount", "1", "drpLocation", "Gate", "btnGo", "Go")
+        w.Post("drpDevice", id, "txtRecordCount", "1", "drpLocation", "Gate", "btnGo", "Go")
         Assert.Equal({"03/07/2025 09:00:00"}, Regex.Matches(w.Html, "<td>" & user & "</td><td></td><td>" & name & "</td><td>([^<]*)</td>").Cast(Of Match).Select(Function(m) m.Groups(1).Value))
         Assert.DoesNotContain("03/07/2025 10:00:00", w.Html)
     End Sub
 
     <Fact>
     Public Sub UploadedUsersShowInTheDeviceUsersUntilTheTerminalDeletesThem()
-        Dim w = Web.Admin(), name = Unique("Dev"), serial = Unique("SN")
+        Dim w = Web.Admin(), name = Web.Unique("Dev"), serial = Web.Unique("SN")
         AddDevice(w, name, serial)
         Terminal("UpdateUsers.aspx?Udate=2025-03-04%2010:00:00&SNo=" & serial, "UserId=A1", "UserName=Ann", "Card=55", "FpCount=2", "UserId=B2", "UserName=Ben", "AuthMode=Card")
         w.Get("/DeviceUserList.aspx?DeviceId=" & DeviceId(w, name))
@@ -127,20 +118,20 @@ Public Class DevicesTests
 
     <Fact>
     Public Sub QueuedOperationsAreFetchedAcknowledgedAndShownWithTheirStatus()
-        Dim w = Web.Admin(), name = Unique("Dev"), serial = Unique("SN"), code = Unique("E")
+        Dim w = Web.Admin(), name = Web.Unique("Dev"), serial = Web.Unique("SN"), code = Web.Unique("E")
         AddDevice(w, name, serial)
         ImportPunches(w, name, code & "1,2025-03-04 08:00:00", code & "2,2025-03-04 08:00:00")
         For Each op In {"UpdateUser", "SetWebServerURL"}
             w.Get("/AddEdit/AddDeviceOperations.aspx")
-            Post(w, "txtDeviceName", name, "btnGo", "Go")
-            Post(w, "drpOperationType", op, "Dg_Devices", "0", "btnOK", "Next")
+            w.Post("txtDeviceName", name, "btnGo", "Go")
+            w.Post("drpOperationType", op, "Dg_Devices", "0", "btnOK", "Next")
             Dim save = {"txtWebURL", "http://10.1.1.1/", "btnOK", "Save"}
             If op = "UpdateUser" Then
-                Post(w, "txtId", code, "btnGo", "Go")
-                Post(w, "Dg_Employees", "0,1", "btnOK", "Next")
+                w.Post("txtId", code, "btnGo", "Go")
+                w.Post("Dg_Employees", "0,1", "btnOK", "Next")
                 save = {"btnOK", "Save"}
             End If
-            Assert.Contains("Operation Details added successfully.", Post(w, save))
+            Assert.Contains("Operation Details added successfully.", w.Post(save))
         Next
         Assert.Equal("", Terminal("Operations.aspx", "SerialNo=" & serial, "Cmd=Operations", "OpId=0", "OpStatus=Pending"))
         Dim reply = Terminal("Operations.aspx", "SerialNo=" & serial, "Cmd=Operations")
@@ -153,8 +144,8 @@ Public Class DevicesTests
         Assert.Equal("", Terminal("Operations.aspx", "SerialNo=" & serial, "Cmd=Operations", "OpId=" & ids(0), "OpStatus=Success", "OpId=" & ids(1), "OpStatus=Failed"))
         Dim id = DeviceId(w, name)
         w.Get("/DeviceOperations.aspx")
-        Post(w, "drpDevice", id, "__EVENTTARGET", Form & "drpDevice")
-        Post(w, "btnGo", "Go")
+        w.Post("drpDevice", id, "__EVENTTARGET", Form & "drpDevice")
+        w.Post("btnGo", "Go")
         For Each s In {ids(0) & "</td><td>" & name & "</td><td>UpdateUser</td><td>Success", ids(1) & "</td><td>" & name & "</td><td>UpdateUser</td><td>Failed", "SetWebServerURL</td><td>Successfully sent."}
             Assert.Contains(s, w.Html)
         Next
@@ -164,44 +155,44 @@ Public Class DevicesTests
     Public Sub OperationsAndUsbPunchesRefuseAMissingChoice()
         Dim w = Web.Admin()
         w.Get("/AddEdit/AddDeviceOperations.aspx")
-        Assert.Contains("Please select operation type.", Post(w, "btnOK", "Next"))
-        Assert.Contains("Please select atleast one device", Post(w, "drpOperationType", "AddUser", "btnOK", "Next"))
+        Assert.Contains("Please select operation type.", w.Post("btnOK", "Next"))
+        Assert.Contains("Please select atleast one device", w.Post("drpOperationType", "AddUser", "btnOK", "Next"))
         w.Get("/ImportTransactionfromUSB.aspx")
         w.Upload(Form & "fileUpload", "punches.txt", Encoding.ASCII.GetBytes("UserId=X" & vbLf & "TDate=2025-01-01 08:00:00" & vbLf), Form & "btnLoad", "Load")
-        Assert.Contains("Please select a device.", Post(w, "btnDownload", "Import"))
+        Assert.Contains("Please select a device.", w.Post("btnDownload", "Import"))
     End Sub
 
     <Fact>
     Public Sub UsersAndPunchesAreImportedFromUsbFiles()
-        Dim w = Web.Admin(), name = Unique("Dev"), code = Unique("E"), co = Unique("Co"), dept = Unique("Dept")
-        AddDevice(w, name, Unique("SN"))
+        Dim w = Web.Admin(), name = Web.Unique("Dev"), code = Web.Unique("E"), co = Web.Unique("Co"), dept = Web.Unique("Dept")
+        AddDevice(w, name, Web.Unique("SN"))
         w.Get("/AddEdit/AddEditCompany.aspx")
-        Post(w, "txtCompanyName", co, "btnOK", "Add")
+        w.Post("txtCompanyName", co, "btnOK", "Add")
         w.Get("/AddEdit/AddEditDepartment.aspx")
         Dim opt = Function(id As String, text As String) Regex.Match(Regex.Match(w.Html, "name=""[^""]*\$" & id & """.*?</select>", RegexOptions.Singleline).Value, "value=""([^""]*)"">" & text & "<").Groups(1).Value
-        Post(w, "drpCompany", opt("drpCompany", co), "txtDepartmentName", dept, "txtGrade", "1", "btnOK", "Add")
+        w.Post("drpCompany", opt("drpCompany", co), "txtDepartmentName", dept, "txtGrade", "1", "btnOK", "Add")
         w.Get("/ImportUsersfromUSB.aspx")
-        Post(w, "drpCompny", opt("drpCompny", co), "__EVENTTARGET", Form & "drpCompny")
+        w.Post("drpCompny", opt("drpCompny", co), "__EVENTTARGET", Form & "drpCompny")
         Dim file = "UserId=" & code & vbLf & "UserName=Una" & vbLf & "Card=" & (5 << 16 Or 777) & vbLf & "FpCount=1" & vbLf & "Fp=AQID" & vbLf & "AuthMode=Finger" & vbLf
         w.Upload(Form & "fileUpload", "users.txt", Encoding.ASCII.GetBytes(file), Form & "btnLoad", "Load")
         Assert.Contains("<td>" & code & "</td><td>Una</td><td>5,777</td><td>1</td><td>0</td><td>Finger</td>", w.Html)
-        Assert.Contains("Users downloaded successfully.", Post(w, "drpDepartment", opt("drpDepartment", dept), "btnDownload", "Import"))
+        Assert.Contains("Users downloaded successfully.", w.Post("drpDepartment", opt("drpDepartment", dept), "btnDownload", "Import"))
         ImportPunches(w, name, code & ",2025-03-06 07:45:00")
         Assert.Contains("Logs Downloaded successfully.", w.Html)
         w.Get("/AddEdit/SelectEmployees.aspx")
-        Assert.Contains("<td>" & code & "</td><td>Una</td><td>" & co & "</td><td>" & dept & "</td><td>777</td>", Post(w, "txtId", code, "btnGo", "Go"))
+        Assert.Contains("<td>" & code & "</td><td>Una</td><td>" & co & "</td><td>" & dept & "</td><td>777</td>", w.Post("txtId", code, "btnGo", "Go"))
         Assert.Contains(name & "|" & code & "|Una|2025-03-06|07:45:00||", New WebClient().DownloadString(Web.Root & "GetTransactions.aspx?TDate=2025-03-06"))
     End Sub
 
     <Fact>
     Public Sub DeviceLogsAreBackedUpAndRestored()
-        Dim w = Web.Admin(), name = Unique("Dev"), code = Unique("E")
-        AddDevice(w, name, Unique("SN"))
+        Dim w = Web.Admin(), name = Web.Unique("Dev"), code = Web.Unique("E")
+        AddDevice(w, name, Web.Unique("SN"))
         ImportPunches(w, name, code & ",2003-02-01 09:00:00")
         Dim day = Function() New WebClient().DownloadString(Web.Root & "GetTransactions.aspx?TDate=2003-02-01")
         For Each backup In {True, False}
             w.Get("/BackupRestoreLogs.aspx")
-            Post(w, "op", If(backup, "rdbBackup", "rdbRestore"), "txtFromDate", "2003-02-01", "txtToDate", "2003-02-01", "chkClear", "on", "btnStart", "Start")
+            w.Post("op", If(backup, "rdbBackup", "rdbRestore"), "txtFromDate", "2003-02-01", "txtToDate", "2003-02-01", "chkClear", "on", "btnStart", "Start")
             Assert.Matches(If(backup, "Back up", "Restore") & " Logs sucess \(Logs count: [1-9]", w.Html)
             Assert.Equal(Not backup, day().Contains("|" & code & "|"))
         Next

@@ -2,42 +2,24 @@
 Public Class EmployeesTests
 
     ' Masters made once through their pages: a company with two departments, two designations, an employment type.
-    Private Shared ReadOnly Co As String = Unique("Co"), Dept As String = Unique("Dept"), Dept2 As String = Unique("Dept"),
-        Clerk As String = Unique("Clerk"), Manager As String = Unique("Mgr"), Perm As String = Unique("Perm")
+    Private Shared ReadOnly Co As String = Web.Unique("Co"), Dept As String = Web.Unique("Dept"), Dept2 As String = Web.Unique("Dept"),
+        Clerk As String = Web.Unique("Clerk"), Manager As String = Web.Unique("Mgr"), Perm As String = Web.Unique("Perm")
 
     Shared Sub New()
         Dim w = Web.Admin()
         w.Get("/AddEdit/AddEditCompany.aspx")
-        Post(w, "txtCompanyName", Co, "btnOK", "Add")
+        w.Post("txtCompanyName", Co, "btnOK", "Add")
         For Each d In {Dept, Dept2}
             w.Get("/AddEdit/AddEditDepartment.aspx")
-            Post(w, "drpCompany", Opt(w, "drpCompany", Co), "txtDepartmentName", d, "txtGrade", "1", "btnOK", "Add")
+            w.Post("drpCompany", Opt(w, "drpCompany", Co), "txtDepartmentName", d, "txtGrade", "1", "btnOK", "Add")
         Next
         For Each g In {Clerk, Manager}
             w.Get("/AddEdit/AddEditDesignation.aspx")
-            Post(w, "txtDesignation", g, "txtGrade", "1", "btnOK", "Add")
+            w.Post("txtDesignation", g, "txtGrade", "1", "btnOK", "Add")
         Next
         w.Get("/AddEdit/AddEditEmploymentType.aspx")
-        Post(w, "txtEmploymentType", Perm, "btnOK", "Add")
+        w.Post("txtEmploymentType", Perm, "btnOK", "Add")
     End Sub
-
-    ' The pairs with each control id replaced by the full name the page's form gives it.
-    Private Shared Function Full(ByVal w As Web, ByVal pairs() As String) As String()
-        Dim names = Regex.Matches(w.Html, "name=""([^""]+)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
-        For i = 0 To pairs.Length - 1 Step 2
-            Dim id = "$" & pairs(i)
-            pairs(i) = If(names.FirstOrDefault(Function(n) n.EndsWith(id)), pairs(i))
-        Next
-        Return pairs
-    End Function
-
-    Private Shared Function Post(ByVal w As Web, ByVal ParamArray pairs() As String) As String
-        Return w.Post(Full(w, pairs))
-    End Function
-
-    Private Shared Function Upload(ByVal w As Web, ByVal field As String, ByVal fileName As String, ByVal content As String, ByVal ParamArray pairs() As String) As String
-        Return w.Upload(Full(w, {field, ""})(0), fileName, Encoding.ASCII.GetBytes(content), Full(w, pairs))
-    End Function
 
     ' The value of the option shown as text in the select whose id is id.
     Private Shared Function Opt(ByVal w As Web, ByVal id As String, ByVal text As String) As String
@@ -45,39 +27,29 @@ Public Class EmployeesTests
         Return Regex.Match(sel, "value=""([^""]*)"">" & text & "<").Groups(1).Value
     End Function
 
-    ' Opens the link called text in the grid row that shows cell.
-    Private Shared Sub Follow(ByVal w As Web, ByVal cell As String, ByVal text As String)
-        Dim row = Regex.Matches(w.Html, "<tr>.*?</tr>", RegexOptions.Singleline).Cast(Of Match)().First(Function(m) m.Value.Contains(">" & cell & "<")).Value
-        w.Get(WebUtility.HtmlDecode(Regex.Match(row, "href=[""']([^""']*)[""']>" & text & "<").Groups(1).Value))
-    End Sub
-
     ' Opens the link called text in the row showing cell of the employee's tab page (its payslips of 2025).
     Private Shared Sub FollowTab(ByVal w As Web, ByVal page As String, ByVal id As String, ByVal cell As String, ByVal text As String)
         w.Get("/AddEdit/employee/" & page & ".aspx?EmployeeId=" & id)
-        If page.Contains("Payslip") Then Post(w, "drpPayslipYear", "2025", "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpPayslipYear")
-        Follow(w, cell, text)
+        If page.Contains("Payslip") Then w.Post("drpPayslipYear", "2025", "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpPayslipYear")
+        w.Follow(">" & cell & "<", text)
     End Sub
-
-    Private Shared Function Unique(ByVal prefix As String) As String
-        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
 
     ' The employee list filtered by the pairs (ids of the filter boxes, and for lists the text of the choice).
     Private Shared Function List(ByVal w As Web, ByVal ParamArray pairs() As String) As String
         w.Get("/EmployeeList.aspx")
-        If pairs.Contains("drpDepartment") Then Post(w, "drpCompny", Opt(w, "drpCompny", Co), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
+        If pairs.Contains("drpDepartment") Then w.Post("drpCompny", Opt(w, "drpCompny", Co), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
         For i = 0 To pairs.Length - 1 Step 2
             If pairs(i).StartsWith("drp") Then pairs(i + 1) = Opt(w, pairs(i), pairs(i + 1))
         Next
-        Return Post(w, pairs.Concat({"btnGo", "Go"}).ToArray())
+        Return w.Post(pairs.Concat({"btnGo", "Go"}).ToArray())
     End Function
 
     ' Adds an employee from the list's Add button and returns its internal Id.
     Private Shared Function AddEmployee(ByVal w As Web, ByVal code As String, ByVal name As String, Optional ByVal inDept As String = Nothing, Optional ByVal asDesig As String = Nothing) As String
         w.Get("/EmployeeList.aspx")
-        Post(w, "btnAdd", "Add")
-        Post(w, "drpCompny", Opt(w, "drpCompny", Co), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
-        Post(w, "txtEmployeeId", code, "txtEmployeeName", name, "drpDepartment", Opt(w, "drpDepartment", If(inDept, Dept)), "drpDesignation", Opt(w, "drpDesignation", If(asDesig, Clerk)),
+        w.Post("btnAdd", "Add")
+        w.Post("drpCompny", Opt(w, "drpCompny", Co), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
+        w.Post("txtEmployeeId", code, "txtEmployeeName", name, "drpDepartment", Opt(w, "drpDepartment", If(inDept, Dept)), "drpDesignation", Opt(w, "drpDesignation", If(asDesig, Clerk)),
              "drpEmployment", Opt(w, "drpEmployment", Perm), "txtDOJ", "2024-02-03", "btnOK", "Save")
         Assert.Contains("Employee details saved successfully.", w.Html)
         List(w, "txtId", "'E'" & code)
@@ -86,26 +58,26 @@ Public Class EmployeesTests
 
     <Fact>
     Public Sub EmployeesAreFoundByTheFiltersAndDeleted()
-        Dim w = Web.Admin(), name = Unique("Ann"), a = Unique("E"), b = Unique("E")
+        Dim w = Web.Admin(), name = Web.Unique("Ann"), a = Web.Unique("E"), b = Web.Unique("E")
         w.Get("Main.aspx")
         Assert.Contains("src=""EmployeeList.aspx""", w.Post("osm", "EmployeeList"))
         AddEmployee(w, a, name & " A")
         AddEmployee(w, b, name & " B", Dept2, Manager)
         Assert.Contains("of 2 records", List(w, "txtName", name))
         Assert.Contains("<td>" & a & "</td><td>" & name & " A</td><td>" & Co & "</td><td>" & Dept & "</td><td>" & Clerk & "</td><td>" & Perm & "</td>", w.Html)
-        Assert.Contains("Displaying 1 to 1 of 2 records", Post(w, "txtPageSize", "1", "btnPageSize", "Set"))
+        Assert.Contains("Displaying 1 to 1 of 2 records", w.Post("txtPageSize", "1", "btnPageSize", "Set"))
         Dim second = If(w.Html.Contains(">" & a & "<"), b, a)
-        Assert.Contains(">" & second & "<", Post(w, "btnNext", "Next"))
+        Assert.Contains(">" & second & "<", w.Post("btnNext", "Next"))
         Assert.Contains("Displaying 2 to 2 of 2 records", w.Html)
         Assert.Contains("of 0 records", List(w, "txtName", name, "drpStatus", "InActive"))
         Assert.Contains("of 1 records", List(w, "txtName", name, "drpDesignation", Manager))
         Assert.Contains(">" & b & "<", w.Html)
         Assert.Contains("of 1 records", List(w, "txtName", name, "drpDepartment", Dept))
-        Post(w, "drpCompny", "0", "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
-        Assert.Contains("of 2 records", Post(w, "btnGo", "Go"))
-        Follow(w, a, "Delete")
+        w.Post("drpCompny", "0", "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
+        Assert.Contains("of 2 records", w.Post("btnGo", "Go"))
+        w.Follow(">" & a & "<", "Delete")
         Assert.Contains("Are you sure you want to delete?", w.Html)
-        Post(w, "btnOK", "Delete")
+        w.Post("btnOK", "Delete")
         Assert.Contains("Employee deleted successfully.", w.Html)
         Assert.Contains("of 1 records", List(w, "txtName", name))
         Assert.DoesNotContain(">" & a & "<", w.Html)
@@ -113,30 +85,30 @@ Public Class EmployeesTests
 
     <Fact>
     Public Sub AddAndEditRefuseMissingFieldsAndDuplicateIds()
-        Dim w = Web.Admin(), code = Unique("E"), other = Unique("E")
+        Dim w = Web.Admin(), code = Web.Unique("E"), other = Web.Unique("E")
         AddEmployee(w, code, "Dup One")
         Dim id = AddEmployee(w, other, "Dup Two")
         w.Get("/AddEdit/employee/Addemployee.aspx")
-        Assert.Contains("Employee id can not be blank.", Post(w, "txtEmployeeName", "No Id", "btnOK", "Save"))
-        Assert.Contains("Please select a company.", Post(w, "txtEmployeeId", Unique("E"), "btnOK", "Save"))
-        Post(w, "drpCompny", Opt(w, "drpCompny", Co), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
-        Assert.Contains("Please select a department.", Post(w, "btnOK", "Save"))
-        Assert.Contains("Please select a Designation.", Post(w, "drpDepartment", Opt(w, "drpDepartment", Dept), "btnOK", "Save"))
-        Post(w, "txtEmployeeId", code, "drpDesignation", Opt(w, "drpDesignation", Clerk), "drpEmployment", Opt(w, "drpEmployment", Perm), "btnOK", "Save")
+        Assert.Contains("Employee id can not be blank.", w.Post("txtEmployeeName", "No Id", "btnOK", "Save"))
+        Assert.Contains("Please select a company.", w.Post("txtEmployeeId", Web.Unique("E"), "btnOK", "Save"))
+        w.Post("drpCompny", Opt(w, "drpCompny", Co), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
+        Assert.Contains("Please select a department.", w.Post("btnOK", "Save"))
+        Assert.Contains("Please select a Designation.", w.Post("drpDepartment", Opt(w, "drpDepartment", Dept), "btnOK", "Save"))
+        w.Post("txtEmployeeId", code, "drpDesignation", Opt(w, "drpDesignation", Clerk), "drpEmployment", Opt(w, "drpEmployment", Perm), "btnOK", "Save")
         Assert.Contains("Duplicate Employee Id.", w.Html)
         w.Get("/AddEdit/employee/EditEmployee.aspx?EmployeeId=" & id)
-        Assert.Contains("Duplicate EmployeeId.", Post(w, "txtEmployeeId", code, "btnOK", "Save"))
-        Assert.Contains("Employee ID Cannot be Blank", Post(w, "txtEmployeeId", "", "btnOK", "Save"))
+        Assert.Contains("Duplicate EmployeeId.", w.Post("txtEmployeeId", code, "btnOK", "Save"))
+        Assert.Contains("Employee ID Cannot be Blank", w.Post("txtEmployeeId", "", "btnOK", "Save"))
     End Sub
 
     <Fact>
     Public Sub OfficialAndPersonalDetailsAreSavedAndAudited()
-        Dim w = Web.Admin(), code = Unique("E"), id = AddEmployee(w, code, "Bob Edit")
-        Follow(w, code, "Edit")
+        Dim w = Web.Admin(), code = Web.Unique("E"), id = AddEmployee(w, code, "Bob Edit")
+        w.Follow(">" & code & "<", "Edit")
         Dim png As New MemoryStream
         Call New Drawing.Bitmap(300, 200).Save(png, Drawing.Imaging.ImageFormat.Png)
-        w.Upload(Full(w, {"fileUploadImg", ""})(0), "face.png", png.ToArray(), Full(w, {"btnLoad", "Load"}))
-        Post(w, "txtEmployeeName", "Bob Edited", "drpDesignation", Opt(w, "drpDesignation", Manager), "txtCardNo", "777", "txtESSLoginId", code, "btnOK", "Save")
+        w.Upload("fileUploadImg", "face.png", png.ToArray(), "btnLoad", "Load")
+        w.Post("txtEmployeeName", "Bob Edited", "drpDesignation", Opt(w, "drpDesignation", Manager), "txtCardNo", "777", "txtESSLoginId", code, "btnOK", "Save")
         Assert.Contains("Employee details Saved successfully.", w.Html)
         w.Get("EditEmployee.aspx?EmployeeId=" & id)
         Assert.Contains("value=""Bob Edited""", w.Html)
@@ -145,8 +117,8 @@ Public Class EmployeesTests
         Assert.Contains("src=""data:image/jpg;base64,", w.Html)
         Assert.Matches("selected=""selected"" value=""\d+"">" & Manager, w.Html)
         w.Get("EditEmployeePersonal.aspx?EmployeeId=" & id)
-        Assert.Contains("Male children count must be a number.", Post(w, "txtMaleChildCount", "two", "btnOK", "Save"))
-        Post(w, "txtMaleChildCount", "2", "txtContactNo", "555-1", "txtDOB", "1990-05-06", "txtHobbies", "Chess", "btnOK", "Save")
+        Assert.Contains("Male children count must be a number.", w.Post("txtMaleChildCount", "two", "btnOK", "Save"))
+        w.Post("txtMaleChildCount", "2", "txtContactNo", "555-1", "txtDOB", "1990-05-06", "txtHobbies", "Chess", "btnOK", "Save")
         Assert.Contains("Employee Personal details Saved successfully.", w.Html)
         w.Get("EditEmployeePersonal.aspx?EmployeeId=" & id)
         Assert.Contains("value=""555-1""", w.Html)
@@ -158,21 +130,21 @@ Public Class EmployeesTests
 
     <Fact>
     Public Sub DocumentIsUploadedListedDownloadedEditedAndDeleted()
-        Dim w = Web.Admin(), id = AddEmployee(w, Unique("E"), "Cat Docs")
+        Dim w = Web.Admin(), id = AddEmployee(w, Web.Unique("E"), "Cat Docs")
         w.Get("/AddEdit/employee/EmployeeDocuments.aspx?EmployeeId=" & id)
-        Post(w, "btnAdd", "Add")
-        Assert.Contains("Please select a File.", Post(w, "txtDocumentName", "Contract", "btnOK", "Add"))
-        Upload(w, "docFileUpload", "contract.txt", "signed", "txtDocumentName", "Contract", "txtDocumentDate", "2025-01-02", "btnOK", "Add")
+        w.Post("btnAdd", "Add")
+        Assert.Contains("Please select a File.", w.Post("txtDocumentName", "Contract", "btnOK", "Add"))
+        w.Upload("docFileUpload", "contract.txt", Encoding.ASCII.GetBytes("signed"), "txtDocumentName", "Contract", "txtDocumentDate", "2025-01-02", "btnOK", "Add")
         Assert.Contains("Document details added successfully.", w.Html)
-        Post(w, "btnBack", "Back")
+        w.Post("btnBack", "Back")
         Assert.Contains("<td>Contract</td><td>2025-01-02</td><td>contract.txt</td>", w.Html)
-        Follow(w, "Contract", "Edit")
+        w.Follow(">Contract<", "Edit")
         Assert.Contains("value=""2025-01-02""", w.Html)
-        Assert.Equal("signed", Post(w, "btnDownload", "Download"))
+        Assert.Equal("signed", w.Post("btnDownload", "Download"))
         FollowTab(w, "EmployeeDocuments", id, "Contract", "Edit")
-        Assert.Contains("Document details saved successfully.", Post(w, "txtDocumentName", "Contract 2", "btnOK", "Save"))
+        Assert.Contains("Document details saved successfully.", w.Post("txtDocumentName", "Contract 2", "btnOK", "Save"))
         FollowTab(w, "EmployeeDocuments", id, "Contract 2", "Delete")
-        Assert.Contains("Document Deleted successfully.", Post(w, "btnOK", "Delete"))
+        Assert.Contains("Document Deleted successfully.", w.Post("btnOK", "Delete"))
         Assert.DoesNotContain("contract.txt", w.Get("EmployeeDocuments.aspx?EmployeeId=" & id))
         w.Get("EmployeeAuditLog.aspx?EmployeeId=" & id)
         Assert.Matches("Document Contract 2 deleted.*Document Contract 2 saved.*Document Contract saved", w.Html)
@@ -180,46 +152,47 @@ Public Class EmployeesTests
 
     <Fact>
     Public Sub PayslipIsUploadedAsPdfOnlyListedDownloadedAndDeleted()
-        Dim w = Web.Admin(), id = AddEmployee(w, Unique("E"), "Dan Pay")
+        Dim w = Web.Admin(), id = AddEmployee(w, Web.Unique("E"), "Dan Pay")
         w.Get("/AddEdit/employee/EmployeePayslipUpload.aspx?EmployeeId=" & id)
         Dim month = {"drpPayslipMonth", "3", "drpPayslipYear", "2025"}
-        Upload(w, "fileUpload", "march.doc", "%PDF-1", month.Concat({"txtPayslipName", "March", "btnOK", "Upload"}).ToArray())
+        w.Upload("fileUpload", "march.doc", Encoding.ASCII.GetBytes("%PDF-1"), month.Concat({"txtPayslipName", "March", "btnOK", "Upload"}).ToArray())
         Assert.Contains("Select only .pdf files", w.Html)
-        Upload(w, "fileUpload", "march.pdf", "%PDF-1", month.Concat({"txtPayslipName", "March", "btnOK", "Upload"}).ToArray())
+        w.Upload("fileUpload", "march.pdf", Encoding.ASCII.GetBytes("%PDF-1"), month.Concat({"txtPayslipName", "March", "btnOK", "Upload"}).ToArray())
         Assert.Contains("Payslip uploaded.", w.Html)
-        Assert.Equal("%PDF-1", Post(w, month.Concat({"btnDownload", "Download"}).ToArray()))
+        Assert.Equal("%PDF-1", w.Post(month.Concat({"btnDownload", "Download"}).ToArray()))
         w.Get("EmployeePayslipUpload.aspx?EmployeeId=" & id)
-        Assert.Contains("Payslip not found.", Post(w, "drpPayslipMonth", "4", "drpPayslipYear", "2025", "btnDownload", "Download"))
+        Assert.Contains("Payslip not found.", w.Post("drpPayslipMonth", "4", "drpPayslipYear", "2025", "btnDownload", "Download"))
         w.Get("EmployeePayslipDocuments.aspx?EmployeeId=" & id)
-        Post(w, "drpPayslipYear", "2025", "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpPayslipYear")
+        w.Post("drpPayslipYear", "2025", "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpPayslipYear")
         Assert.Contains("<td>March</td><td>2025-03-01</td><td>march.pdf</td>", w.Html)
-        Post(w, "btnAdd", "Add")
-        Upload(w, "docFileUpload", "again.pdf", "%PDF-2", month.Concat({"txtDocumentName", "Again", "btnOK", "Add"}).ToArray())
+        w.Post("btnAdd", "Add")
+        w.Upload("docFileUpload", "again.pdf", Encoding.ASCII.GetBytes("%PDF-2"), month.Concat({"txtDocumentName", "Again", "btnOK", "Add"}).ToArray())
         Assert.Contains("Payslip already exists for selected month and year.", w.Html)
         FollowTab(w, "EmployeePayslipDocuments", id, "March", "Edit")
         Assert.Matches("selected=""selected"" value=""3"">March", w.Html)
-        Assert.Equal("%PDF-1", Post(w, "btnDownload", "Download"))
+        Assert.Equal("%PDF-1", w.Post("btnDownload", "Download"))
         FollowTab(w, "EmployeePayslipDocuments", id, "March", "Delete")
-        Assert.Contains("Document Deleted successfully.", Post(w, "btnOK", "Delete"))
+        Assert.Contains("Document Deleted successfully.", w.Post("btnOK", "Delete"))
         w.Get("EmployeePayslipUpload.aspx?EmployeeId=" & id)
-        Assert.Contains("Payslip not found.", Post(w, month.Concat({"btnDownload", "Download"}).ToArray()))
+        Assert.Contains("Payslip not found.", w.Post(month.Concat({"btnDownload", "Download"}).ToArray()))
     End Sub
 
     <Fact>
     Public Sub EmployeeIsMadeHeadOfADepartmentAndRemoved()
-        Dim w = Web.Admin(), code = Unique("E")
+        Dim w = Web.Admin(), code = Web.Unique("E")
         AddEmployee(w, code, "Eve Head")
         w.Get("/Departments.aspx")
-        Post(w, "drpCompny", Opt(w, "drpCompny", Co), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
+        w.Post("drpCompny", Opt(w, "drpCompny", Co), "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
         w.Get(WebUtility.HtmlDecode(Regex.Match(w.Html, "href='([^']*AddEditDepartmentHeads[^']*Name=" & Dept & ")'").Groups(1).Value))
-        Post(w, "btnOK", "Add Heads")
-        Post(w, "txtId", code, "btnGo", "Go")
-        Assert.Contains("Please select atleast one employee", Post(w, "btnOK", "Make Heads"))
-        Assert.Contains("Department heads added.", Post(w, "Dg_Employees", "0", "btnOK", "Make Heads"))
-        Post(w, "btnBack", "Back")
+        w.Post("btnOK", "Add Heads")
+        w.Post("txtId", code, "btnGo", "Go")
+        Assert.Contains("Please select atleast one employee", w.Post("btnOK", "Make Heads"))
+        Assert.Contains("Department heads added.", w.Post("Dg_Employees", "0", "btnOK", "Make Heads"))
+        w.Post("btnBack", "Back")
         Assert.Contains("<td>" & code & "</td><td>Eve Head</td>", w.Html)
         w.Post("__EVENTTARGET", "ctl00$ContentPlaceHolder1$grid1", "__EVENTARGUMENT", "d0")
         Assert.DoesNotContain(code, w.Html)
+        Assert.Contains("<th>Employee Id</th><th>Name</th>", w.Html)
     End Sub
 
 End Class

@@ -240,6 +240,7 @@ Public Class EssTests
         Assert.Contains($"<td>10-Jun-{Y} 09:05:00</td><td>ESS1</td><td>Asha Rao</td><td>IN</td>", w.Html)
         w.Post("txt_FromDate", $"{Y}/07/01", "txt_ToDate", $"{Y}/07/31", "btnGo", "Go")
         Assert.DoesNotContain("ESS1", w.Html)
+        Assert.Contains("No Records Found", w.Html)
     End Sub
 
     <Fact>

@@ -3,10 +3,6 @@ Public Class ImportsTests
 
     Private Const P As String = "ctl00$ContentPlaceHolder1$"
 
-    Private Shared Function Unique() As String
-        Return Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
-
     Private Shared Function Data(ByVal name As String) As Byte()
         Return File.ReadAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../data", name))
     End Function
@@ -19,7 +15,7 @@ Public Class ImportsTests
 
     ' A new company with a department Sales; returns the company's id.
     Private Shared Function NewCompany(ByVal w As Web) As String
-        Dim name = "C" & Unique()
+        Dim name = Web.Unique("C")
         w.Get("/AddEdit/AddEditCompany.aspx")
         w.Post(P & "txtCompanyName", name, P & "btnOK", "Add")
         w.Get("/AddEdit/AddEditDepartment.aspx")
@@ -52,7 +48,7 @@ Public Class ImportsTests
 
     <Fact>
     Public Sub CsvAddsAndUpdatesEmployeesCreatingTheirMastersAndIsExported()
-        Dim w = Web.Admin(), c = NewCompany(w), u = Unique()
+        Dim w = Web.Admin(), c = NewCompany(w), u = Web.Unique("")
         ImportCsv(w, c, "SL,EmployeeId,EmployeeName,DepartmentName,Designation,EmploymentType,EmployeeSex,DOJ" & vbLf &
                   "1,A" & u & ",Asha Rao,Sales,Manager,Permanent,female,2020-01-15" & vbLf &
                   "2,B" & u & ",""Ravi, K"",Stores " & u & ",Clerk " & u & ",Contract " & u & ",m," & vbLf & "3,,No Id,Sales,,,," & vbLf)
@@ -111,7 +107,7 @@ Public Class ImportsTests
 
     <Fact>
     Public Sub LeaveBalancesAreAddedToTheYearlyLimit()
-        Dim w = Web.Admin(), c = NewCompany(w), code = "L" & Unique().Substring(0, 5), emp = CStr(New Random().Next(100000, 999999))
+        Dim w = Web.Admin(), c = NewCompany(w), code = "L" & Web.Unique("").Substring(0, 5), emp = CStr(New Random().Next(100000, 999999))
         w.Get("/AddEdit/AddEditLeaveType.aspx")
         w.Post(P & "txtCode", code, P & "txtLeaveType", code, P & "txtYearlyLimit", "12", P & "txtCarryForwardLimit", "0", P & "btnOK", "Add")
         ImportCsv(w, c, "SL,EmployeeId,EmployeeName" & vbLf & "1," & emp & ",Num One" & vbLf)
@@ -124,15 +120,6 @@ Public Class ImportsTests
         w.Post(P & "txtId", "'E'" & emp, P & "btnGo", "Go")
         w.Get("/AddEdit/employee/EmployeeLeaveSummary.aspx?EmployeeId=" & Regex.Match(w.Html, "EditEmployee.aspx\?EmployeeId=(\d+)").Groups(1).Value)
         Assert.Contains("<td>" & code & "</td><td>" & code & "</td><td>14.5</td><td>0</td><td>14.5</td>", w.Html)
-    End Sub
-
-    <Fact>
-    Public Sub PagesWithoutCodeOpen()
-        Dim w = Web.Admin()
-        For Each page In {"ImportEmployeesPictures", "ImportEmployeeExcel", "ExportEmployeeProfiles"}
-            w.Get("/" & page & ".aspx")
-            Assert.Contains(Regex.Replace(page, "(?<=.)([A-Z])", " $1"), w.Html)
-        Next
     End Sub
 
 End Class

@@ -1,21 +1,10 @@
 ''' <summary>The master pages, reached from the main menu: add, list, edit and delete, and the rules they check.</summary>
 Public Class MastersTests
 
-    ''' <summary>The posted name of the field or button whose id is id.</summary>
-    Private Shared Function N(ByVal w As Web, ByVal id As String) As String
-        Dim m = Regex.Match(w.Html, "name=""((?:[^""]*\$)?" & id & ")""")
-        Return If(m.Success, m.Groups(1).Value, id)
-    End Function
-
     ''' <summary>Clicks a button with the fields given by id and value.</summary>
     Private Shared Sub Click(ByVal w As Web, ByVal button As String, ByVal ParamArray pairs() As String)
-        Dim p As New List(Of String)
-        For i = 0 To pairs.Length - 1 Step 2
-            p.Add(N(w, pairs(i))) : p.Add(pairs(i + 1))
-        Next
-        Dim b = N(w, button)
-        p.Add(b) : p.Add(Regex.Match(w.Html, "name=""" & Regex.Escape(b) & """[^>]*value=""([^""]*)""").Groups(1).Value)
-        w.Post(p.ToArray())
+        Dim b = w.FullName(button)
+        w.Post(pairs.Concat({b, Regex.Match(w.Html, "name=""" & Regex.Escape(b) & """[^>]*value=""([^""]*)""").Groups(1).Value}).ToArray())
     End Sub
 
     ''' <summary>Chooses a Main menu item and opens the page it puts in the frame.</summary>
@@ -27,28 +16,18 @@ Public Class MastersTests
         Return w
     End Function
 
-    ''' <summary>Follows the link called text in the grid row that shows cell.</summary>
-    Private Shared Sub Follow(ByVal w As Web, ByVal cell As String, ByVal text As String)
-        Dim row = Regex.Matches(w.Html, "<tr>.*?</tr>", RegexOptions.Singleline).Cast(Of Match)().First(Function(m) m.Value.Contains(">" & cell & "<")).Value
-        w.Get(WebUtility.HtmlDecode(Regex.Match(row, "href='([^']*)'>" & text & "<").Groups(1).Value))
-    End Sub
-
-    Private Shared Function NewName() As String
-        Return "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
-
     ''' <summary>Adds a record from its list (reached from the menu) by the Add button, finds it, renames it by Edit and deletes it by Delete; a * in the other values stands for the name.</summary>
     Private Shared Function AddEditDelete(ByVal menu As String, ByVal box As String, ByVal ParamArray more() As String) As Web
-        Dim name = NewName(), w = Open(menu)
+        Dim name = Web.Unique("T"), w = Open(menu)
         Click(w, "btnAdd")
         Click(w, "btnOK", {box, name}.Concat(more.Select(Function(v) v.Replace("*", name))).ToArray())
         Assert.Contains("added successfully", w.Html)
         Click(w, "btnBack")
-        Follow(w, name, "Edit")
+        w.Follow(">" & name & "<", "Edit")
         Click(w, "btnOK", box, name & "x")
         Assert.Contains("saved successfully", w.Html)
         Click(w, "btnBack")
-        Follow(w, name & "x", "Delete")
+        w.Follow(">" & name & "x<", "Delete")
         Click(w, "btnOK")
         Assert.Contains("deleted successfully", w.Html)
         Click(w, "btnBack")
@@ -63,7 +42,7 @@ Public Class MastersTests
 
     ''' <summary>Adds a company through its add page; a leading "0" puts it first in the company lists.</summary>
     Private Shared Function AddCompany(ByVal w As Web, Optional ByVal name As String = Nothing) As String
-        name = If(name, "0" & NewName())
+        name = If(name, "0" & Web.Unique("T"))
         w.Get("/AddEdit/AddEditCompany.aspx")
         Click(w, "btnOK", "txtCompanyName", name)
         Return name
@@ -90,31 +69,31 @@ Public Class MastersTests
 
     <Fact>
     Public Sub CompanyWithLogoAndDocuments()
-        Dim name = NewName(), w = Open("Companies")
+        Dim name = Web.Unique("T"), w = Open("Companies")
         Click(w, "btnAdd")
         Click(w, "btnOK", "txtCompanyName", name, "txtDescription", "Head office")
         Assert.Contains("Company details added successfully.", w.Html)
         Click(w, "btnBack")
-        Follow(w, name, "Edit")
+        w.Follow(">" & name & "<", "Edit")
         Assert.Contains("noCompanyLogo.jpg", w.Html)
         Dim png As New MemoryStream
         Using b As New System.Drawing.Bitmap(4, 4)
             b.Save(png, System.Drawing.Imaging.ImageFormat.Png)
         End Using
-        w.Upload(N(w, "fileUploadImg"), "logo.png", png.ToArray(), N(w, "txtCompanyName"), name & "x", N(w, "btnOK"), "Save")
+        w.Upload("fileUploadImg", "logo.png", png.ToArray(), "txtCompanyName", name & "x", "btnOK", "Save")
         Assert.Contains("Company details saved successfully.", w.Html)
         Click(w, "btnBack")
-        Follow(w, name & "x", "Edit")
+        w.Follow(">" & name & "x<", "Edit")
         Assert.Contains("data:image/jpg;base64,", w.Html)
         Click(w, "btnBack")
-        Follow(w, name & "x", "Documents")
+        w.Follow(">" & name & "x<", "Documents")
         Dim docs = w.Url
         Click(w, "btnOK")
-        w.Upload(N(w, "docFileUpload"), "policy.txt", Text.Encoding.UTF8.GetBytes("leave policy"), N(w, "txtDocumentName"), "Policy", N(w, "txtDocumentDate"), "2026-01-05", N(w, "btnOK"), "Add")
+        w.Upload("docFileUpload", "policy.txt", Text.Encoding.UTF8.GetBytes("leave policy"), "txtDocumentName", "Policy", "txtDocumentDate", "2026-01-05", "btnOK", "Add")
         Assert.Contains("Document details added successfully.", w.Html)
         Click(w, "btnBack")
         Assert.Contains("05/Jan/2026", w.Html)
-        Follow(w, "Policy", "Edit")
+        w.Follow(">Policy<", "Edit")
         Click(w, "btnOK", "txtDocumentName", "Rules")
         Assert.Contains("Document details saved successfully.", w.Html)
         Click(w, "btnDownload")
@@ -123,8 +102,9 @@ Public Class MastersTests
         Dim del = Regex.Match(w.Html, "__doPostBack\('([^']*)','(d0)'\)")
         w.Post("__EVENTTARGET", del.Groups(1).Value, "__EVENTARGUMENT", del.Groups(2).Value)
         Assert.DoesNotContain("Rules", w.Html)
+        Assert.Contains("<th>Document</th><th>Date</th>", w.Html)
         Click(w, "btnBack")
-        Follow(w, name & "x", "Delete")
+        w.Follow(">" & name & "x<", "Delete")
         Click(w, "btnOK")
         Assert.Contains("Company deleted successfully.", w.Html)
     End Sub
@@ -149,17 +129,17 @@ Public Class MastersTests
     Public Sub FreezeAndUnfreezeAMonth()
         Dim w = Open("FreezeAttendance"), year = (Now.Year - 20 + New Random().Next(40)).ToString()
         Click(w, "btnAdd")
-        w.Post(N(w, "drpMonth"), "02", N(w, "drpYear"), year, "__EVENTTARGET", N(w, "drpMonth"))
+        w.Post("drpMonth", "02", "drpYear", year, "__EVENTTARGET", w.FullName("drpMonth"))
         Click(w, "btnOK", "drpDay", "15")
         Assert.Contains("Record details added successfully.", w.Html)
         Click(w, "btnBack")
-        Follow(w, year, "Edit")
+        w.Follow(">" & year & "<", "Edit")
         Assert.Contains("<option selected=""selected"" value=""15"">", w.Html)
         Click(w, "btnOK", "drpDay", "20")
         Assert.Contains("Record saved successfully.", w.Html)
         Click(w, "btnBack")
         Assert.Contains(">20<", w.Html)
-        Follow(w, year, "Delete")
+        w.Follow(">" & year & "<", "Delete")
         Click(w, "btnOK")
         Assert.Contains("Record deleted successfully.", w.Html)
         Click(w, "btnBack")
@@ -183,7 +163,7 @@ Public Class MastersTests
 
     <Fact>
     Public Sub DuplicatesAreRefused()
-        Dim w = Web.Admin(), company = AddCompany(w), name = NewName()
+        Dim w = Web.Admin(), company = AddCompany(w), name = Web.Unique("T")
         AddCompany(w, company)
         Assert.Contains("Error: Duplicate Company name.", w.Html)
         For Each expected In {"Department details added successfully.", "Error: Duplicate Department name."}
@@ -200,11 +180,11 @@ Public Class MastersTests
 
     <Fact>
     Public Sub RecordsInUseAreKept()
-        Dim w = Web.Admin(), company = AddCompany(w), group = NewName()
+        Dim w = Web.Admin(), company = AddCompany(w), group = Web.Unique("T")
         w.Get("/AddEdit/AddEditDepartment.aspx")
         Click(w, "btnOK", "txtDepartmentName", "Sales", "txtGrade", "1", "drpCompany", Pick(w, company))
         Open("Companies", w)
-        Follow(w, company, "Delete")
+        w.Follow(">" & company & "<", "Delete")
         Click(w, "btnOK")
         Assert.Contains("Records with this Company exist. Unable to delete.", w.Html)
         w.Get("/AddEdit/AddEditHolidayGroup.aspx")
@@ -213,11 +193,11 @@ Public Class MastersTests
         Click(w, "btnOK", "txtHolidayName", "Founders", "txtHolidayDate", "01/May/2026", "drpHolidayGroup", Pick(w, group))
         Assert.Contains("Holiday details added successfully.", w.Html)
         Open("HolidayGroups", w)
-        Follow(w, group, "Delete")
+        w.Follow(">" & group & "<", "Delete")
         Click(w, "btnOK")
         Assert.Contains("Holidays in this Holiday Group exist. Unable to delete.", w.Html)
         Click(w, "btnBack")
-        Follow(w, "General Holidays", "Delete")
+        w.Follow(">General Holidays<", "Delete")
         Assert.Contains("Cannot edit/delete this default group.", w.Html)
     End Sub
 

@@ -3,9 +3,7 @@ Public Class SiteTests
 
     <Fact>
     Public Sub WrongPasswordIsRefused()
-        Dim w As New Web
-        w.Get("Default.aspx")
-        w.Post("txtLogin", "Admin", "txtPassword", "nope", "btnLogin", "Login")
+        Dim w = Web.Login("Admin", "nope")
         Assert.Contains("Invalid Login Details", w.Html)
         Assert.DoesNotContain("Please Update your license key", w.Html)
     End Sub

@@ -69,23 +69,38 @@ Public Class Web
         Return If(m.Success, WebUtility.HtmlDecode(m.Groups(2).Value & m.Groups(3).Value), Nothing)
     End Function
 
-    ''' <summary>Posts the current form back with the given name/value pairs over its fields (a button's name and value click it; "__EVENTTARGET" raises a postback event).</summary>
-    Public Function Post(ByVal ParamArray pairs() As String) As String
+    ''' <summary>The full name the current page's form gives the control whose id is id (id itself when it is a name already, or no name ends so).</summary>
+    Public Function FullName(ByVal id As String) As String
+        Dim names = Regex.Matches(Html, "name=""([^""]+)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
+        Return If(names.Contains(id), id, If(names.FirstOrDefault(Function(n) n.EndsWith("$" & id)), id))
+    End Function
+
+    ''' <summary>The form's fields with the pairs over them: a control's id stands for its full name, and a value "=text" picks the option shown as text.</summary>
+    Private Function FieldsWith(ByVal pairs() As String) As Dictionary(Of String, String)
         Dim f = Fields()
         For i = 0 To pairs.Length - 1 Step 2
-            f(pairs(i)) = pairs(i + 1)
+            Dim name = FullName(pairs(i)), value = pairs(i + 1)
+            If value IsNot Nothing AndAlso value.StartsWith("=") Then
+                Dim sel = Regex.Match(Html, "<select[^>]*name=""" & Regex.Escape(name) & """.*?</select>", RegexOptions.Singleline).Value
+                value = Regex.Match(sel, "value=""([^""]*)"">" & value.Substring(1) & "<").Groups(1).Value
+            End If
+            f(name) = value
         Next
+        Return f
+    End Function
+
+    ''' <summary>Posts the current form back with the given pairs over its fields, as FieldsWith takes them (a button's id and value click it; "__EVENTTARGET" raises a postback event).</summary>
+    Public Function Post(ByVal ParamArray pairs() As String) As String
+        Dim f = FieldsWith(pairs)
         Dim action = Attr(Regex.Match(Html, "<form\b[^>]*>", RegexOptions.IgnoreCase).Value, "action")
         Dim body = String.Join("&", f.Select(Function(kv) WebUtility.UrlEncode(kv.Key) & "=" & WebUtility.UrlEncode(If(kv.Value, ""))))
         Return Send(action, Text.Encoding.UTF8.GetBytes(body), "application/x-www-form-urlencoded")
     End Function
 
-    ''' <summary>Posts the current form as multipart/form-data with one file in the named upload field.</summary>
+    ''' <summary>Posts the current form as multipart/form-data with one file in the upload field (its name or id), the pairs as Post takes them.</summary>
     Public Function Upload(ByVal fileField As String, ByVal fileName As String, ByVal content As Byte(), ByVal ParamArray pairs() As String) As String
-        Dim f = Fields()
-        For i = 0 To pairs.Length - 1 Step 2
-            f(pairs(i)) = pairs(i + 1)
-        Next
+        Dim f = FieldsWith(pairs)
+        fileField = FullName(fileField)
         Dim b = "----testboundary" & Guid.NewGuid().ToString("N")
         Dim ms As New MemoryStream
         Dim put = Sub(s As String) ms.Write(Text.Encoding.UTF8.GetBytes(s), 0, Text.Encoding.UTF8.GetByteCount(s))
@@ -99,12 +114,28 @@ Public Class Web
         Return Send(action, ms.ToArray(), "multipart/form-data; boundary=" & b)
     End Function
 
-    ''' <summary>A new client logged in as the seed admin.</summary>
-    Public Shared Function Admin() As Web
+    ''' <summary>Follows the link called text in the first grid row that matches the pattern row.</summary>
+    Public Sub Follow(ByVal row As String, ByVal text As String)
+        Dim r = Regex.Matches(Html, "<tr>.*?</tr>", RegexOptions.Singleline).Cast(Of Match)().First(Function(m) Regex.IsMatch(m.Value, row)).Value
+        [Get](WebUtility.HtmlDecode(Regex.Match(r, "href=[""']([^""']*)[""']>" & text & "<").Groups(1).Value))
+    End Sub
+
+    ''' <summary>A new client that has sent the login page a system user's name and password.</summary>
+    Public Shared Function Login(ByVal user As String, ByVal password As String) As Web
         Dim w As New Web
         w.Get("Default.aspx")
-        w.Post("txtLogin", "Admin", "txtPassword", "admin123", "btnLogin", "Login")
+        w.Post("txtLogin", user, "txtPassword", password, "btnLogin", "Login")
         Return w
+    End Function
+
+    ''' <summary>A new client logged in as the seed admin.</summary>
+    Public Shared Function Admin() As Web
+        Return Login("Admin", "admin123")
+    End Function
+
+    ''' <summary>prefix and eight characters of a new Guid.</summary>
+    Public Shared Function Unique(ByVal prefix As String) As String
+        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
     End Function
 
 End Class
