@@ -104,6 +104,16 @@ Public Class DBConfigTests
     End Sub
 
     <Fact>
+    Public Sub TestConnectionToSqlServerFailsAndTheFormStays()
+        OnUiThread(Sub(form)
+                       FillMySql(form, "attendance")
+                       form.cmbDatabaseType.Text = "MS SQL Server"
+                       Assert.Equal("Database connection Status: Failed", MessageAfterClick(form.btnTestConnection))
+                       Assert.True(form.Visible)
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AccessTakesAPathAndNoDatabaseName()
         OnUiThread(Sub(form)
                        form.cmbDatabaseType.SelectedItem = "MS Access"

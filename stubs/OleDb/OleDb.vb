@@ -4,7 +4,7 @@ Imports System.IO
 Imports ExcelDataReader
 Imports Microsoft.VisualBasic.FileIO
 
-Namespace System.Data.OleDb
+Namespace Global.System.Data.OleDb
 
     Public Class OleDbConnectionStringBuilder
         Inherits DbConnectionStringBuilder
@@ -35,7 +35,14 @@ Namespace System.Data.OleDb
             Me.ConnectionString = connectionString
         End Sub
 
+        ' As the provider does on opening: only Jet/ACE is stood in for, and the Data Source (a workbook, a text folder or an Access file) must exist.
         Public Sub Open()
+            Dim b As New DbConnectionStringBuilder With {.ConnectionString = ConnectionString}
+            Dim provider As String = b("Provider"), source As String = b("Data Source")
+            If Not provider.StartsWith("Microsoft.Jet.OLEDB.", StringComparison.OrdinalIgnoreCase) AndAlso Not provider.StartsWith("Microsoft.ACE.OLEDB.", StringComparison.OrdinalIgnoreCase) Then
+                Throw New InvalidOperationException("The '" & provider & "' provider is not registered on the local machine.")
+            End If
+            If Not File.Exists(source) AndAlso Not Directory.Exists(source) Then Throw New FileNotFoundException("Could not find file '" & source & "'.")
         End Sub
 
         Public Sub Close()
