@@ -65,7 +65,7 @@ Public Class RecordsTests
         Return Regex.Match(w.Html, "EditEmployee.aspx\?EmployeeId=(\d+)").Groups(1).Value
     End Function
 
-    ' Ticks the rows of the employees whose code holds Tag on AddPunchRecord or AddODRecord and clicks Add with the fields.
+    ' Ticks the rows of the employees whose code holds Tag on AddPunchRecord, AddODRecord or AddLeaveRecord and clicks Add with the fields.
     Private Shared Sub AddForTagged(ByVal w As Web, ByVal page As String, ByVal rows As String, ByVal ParamArray pairs() As String)
         w.Get("/AddEdit/" & page & ".aspx")
         Post(w, "txtId", Tag, "btnGo", "Go")
@@ -99,7 +99,7 @@ Public Class RecordsTests
 
     <Fact>
     Public Sub LeaveIsAddedFromTheEmployeeTabEditedAndDeleted()
-        Dim w = AddFrom("/LeaveRecords.aspx", "/AddEdit/AddEditLeaveRecord.aspx")
+        Dim w = Web.Admin()
         w.Get("/AddEdit/employee/EmployeeLeaveRecords.aspx?EmployeeId=" & BobId)
         w.Get(WebUtility.HtmlDecode(Regex.Match(w.Html, "href='([^']*)'>Add<").Groups(1).Value))
         Post(w, "txtFromDate", Year & "-04-06", "txtToDate", Year & "-04-07", "drpLeaveType", "=" & Leave, "txtReason", "trip", "btnOK", "Add")
@@ -111,6 +111,24 @@ Public Class RecordsTests
         Assert.Contains(">Name " & Bob & "<", w.Html)
         EditThenDelete(w, Year & "-04-06", Year & "-04-06<.*?1/2 Day</td><td>Approved<", "Leave details saved successfully.", "Leave Deleted successfully.",
             "drpValue", "1/2 Day", "drpLeaveStatus", "Approved")
+    End Sub
+
+    <Fact>
+    Public Sub LeaveIsAddedFromTheListForSelectedEmployeesAndCountedInTheirSummaries()
+        Dim w = AddFrom("/LeaveRecords.aspx", "/AddEdit/AddLeaveRecord.aspx"), code = "M" & Tag
+        Post(w, "btnOK", "Add")
+        Assert.Contains("Please select Employee first", w.Html)
+        w.Get("/AddEdit/AddEditLeaveType.aspx")
+        Post(w, "txtCode", code, "txtLeaveType", "Leave " & code, "txtYearlyLimit", "10", "txtCarryForwardLimit", "0", "btnOK", "Add")
+        AddForTagged(w, "AddLeaveRecord", "0,1", "txtFromDate", Year & "-03-02", "txtToDate", Year & "-03-03", "drpLeaveType", "=" & code, "drpLeaveStatus", "Approved")
+        Assert.Contains("Leave details added successfully.", w.Html)
+        w.Get("/LeaveRecords.aspx")
+        Post(w, "txtId", Tag, "btnGo", "Go")
+        Assert.Equal(2, Rows(w, "<td>" & Year & "-03-02</td><td>" & Year & "-03-03</td><td>Leave " & code & "</td>"))
+        For Each id In {AnnId, BobId}
+            w.Get("/AddEdit/employee/EmployeeLeaveSummary.aspx?EmployeeId=" & id)
+            Assert.Matches(code & "<.*>10<.*>2<.*>8<", w.Html)
+        Next
     End Sub
 
     <Fact>

@@ -276,7 +276,7 @@ Public Partial Class Admin
             Response.Redirect("~/AddEdit/AddEditfreezeattendance.aspx")
 
         ElseIf url.Contains("leaverecords.aspx") Then
-            Response.Redirect("~/AddEdit/AddEditLeaveRecord.aspx")
+            Response.Redirect("~/AddEdit/AddLeaveRecord.aspx")
 
         ElseIf url.Contains("odrecords.aspx") Then
             Response.Redirect("~/AddEdit/AddODRecord.aspx")
