@@ -9,67 +9,49 @@ Public Class RecordsTests
     Shared Sub New()
         Dim w = Web.Admin()
         w.Get("/AddEdit/AddEditCompany.aspx")
-        Post(w, "txtCompanyName", "Co" & Tag, "btnOK", "Add")
+        w.Post("txtCompanyName", "Co" & Tag, "btnOK", "Add")
         w.Get("/AddEdit/AddEditDepartment.aspx")
-        Post(w, "drpCompany", "=Co" & Tag, "txtDepartmentName", "Dept" & Tag, "txtGrade", "1", "btnOK", "Add")
+        w.Post("drpCompany", "=Co" & Tag, "txtDepartmentName", "Dept" & Tag, "txtGrade", "1", "btnOK", "Add")
         w.Get("/AddEdit/AddEditDesignation.aspx")
-        Post(w, "txtDesignation", "Des" & Tag, "txtGrade", "1", "btnOK", "Add")
+        w.Post("txtDesignation", "Des" & Tag, "txtGrade", "1", "btnOK", "Add")
         w.Get("/AddEdit/AddEditEmploymentType.aspx")
-        Post(w, "txtEmploymentType", "Emp" & Tag, "btnOK", "Add")
+        w.Post("txtEmploymentType", "Emp" & Tag, "btnOK", "Add")
         w.Get("/AddEdit/AddEditLeaveType.aspx")
-        Post(w, "txtCode", Leave, "txtLeaveType", "Leave " & Tag, "txtYearlyLimit", "10", "txtCarryForwardLimit", "0", "btnOK", "Add")
+        w.Post("txtCode", Leave, "txtLeaveType", "Leave " & Tag, "txtYearlyLimit", "10", "txtCarryForwardLimit", "0", "btnOK", "Add")
         w.Get("/AddEdit/AddEditDevice.aspx")
-        Post(w, "txtDeviceName", Device, "txtSerialNumber", Device, "btnOK", "Add")
+        w.Post("txtDeviceName", Device, "txtSerialNumber", Device, "btnOK", "Add")
         AnnId = AddEmployee(w, Ann) : BobId = AddEmployee(w, Bob)
-    End Sub
-
-    ' Posts the form with each control id replaced by the full name the page gives it; a value "=text" picks the option shown as text.
-    Private Shared Function Post(ByVal w As Web, ByVal ParamArray pairs() As String) As String
-        Dim names = Regex.Matches(w.Html, "name=""([^""]+)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
-        For i = 0 To pairs.Length - 1 Step 2
-            Dim id = pairs(i)
-            pairs(i) = If(names.FirstOrDefault(Function(n) n = id OrElse n.EndsWith("$" & id)), id)
-            Dim sel = Regex.Match(w.Html, "<select[^>]*name=""" & Regex.Escape(pairs(i)) & """.*?</select>", RegexOptions.Singleline).Value
-            If pairs(i + 1).StartsWith("=") Then pairs(i + 1) = Regex.Match(sel, "value=""([^""]*)"">" & pairs(i + 1).Substring(1) & "<").Groups(1).Value
-        Next
-        Return w.Post(pairs)
-    End Function
-
-    ' Opens the link called text in the first grid row that matches the pattern row.
-    Private Shared Sub Follow(ByVal w As Web, ByVal row As String, ByVal text As String)
-        Dim m = Regex.Match(w.Html, "<tr>(?:(?!</tr>).)*?" & row & "(?:(?!</tr>).)*?href='([^']*)'>" & text & "<")
-        w.Get(WebUtility.HtmlDecode(m.Groups(1).Value))
     End Sub
 
     ' Edits the record of the list row matching row with the pairs, sees the list show edited, then deletes it and sees it gone.
     Private Shared Sub EditThenDelete(ByVal w As Web, ByVal row As String, ByVal edited As String, ByVal saved As String, ByVal deleted As String, ByVal ParamArray pairs() As String)
-        Follow(w, row, "Edit")
-        Post(w, pairs.Concat({"btnOK", "Save"}).ToArray())
+        w.Follow(row, "Edit")
+        w.Post(pairs.Concat({"btnOK", "Save"}).ToArray())
         Assert.Contains(saved, w.Html)
-        Post(w, "btnBack", "Back")
+        w.Post("btnBack", "Back")
         Assert.Matches(edited, w.Html)
-        Follow(w, edited, "Delete")
-        Post(w, "btnOK", "Delete")
+        w.Follow(edited, "Delete")
+        w.Post("btnOK", "Delete")
         Assert.Contains(deleted, w.Html)
-        Post(w, "btnBack", "Back")
+        w.Post("btnBack", "Back")
         Assert.DoesNotMatch(edited, w.Html)
     End Sub
 
     Private Shared Function AddEmployee(ByVal w As Web, ByVal code As String) As String
         w.Get("/AddEdit/employee/Addemployee.aspx")
-        Post(w, "drpCompny", "=Co" & Tag, "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
-        Post(w, "txtEmployeeId", code, "txtEmployeeName", "Name " & code, "drpDepartment", "=Dept" & Tag,
+        w.Post("drpCompny", "=Co" & Tag, "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
+        w.Post("txtEmployeeId", code, "txtEmployeeName", "Name " & code, "drpDepartment", "=Dept" & Tag,
              "drpDesignation", "=Des" & Tag, "drpEmployment", "=Emp" & Tag, "txtDOJ", "2024-02-03", "btnOK", "Save")
         w.Get("/EmployeeList.aspx")
-        Post(w, "txtId", "'E'" & code, "btnGo", "Go")
+        w.Post("txtId", "'E'" & code, "btnGo", "Go")
         Return Regex.Match(w.Html, "EditEmployee.aspx\?EmployeeId=(\d+)").Groups(1).Value
     End Function
 
     ' Ticks the rows of the employees whose code holds Tag on AddPunchRecord, AddODRecord or AddLeaveRecord and clicks Add with the fields.
     Private Shared Sub AddForTagged(ByVal w As Web, ByVal page As String, ByVal rows As String, ByVal ParamArray pairs() As String)
         w.Get("/AddEdit/" & page & ".aspx")
-        Post(w, "txtId", Tag, "btnGo", "Go")
-        Post(w, {"Dg_Employees", rows, "btnOK", "Add"}.Concat(pairs).ToArray())
+        w.Post("txtId", Tag, "btnGo", "Go")
+        w.Post({"Dg_Employees", rows, "btnOK", "Add"}.Concat(pairs).ToArray())
     End Sub
 
     Private Shared Function Rows(ByVal w As Web, ByVal text As String) As Integer
@@ -80,7 +62,7 @@ Public Class RecordsTests
     Private Shared Function AddFrom(ByVal list As String, ByVal add As String) As Web
         Dim w = Web.Admin()
         w.Get(list)
-        Post(w, "btnAdd", "Add")
+        w.Post("btnAdd", "Add")
         Assert.EndsWith(add, w.Url)
         Return w
     End Function
@@ -91,7 +73,7 @@ Public Class RecordsTests
         AddForTagged(w, "AddPunchRecord", "0", "drpDeviceName", "=" & Device, "txtLogDate", "2025-06-02 09:15", "txtCode", "IN")
         Assert.Contains("Punch details added successfully.", w.Html)
         w.Get("/PunchRecords.aspx")
-        Post(w, "txtId", Ann, "txtFrom", "2025-06-01 00:00", "txtTo", "2025-06-30 00:00", "btnGo", "Go")
+        w.Post("txtId", Ann, "txtFrom", "2025-06-01 00:00", "txtTo", "2025-06-30 00:00", "btnGo", "Go")
         Assert.Matches(Ann & "<.*Name " & Ann & "<.*09:15:00<.*IN<.*" & Device & "<.*Yes<", w.Html)
         w.Get("/AddEdit/employee/EmployeePunchRecords.aspx?EmployeeId=" & AnnId & "&EmpPunchFromDate=2025-06-01&EmpPunchToDate=2025-06-30&EmpPunchLogType=Manual")
         EditThenDelete(w, "09:15:00", "09:45:00", "Punch details saved successfully.", "Record deleted successfully.", "txtLogDate", "2025-06-02 09:45")
@@ -102,12 +84,12 @@ Public Class RecordsTests
         Dim w = Web.Admin()
         w.Get("/AddEdit/employee/EmployeeLeaveRecords.aspx?EmployeeId=" & BobId)
         w.Get(WebUtility.HtmlDecode(Regex.Match(w.Html, "href='([^']*)'>Add<").Groups(1).Value))
-        Post(w, "txtFromDate", Year & "-04-06", "txtToDate", Year & "-04-07", "drpLeaveType", "=" & Leave, "txtReason", "trip", "btnOK", "Add")
+        w.Post("txtFromDate", Year & "-04-06", "txtToDate", Year & "-04-07", "drpLeaveType", "=" & Leave, "txtReason", "trip", "btnOK", "Add")
         Assert.Contains("Leave details added successfully.", w.Html)
-        Post(w, "btnBack", "Back")
+        w.Post("btnBack", "Back")
         Assert.Matches(Year & "-04-06<.*" & Year & "-04-07<.*Leave " & Tag & "<.*Full Day<.*Applied<", w.Html)
         w.Get("/LeaveRecords.aspx")
-        Post(w, "txtId", Bob, "btnGo", "Go")
+        w.Post("txtId", Bob, "btnGo", "Go")
         Assert.Contains(">Name " & Bob & "<", w.Html)
         EditThenDelete(w, Year & "-04-06", Year & "-04-06<.*?1/2 Day</td><td>Approved<", "Leave details saved successfully.", "Leave Deleted successfully.",
             "drpValue", "1/2 Day", "drpLeaveStatus", "Approved")
@@ -116,14 +98,14 @@ Public Class RecordsTests
     <Fact>
     Public Sub LeaveIsAddedFromTheListForSelectedEmployeesAndCountedInTheirSummaries()
         Dim w = AddFrom("/LeaveRecords.aspx", "/AddEdit/AddLeaveRecord.aspx"), code = "M" & Tag
-        Post(w, "btnOK", "Add")
+        w.Post("btnOK", "Add")
         Assert.Contains("Please select Employee first", w.Html)
         w.Get("/AddEdit/AddEditLeaveType.aspx")
-        Post(w, "txtCode", code, "txtLeaveType", "Leave " & code, "txtYearlyLimit", "10", "txtCarryForwardLimit", "0", "btnOK", "Add")
+        w.Post("txtCode", code, "txtLeaveType", "Leave " & code, "txtYearlyLimit", "10", "txtCarryForwardLimit", "0", "btnOK", "Add")
         AddForTagged(w, "AddLeaveRecord", "0,1", "txtFromDate", Year & "-03-02", "txtToDate", Year & "-03-03", "drpLeaveType", "=" & code, "drpLeaveStatus", "Approved")
         Assert.Contains("Leave details added successfully.", w.Html)
         w.Get("/LeaveRecords.aspx")
-        Post(w, "txtId", Tag, "btnGo", "Go")
+        w.Post("txtId", Tag, "btnGo", "Go")
         Assert.Equal(2, Rows(w, "<td>" & Year & "-03-02</td><td>" & Year & "-03-03</td><td>Leave " & code & "</td>"))
         For Each id In {AnnId, BobId}
             w.Get("/AddEdit/employee/EmployeeLeaveSummary.aspx?EmployeeId=" & id)
@@ -135,23 +117,23 @@ Public Class RecordsTests
     Public Sub LeaveSummaryShowsTakenAndBalanceAndIsRecalculated()
         Dim w = Web.Admin(), summary = "/AddEdit/employee/EmployeeLeaveSummary.aspx?EmployeeId=" & AnnId
         w.Get("/AddEdit/AddEditLeaveRecord.aspx?EmployeeId=" & AnnId)
-        Post(w, "txtFromDate", Year & "-05-04", "txtToDate", Year & "-05-06", "drpLeaveType", "=" & Leave, "drpLeaveStatus", "Approved", "btnOK", "Add")
+        w.Post("txtFromDate", Year & "-05-04", "txtToDate", Year & "-05-06", "drpLeaveType", "=" & Leave, "drpLeaveStatus", "Approved", "btnOK", "Add")
         w.Get("/LeaveSummary.aspx")
-        Post(w, "txtId", Ann, "btnGo", "Go")
+        w.Post("txtId", Ann, "btnGo", "Go")
         Dim cell = Array.IndexOf(Regex.Matches(w.Html, "<th>([^<]*)</th>").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToArray(), Leave)
         Dim value = Function() Regex.Matches(Regex.Match(w.Html, "<tr><td>" & AnnId & "</td>.*?</tr>").Value, "<td>([^<]*)</td>")(cell).Groups(1).Value
         Assert.Equal("3", value())
-        Post(w, "rbtn_Leaves", "Balance")
+        w.Post("rbtn_Leaves", "Balance")
         Assert.Equal("7", value())
         w.Get(summary)
         Assert.Matches(Leave & "<.*>10<.*>3<.*>7<", w.Html)
         Dim grid = "ctl00$ContentPlaceHolder1$grid1", row = Regex.Match(w.Html, "<tr>(?:(?!</tr>).)*>" & Leave & "<.*?</tr>").Value
-        Post(w, "__EVENTTARGET", grid, "__EVENTARGUMENT", Regex.Match(row, "'(e\d+)'").Groups(1).Value)
-        Post(w, grid & "$3", "12", "__EVENTTARGET", grid, "__EVENTARGUMENT", Regex.Match(w.Html, "'(u\d+)'").Groups(1).Value)
+        w.Post("__EVENTTARGET", grid, "__EVENTARGUMENT", Regex.Match(row, "'(e\d+)'").Groups(1).Value)
+        w.Post(grid & "$3", "12", "__EVENTTARGET", grid, "__EVENTARGUMENT", Regex.Match(w.Html, "'(u\d+)'").Groups(1).Value)
         Assert.Matches(Leave & "<.*>12<.*>3<.*>9<", w.Html)
         w.Get("/AddEdit/employee/EmployeeLeaveRecords.aspx?EmployeeId=" & AnnId)
-        Follow(w, Year & "-05-04", "Edit")
-        Post(w, "drpValue", "1/2 Day", "btnOK", "Save")
+        w.Follow(Year & "-05-04", "Edit")
+        w.Post("drpValue", "1/2 Day", "btnOK", "Save")
         w.Get(summary)
         Assert.Matches(Leave & "<.*>12<.*>1.5<.*>10.5<", w.Html)
     End Sub
@@ -162,13 +144,13 @@ Public Class RecordsTests
         AddForTagged(w, "AddODRecord", "0,1", "txtFromDate", Year & "-02-09", "txtToDate", Year & "-02-10", "drpInTimeHr", "10", "drpOutTimeHr", "12", "drpOutTimeMin", "30", "txtReason", "client")
         Assert.Contains("OD details added successfully.", w.Html)
         w.Get("/ODRecords.aspx")
-        Post(w, "txtId", Tag, "drpMonth", "2", "btnGo", "Go")
+        w.Post("txtId", Tag, "drpMonth", "2", "btnGo", "Go")
         Assert.Equal(2, Rows(w, "<td>10:00</td><td>12:30</td><td>150</td><td>Applied</td>"))
-        Follow(w, Ann, "Approve/Reject")
-        Post(w, "drpOnDutyStatus", "Approved", "txtApprovedBy", "Boss", "btnOK", "Save")
+        w.Follow(Ann, "Approve/Reject")
+        w.Post("drpOnDutyStatus", "Approved", "txtApprovedBy", "Boss", "btnOK", "Save")
         Assert.Contains("Shift details saved successfully.", w.Html)
-        Post(w, "btnBack", "Back")
-        Post(w, "txtId", Tag, "drpMonth", "2", "drpOnDutyStatus", "Approved", "btnGo", "Go")
+        w.Post("btnBack", "Back")
+        w.Post("txtId", Tag, "drpMonth", "2", "drpOnDutyStatus", "Approved", "btnGo", "Go")
         Assert.Matches(Ann & "<.*Approved<.*Boss<", w.Html)
         Assert.DoesNotContain(Bob, w.Html)
         w.Get("/AddEdit/employee/EmployeeOnDutyRecords.aspx?EmployeeId=" & BobId & "&EmpODMonth=2&EmpODYear=" & Year)
@@ -184,7 +166,7 @@ Public Class RecordsTests
         Assert.Contains("Error: Duplicate Record.", w.Html)
         For Each days In {New String() {"-08-03", "-08-05"}, New String() {"-08-05", "-08-06"}}
             w.Get("/AddEdit/AddEditLeaveRecord.aspx?EmployeeId=" & BobId)
-            Post(w, "txtFromDate", Year & days(0), "txtToDate", Year & days(1), "btnOK", "Add")
+            w.Post("txtFromDate", Year & days(0), "txtToDate", Year & days(1), "btnOK", "Add")
         Next
         Assert.Contains("Error: Duplicate Record.", w.Html)
         For Each days In {New String() {"-09-03", "-09-05"}, New String() {"-09-01", "-09-03"}}
@@ -197,14 +179,14 @@ Public Class RecordsTests
     Public Sub WrongDatesAndTimesAndNoEmployeeAreRefused()
         Dim w = Web.Admin()
         w.Get("/AddEdit/AddEditLeaveRecord.aspx?EmployeeId=" & BobId)
-        Post(w, "txtFromDate", Year & "-10-05", "txtToDate", Year & "-10-04", "btnOK", "Add")
+        w.Post("txtFromDate", Year & "-10-05", "txtToDate", Year & "-10-04", "btnOK", "Add")
         Assert.Contains("From date of Leave cannot be greater than To Date.", w.Html)
-        Post(w, "txtFromDate", Year & "-12-31", "txtToDate", Year + 1 & "-01-01", "btnOK", "Add")
+        w.Post("txtFromDate", Year & "-12-31", "txtToDate", Year + 1 & "-01-01", "btnOK", "Add")
         Assert.Contains("Leaves cannot be applied across year.", w.Html)
         AddForTagged(w, "AddODRecord", "1", "txtFromDate", Year & "-10-05", "txtToDate", Year & "-10-05", "drpInTimeHr", "11", "drpOutTimeHr", "10")
         Assert.Contains("In time must be less than Out time.", w.Html)
         w.Get("/AddEdit/AddPunchRecord.aspx")
-        Post(w, "txtLogDate", "2025-07-02 08:00", "btnOK", "Add")
+        w.Post("txtLogDate", "2025-07-02 08:00", "btnOK", "Add")
         Assert.Contains("Please select Employee first", w.Html)
     End Sub
 
@@ -212,12 +194,12 @@ Public Class RecordsTests
     Public Sub FrozenMonthRefusesPunchLeaveAndOnDuty()
         Dim w = Web.Admin(), y = (Now.Year - 19).ToString()
         w.Get("/AddEdit/AddEditfreezeattendance.aspx")
-        Post(w, "drpMonth", "03", "drpYear", y, "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpMonth")
-        Post(w, "drpDay", "20", "btnOK", "Add")
+        w.Post("drpMonth", "03", "drpYear", y, "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpMonth")
+        w.Post("drpDay", "20", "btnOK", "Add")
         AddForTagged(w, "AddPunchRecord", "0", "txtLogDate", y & "-03-10 08:00")
         Assert.Contains("Can't add/edit punch record for the day 10/Mar/" & y & " as attendance is already freezed.", w.Html)
         w.Get("/AddEdit/AddEditLeaveRecord.aspx?EmployeeId=" & AnnId)
-        Post(w, "txtFromDate", y & "-03-19", "txtToDate", y & "-03-22", "btnOK", "Add")
+        w.Post("txtFromDate", y & "-03-19", "txtToDate", y & "-03-22", "btnOK", "Add")
         Assert.Contains("Can't add/edit Leave record for the day 19/Mar/" & y, w.Html)
         AddForTagged(w, "AddODRecord", "0", "txtFromDate", y & "-03-20", "txtToDate", y & "-03-20", "drpInTimeHr", "10", "drpOutTimeHr", "11")
         Assert.Contains("Can't add/edit OD record for the day 20/Mar/" & y, w.Html)
