@@ -21,9 +21,9 @@ Partial Class AddEdit_AddDeviceOperations
     Dim objBody As HtmlGenericControl = TryCast(Master.FindControl("body"), HtmlGenericControl)
     objBody.Attributes.Add("onLoad", "assignEventsToCheckboxes();")
 
-    ' This runs on every request, before any button handler, so the grid is rebound at page 1 and
-    ' then rebound again by the clicked handler.
-    btnFirst_Click(sender, e)
+    ' This runs on every request, before any button handler, so the grid is rebound at the current
+    ' page and then rebound again by the clicked handler.
+    If Not (IsPostBack) Then btnFirst_Click(sender, e) Else DoPaging()
     If Not (IsPostBack) Then
 
       ' Cleared only on first load, so selections left in session by an earlier visit do not carry
@@ -88,8 +88,8 @@ Partial Class AddEdit_AddDeviceOperations
     Dim page_size As Integer = Session("PageSize")
     '' Display the results.
     Dim start_row As Integer = page_size * (page_number - 1) + 1
-    If start_row > total_rows Then start_row = total_pages
-    lblPage.Text = "Displaying " & start_row & " to " & start_row - 1 + Dg_Devices.Rows.Count & " of " & total_rows & " records"
+    If start_row > total_rows Then start_row = 0
+    lblPage.Text = "Displaying " & start_row & " to " & Math.Max(start_row - 1 + Dg_Devices.Rows.Count, 0) & " of " & total_rows & " records"
     ' Update the buttons.
     btnFirst.Enabled = True
     btnPrev.Enabled = True
@@ -134,17 +134,15 @@ Partial Class AddEdit_AddDeviceOperations
     Catch Err
       pagesize = 100
     End Try
+    If pagesize = 0 Then pagesize = 100
     Session("PageSize") = pagesize
     ' The last argument returns the total record count, stored below as TotalRecords.
     objDevice.GetDeviceListWithPaging(DeviceDS, Device_Name, location, pagesize, page_number, total_pages)
 
-    ' With no matching records the grid is not rebound.
-    If total_pages > 0 Then
-
-      Dg_Devices.DataSource = DeviceDS
-      '' Say data has been bound
-      Dg_Devices.DataBind()
-    End If
+    ' The grid is bound even with no matching records, so it shows no rows.
+    Dg_Devices.DataSource = DeviceDS
+    '' Say data has been bound
+    Dg_Devices.DataBind()
     Session("TotalRecords") = total_pages
     ' Ceiling division, e.g. 250 records at 100 per page: 250 \ 100 = 2, and 250 > 200 makes 3.
     Dim pagecount As Integer = total_pages \ pagesize
