@@ -19,13 +19,13 @@ Public Class AddEdit_AddEditCompanyDocument
     Protected WithEvents btnBack As System.Web.UI.WebControls.Button
 
     Protected Sub btnBack_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnBack.Click
-        Response.Redirect("CompanyDocuments.aspx?Code=" + Request.QueryString("CompanyId") + "&Name=" + Request.QueryString("Name"))
+        Response.Redirect("CompanyDocuments.aspx?Code=" + HttpUtility.UrlEncode(Request.QueryString("CompanyId")) + "&Name=" + HttpUtility.UrlEncode(Request.QueryString("Name")))
     End Sub
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then
             btnOK.Text = "Add"
-            lblCompanyId.Text = Request.QueryString("CompanyId")
+            lblCompanyId.Text = HttpUtility.HtmlEncode(Request.QueryString("CompanyId"))
             lblCompanyDocumentId.Text = 0
             Dim sCompanyName As String = Request.QueryString("Name")
             Dim oMaster As New FenreNorLibrary.Masters
