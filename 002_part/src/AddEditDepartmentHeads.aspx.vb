@@ -2,16 +2,18 @@ Imports System.Web.UI
 
 Partial Public Class AddEdit_AddEditDepartmentHeads
     Inherits System.Web.UI.Page
-    Public Shared DepartmentId As Integer
+    Public DepartmentId As Integer
     Protected Sub RebindGrid(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        If Request.QueryString("Code") IsNot Nothing Then
+            Try
+                DepartmentId = CInt(Request.QueryString("Code"))
+
+            Catch ex As Exception
+                DepartmentId = 0
+            End Try
+        End If
         If Page.IsPostBack = False Then
             If Request.QueryString("Code") IsNot Nothing Then
-                Try
-                    DepartmentId = CInt(Request.QueryString("Code"))
-
-                Catch ex As Exception
-                    DepartmentId = 0
-                End Try
                 lblDepartmentName.Text = "Selected Department Name:" + Server.HtmlEncode(Request.QueryString("Name"))
             End If
             LoadGrid()
@@ -31,7 +33,7 @@ Partial Public Class AddEdit_AddEditDepartmentHeads
     End Sub
 
     Protected Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
-        Response.Redirect("~/AddEdit/AddEmployeeToDepartmentHead.aspx?Code=" & Request.QueryString("Code") & "&Name=" & Request.QueryString("Name") & "")
+        Response.Redirect("~/AddEdit/AddEmployeeToDepartmentHead.aspx?Code=" & Server.UrlEncode(Request.QueryString("Code")) & "&Name=" & Server.UrlEncode(Request.QueryString("Name")) & "")
     End Sub
     Public Sub DeleteRecord(ByVal sender As Object, ByVal e As Obout.Grid.GridRecordEventArgs)
         Try
@@ -39,6 +41,7 @@ Partial Public Class AddEdit_AddEditDepartmentHeads
             oMasters.DeleteDepartmentHeads(Request.QueryString("Code"), CInt(e.Record("EmployeeId").ToString()))
             LoadGrid()
         Catch ex As Exception
+            ltlMessage.Text = ex.Message
         End Try
     End Sub
 End Class
