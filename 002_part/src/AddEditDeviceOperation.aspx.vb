@@ -58,6 +58,7 @@ Partial Class AddEdit_AddEditDeviceOperation
                     ' "AddUser+Fp"). The part before "+", "AddUser", is the dropdown value.
                     If OpName.Contains("+Fp") Then
                         drpOperationType.SelectedValue = OpName.Split("+")(0)
+                        chkFpSelection.Checked = True
                     Else
                         drpOperationType.SelectedValue = OpName
                     End If
