@@ -40,6 +40,12 @@ Partial Class AddEdit_employee_AddEditEmployeeDocument
                     End If
 
                     empManagement.GetEmployeeDocumentDetails(dtsEmployeeDocument, intId)
+                    If (dtsEmployeeDocument.Tables(0).Rows.Count = 0) Then
+                        ltlMessage.Text = "Document not found."
+                        btnOK.Enabled = False
+                        btnDownload.Visible = False
+                        Exit Sub
+                    End If
                     calDocumentDate.SelectedDate = CDate(dtsEmployeeDocument.Tables(0).Rows(0)("DocumentDate"))
                     txtDocumentName.Text = dtsEmployeeDocument.Tables(0).Rows(0)("DocumentName")
 
@@ -143,8 +149,10 @@ Partial Class AddEdit_employee_AddEditEmployeeDocument
             currentContext.Response.ClearContent()
 
             currentContext.Response.AppendHeader("content-length", byteContent.Length.ToString())
-            currentContext.Response.AppendHeader("content-disposition", "attachment; filename=" + newFileName)
+            currentContext.Response.AppendHeader("content-disposition", "attachment; filename=""" + newFileName + """")
             currentContext.Response.BinaryWrite(byteContent)
+            currentContext.Response.Flush()
+            currentContext.Response.SuppressContent = True
 
             currentContext.ApplicationInstance.CompleteRequest()
 
