@@ -155,8 +155,10 @@ Partial Class AddEdit_employee_AddEditEmployeePayslipDocument
         objContext.Response.ClearHeaders()
         objContext.Response.ClearContent()
         objContext.Response.AppendHeader("content-length", dbImage.Length.ToString)
-        objContext.Response.AppendHeader("content-disposition", "attachment; filename=" + strFileName)
+        objContext.Response.AppendHeader("content-disposition", "attachment; filename=""" + strFileName.Replace("""", "") + """")
         objContext.Response.BinaryWrite(dbImage)
+        objContext.Response.Flush()
+        objContext.Response.SuppressContent = True
         objContext.ApplicationInstance.CompleteRequest()
     End Sub
 
