@@ -102,6 +102,11 @@ Public Class AddEdit_AddEditODRecord
                     Dim ODs As New DataSet
                     Dim objEmployeeMasters As New FenreNorLibrary.EmployeeManagement()
                     objEmployeeMasters.GetEmployeeOnDutyDetails(ODs, odId)
+                    If ODs.Tables.Count = 0 OrElse ODs.Tables(0).Rows.Count = 0 Then
+                        ltlMessage.Text = "Record does not exist."
+                        btnOK.Enabled = False
+                        Exit Sub
+                    End If
 
                     calfromDate.SelectedDate = ODs.Tables(0).Rows(0)("FromDate")
                     calToDate.SelectedDate = ODs.Tables(0).Rows(0)("ToDate")
@@ -183,7 +188,10 @@ Public Class AddEdit_AddEditODRecord
         Try
             ApprovedDate = CDate(txtApprovedDate.Text)
         Catch ex As Exception
-
+            If txtApprovedDate.Text.Trim() <> "" Then
+                ltlMessage.Text = "Approved date is not valid."
+                Exit Sub
+            End If
         End Try
 
 
