@@ -33,11 +33,16 @@ Public Class AddEdit_AddEditSystemUser
                     Dim DS As DataSet
                     DS = New DataSet
                     D.GetSystemUserDetails(SystemUserId, DS)
-                    txtFullName.Text = DS.Tables(0).Rows(0)("FullName")
-                    txtUserName.Text = DS.Tables(0).Rows(0)("UserName")
-                    txtEmail.Text = DS.Tables(0).Rows(0)("Email")
-                    txtPhone.Text = DS.Tables(0).Rows(0)("Phone")
-                    drpRole.SelectedValue = DS.Tables(0).Rows(0)("RoleId")
+                    If DS.Tables.Count = 0 OrElse DS.Tables(0).Rows.Count = 0 Then
+                        ltlMessage.Text = "System User not found."
+                        btnOK.Enabled = False
+                        Exit Sub
+                    End If
+                    txtFullName.Text = DS.Tables(0).Rows(0)("FullName").ToString
+                    txtUserName.Text = DS.Tables(0).Rows(0)("UserName").ToString
+                    txtEmail.Text = DS.Tables(0).Rows(0)("Email").ToString
+                    txtPhone.Text = DS.Tables(0).Rows(0)("Phone").ToString
+                    drpRole.SelectedValue = DS.Tables(0).Rows(0)("RoleId").ToString
                     Dim strComps As String = DS.Tables(0).Rows(0)("CompanyAccess").ToString
                     If strComps = "" Then
                         chkCompanyAccess.Checked = True
