@@ -80,14 +80,19 @@ Partial Public Class AddEdit_AddEditCompany
 
                 msImage = New MemoryStream(pic, 0, pic.Length)
                 msImage.Write(pic, 0, pic.Length)
+                msImage.Position = 0
                 Dim logoImage As System.Drawing.Image = System.Drawing.Image.FromStream(msImage)
+                Dim msSource As MemoryStream = msImage
 
                 msImage = New MemoryStream()
                 logoImage.Save(msImage, ImageFormat.Jpeg)
+                logoImage.Dispose()
+                msSource.Dispose()
 
                 pic = New Byte(msImage.Length - 1) {}
                 msImage.Position = 0
                 msImage.Read(pic, 0, CInt(msImage.Length))
+                msImage.Dispose()
 
                 CompanyLogo.ImageUrl = "data:image/jpg;base64," + System.Convert.ToBase64String(pic)
 
