@@ -15,11 +15,10 @@ Partial Class AddEdit_AddEmployeeToDepartmentHead
         objbody.Attributes.Add("onLoad", "assignEventsToCheckboxes();")
 
         If Not IsPostBack Then
-            lblDeptId.Text = Request.QueryString("Code").ToString
+            lblDeptId.Text = Server.HtmlEncode(Request.QueryString("Code").ToString)
             LoadDropDownList()
+            btnFirst_Click(sender, e)
         End If
-
-        btnFirst_Click(sender, e)
     End Sub
 
 
@@ -104,10 +103,10 @@ Partial Class AddEdit_AddEmployeeToDepartmentHead
         Dim displayCount As Int32 = (currentPageSize * (currentPage - 1)) + 1 '1, 11, 21...
 
         If displayCount > totalRecords Then
-            displayCount = totalPages
+            displayCount = totalRecords
         End If
 
-        lblPage.Text = "Displaying " + displayCount.ToString + " to " + ((displayCount - 1) + Dg_Employees.Rows.Count).ToString + " of " + totalRecords.ToString + " records"
+        lblPage.Text = "Displaying " + displayCount.ToString + " to " + ((Math.Max(displayCount, 1) - 1) + Dg_Employees.Rows.Count).ToString + " of " + totalRecords.ToString + " records"
         btnFirst.Enabled = True
         btnPrev.Enabled = True
         btnNext.Enabled = True
@@ -201,6 +200,7 @@ Partial Class AddEdit_AddEmployeeToDepartmentHead
     Protected Sub drpCompny_SelectedIndexChanged(sender As Object, e As EventArgs) Handles drpCompny.SelectedIndexChanged
         If drpCompny.SelectedValue = 0 Then
             drpDepartment.DataSource = Nothing
+            drpDepartment.Items.Clear()
         Else
             loadDepartment()
         End If
