@@ -43,7 +43,7 @@ Public Class AddEdit_CompanyDocuments
     End Sub
 
     Protected Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
-        Response.Redirect("~/AddEdit/AddEditCompanyDocument.aspx?CompanyId=" & Request.QueryString("Code") & "&Name=" & Request.QueryString("Name") & "")
+        Response.Redirect("~/AddEdit/AddEditCompanyDocument.aspx?CompanyId=" & Server.UrlEncode(Request.QueryString("Code")) & "&Name=" & Server.UrlEncode(Request.QueryString("Name")) & "")
     End Sub
 
     Public Sub DeleteRecord(sender As Object, e As Obout.Grid.GridRecordEventArgs)
