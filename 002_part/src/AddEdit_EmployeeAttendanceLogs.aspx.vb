@@ -199,7 +199,7 @@ Partial Class AddEdit_EmployeeAttendanceLogs
         Catch ex As Exception
         End Try
 
-        If Not e.Row.Cells(12).Text.Contains(":") Then
+        If Not e.Row.Cells(12).Text.Contains(":") AndAlso IsNumeric(e.Row.Cells(12).Text) Then
             If CInt(e.Row.Cells(12).Text) > 0 Then
                 Dim x As Integer = CInt(e.Row.Cells(12).Text)
                 Dim hour As Integer = x / 60
@@ -207,13 +207,13 @@ Partial Class AddEdit_EmployeeAttendanceLogs
                 If (hour * 60) + minute > x Then
                     hour = hour - 1
                 End If
-                e.Row.Cells(12).Text = hour & ":" & minute
+                e.Row.Cells(12).Text = hour & ":" & minute.ToString("00")
 
             End If
         End If
 
 
-        If Not e.Row.Cells(13).Text.Contains(":") Then
+        If Not e.Row.Cells(13).Text.Contains(":") AndAlso IsNumeric(e.Row.Cells(13).Text) Then
             If CInt(e.Row.Cells(13).Text) > 0 Then
                 Dim x As Integer = CInt(e.Row.Cells(13).Text)
                 Dim hour As Integer = x / 60
@@ -221,12 +221,12 @@ Partial Class AddEdit_EmployeeAttendanceLogs
                 If (hour * 60) + minute > x Then
                     hour = hour - 1
                 End If
-                e.Row.Cells(13).Text = hour & ":" & minute
+                e.Row.Cells(13).Text = hour & ":" & minute.ToString("00")
 
             End If
         End If
 
-        If Not e.Row.Cells(14).Text.Contains(":") Then
+        If Not e.Row.Cells(14).Text.Contains(":") AndAlso IsNumeric(e.Row.Cells(14).Text) Then
             If CInt(e.Row.Cells(14).Text) > 0 Then
                 Dim x As Integer = CInt(e.Row.Cells(14).Text)
                 Dim hour As Integer = x / 60
@@ -234,7 +234,7 @@ Partial Class AddEdit_EmployeeAttendanceLogs
                 If (hour * 60) + minute > x Then
                     hour = hour - 1
                 End If
-                e.Row.Cells(14).Text = hour & ":" & minute
+                e.Row.Cells(14).Text = hour & ":" & minute.ToString("00")
 
             End If
         End If
