@@ -52,7 +52,8 @@ Partial Public Class AddEdit_EmployeeLeaveSummary
         Try
             dblLeavesAllocated = e.Record("LeavesAllocated")
         Catch ex As Exception
-
+            CreateGrid()
+            Exit Sub
         End Try
 
         objEmployee.EditEmployeeLeaveType(dblLeavesAllocated, intEmployeeId, lblCurrentYear.Text, intLeaveTypeId, intResult, Session.Item("SystemUserId"))
