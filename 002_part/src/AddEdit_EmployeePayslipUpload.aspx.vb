@@ -81,7 +81,7 @@ Partial Public Class AddEdit_EmployeePayslipUpload
         strFileName = Path.GetExtension(fileUpload.PostedFile.FileName)
 
         For intCount As Integer = 0 To ValidFileTypes.Length - 1
-            If strFileName = "." + ValidFileTypes(intCount) Then
+            If String.Equals(strFileName, "." + ValidFileTypes(intCount), StringComparison.OrdinalIgnoreCase) Then
                 booMatch = True
                 Exit For
             End If
@@ -115,9 +115,12 @@ Partial Public Class AddEdit_EmployeePayslipUpload
             cntxt.Response.ClearHeaders()
             cntxt.Response.ClearContent()
 
+            cntxt.Response.ContentType = "application/octet-stream"
             cntxt.Response.AppendHeader("content-length", bytDocument.Length.ToString)
-            cntxt.Response.AppendHeader("content-disposition", Convert.ToString("attachment; filename=") & strFileName)
+            cntxt.Response.AppendHeader("content-disposition", Convert.ToString("attachment; filename=""") & strFileName.Replace("""", "") & """")
             cntxt.Response.BinaryWrite(bytDocument)
+            cntxt.Response.Flush()
+            cntxt.Response.SuppressContent = True
             cntxt.ApplicationInstance.CompleteRequest()
         Else
             ltlMessage.Text = "Payslip not found."
