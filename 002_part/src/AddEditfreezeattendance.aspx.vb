@@ -24,6 +24,7 @@ Partial Public Class AddEdit_AddEditfreezeattendance
     End Sub
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        drpYear.AutoPostBack = True
         If Not IsPostBack Then
             Dim ActualDay As Integer = 0
             Dim FreezeMonth As Integer = 0
@@ -63,11 +64,18 @@ Partial Public Class AddEdit_AddEditfreezeattendance
             drpMonth.Items.Clear()
             inti = -20
             ' Forty years are offered, from twenty before the current year to nineteen after. A
-            ' stored year must fall in this span to be selected.
+            ' stored year outside this span is added to the list so it can be selected.
             While inti < 20
                 drpYear.Items.Add(CStr(Now().Year + inti))
                 inti = inti + 1
             End While
+            If FreezeYear <> 0 AndAlso drpYear.Items.FindByText(CStr(FreezeYear)) Is Nothing Then
+                If FreezeYear < Now().Year Then
+                    drpYear.Items.Insert(0, CStr(FreezeYear))
+                Else
+                    drpYear.Items.Add(CStr(FreezeYear))
+                End If
+            End If
             If FreezeYear <> 0 Then drpYear.Text = CStr(FreezeYear) Else drpYear.Text = CStr(Now().Year)
 
             inti = 0
@@ -105,7 +113,7 @@ Partial Public Class AddEdit_AddEditfreezeattendance
 
     End Sub
 
-    Protected Sub drpMonth_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles drpMonth.SelectedIndexChanged
+    Protected Sub drpMonth_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles drpMonth.SelectedIndexChanged, drpYear.SelectedIndexChanged
         'DECLARE STARTDATE VARIABLE 
         Dim startDate As DateTime = CDate(drpYear.Text + "-" + drpMonth.Text + "-01")
         'GET END DATE OF THE MONTH 
