@@ -59,6 +59,7 @@ Partial Class AllShiftPage
             grv_EmpList.Columns(2).Visible = False
 
         Catch ex As Exception
+            ClientScript.RegisterStartupScript(Me.GetType(), "EmpListError", "<script type='text/javascript'>alert('Unable to load the employee list.');</script>")
 
         End Try
     End Sub
