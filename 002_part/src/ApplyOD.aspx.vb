@@ -100,9 +100,9 @@ Partial Public Class ApplyOD
         Dim dur As TimeSpan = Tspan2 - Tspan1
         Dim Res As String = Convert.ToString(dur.TotalMinutes)
 
-        ' Only a span of exactly zero minutes is rejected. TotalMinutes of 0 converts to the
-        ' string "0".
-        If Res = "0" Then
+        ' A span of zero or fewer minutes is rejected, so the end time must be after the begin
+        ' time.
+        If dur.TotalMinutes <= 0 Then
             Page.ClientScript.RegisterStartupScript(Me.GetType(), "ErrorAlert", "alert('Select Begin Time and End Time Correctly .');", True)
             Exit Sub
         End If
