@@ -131,7 +131,7 @@ Partial Public Class ApplyShift
 
         Essobj.GetEmployeeDetailsById(dsEmp, drp_EmpName.SelectedItem.Value)
 
-        If Not dsEmp.Tables(0) Is Nothing Then
+        If dsEmp.Tables.Count > 0 AndAlso dsEmp.Tables(0).Rows.Count > 0 Then
 
             txt_EmpCode.Text = dsEmp.Tables(0).Rows(0)("EmployeeName").ToString()
 
@@ -150,10 +150,13 @@ Partial Public Class ApplyShift
 
         Essobj.GetAllShiftList(dsShift, strFilter)
 
-        If Not dsShift.Tables(0) Is Nothing Then
+        If strFilter <> "" AndAlso dsShift.Tables.Count > 0 AndAlso dsShift.Tables(0).Rows.Count > 0 Then
 
             txtBeginTime.Text = Convert.ToDateTime(dsShift.Tables(0).Rows(0)("BeginTime")).ToString("HH:mm")
             txtEndTime.Text = Convert.ToDateTime(dsShift.Tables(0).Rows(0)("EndTime")).ToString("HH:mm")
+        Else
+            txtBeginTime.Text = ""
+            txtEndTime.Text = ""
 
         End If
 
@@ -173,13 +176,14 @@ Partial Public Class ApplyShift
             Dim objMang As New EssManagement
             Dim AttendanceDate As DateTime
             Dim todate As DateTime
+            Dim validDates As Boolean = True
             If txt_FromDate.Text <> "" Then
-                AttendanceDate = Convert.ToDateTime(txt_FromDate.Text)
+                validDates = DateTime.TryParse(txt_FromDate.Text, AttendanceDate)
 
 
             End If
             If txt_ToDate.Text <> "" Then
-                todate = Convert.ToDateTime(txt_ToDate.Text)
+                validDates = DateTime.TryParse(txt_ToDate.Text, todate) AndAlso validDates
 
             End If
 
@@ -187,7 +191,7 @@ Partial Public Class ApplyShift
 
                 Page.ClientScript.RegisterStartupScript(Me.GetType(), "ErrorAlert", "alert('Select Fromdate and Todate .');", True)
 
-            ElseIf AttendanceDate > todate Then
+            ElseIf Not validDates OrElse AttendanceDate > todate Then
                 Page.ClientScript.RegisterStartupScript(Me.GetType(), "ErrorAlert", "alert('Select Fromdate and Todate Correctly.');", True)
 
             Else
