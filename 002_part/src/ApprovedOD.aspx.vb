@@ -88,6 +88,7 @@ Public Class ApprovedOD
                 grvODList.Columns(2).Visible = False
             End If
         Catch ex As Exception
+            Me.Page.ClientScript.RegisterStartupScript(Me.GetType(), "ErrorAlert", "alert('Could not able to load OD entries. Please contact admin.');", True)
         End Try
     End Sub
 
