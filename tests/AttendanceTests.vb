@@ -114,7 +114,7 @@ Public Class AttendanceTests
         Assert.Equal({"2031-03-04", "", "", "No", "No", "", "No", "0", "Absent"}, Pick(rows(2)))
         Assert.Equal("Holiday", rows(3)(14))
         Assert.Equal({"C" & Tag & "(1)", "Leave"}, {rows(4)(9), rows(4)(14)})
-        Assert.Equal({"09:00", "18:00", "No", "Yes", "9:0", "On Duty"}, {rows(5)(4), rows(5)(5), rows(5)(6), rows(5)(10), rows(5)(11), rows(5)(14)})
+        Assert.Equal({"09:00", "18:00", "No", "Yes", "9:00", "On Duty"}, {rows(5)(4), rows(5)(5), rows(5)(6), rows(5)(10), rows(5)(11), rows(5)(14)})
         Add("FreezeMonths", "FreezeDay, FreezeMonth, FreezeYear", 31, 1, 2030)
         w.Get("CalculateAttendance.aspx")
         w.Post(P & "txtFromDate", "2029-12-20", P & "txtToDate", "2030-01-10", P & "btnOK", "Calculate")

@@ -106,6 +106,11 @@ Partial Class AttendanceLogs
             End If
             Session("TotalPages") = TmpPages
         Catch ex As Exception
+            Session("TotalRecords") = 0
+            Session("TotalPages") = 0
+            grid1.DataSource = New DataTable()
+            grid1.DataBind()
+            ClientScript.RegisterStartupScript(Me.GetType(), "AttendanceLoadError", "alert('Attendance logs could not be loaded.');", True)
         End Try
     End Sub
     Public Sub LoadDropDownList()
@@ -148,6 +153,7 @@ Partial Class AttendanceLogs
         ' Choosing the placeholder company clears the department data source instead of querying.
         If CType(drpCompny.SelectedValue, Double) = 0 Then
             drpDepartment.DataSource = Nothing
+            drpDepartment.Items.Clear()
         Else
             Dim am As New Masters
             Dim cat As New DataSet
@@ -211,9 +217,9 @@ Partial Class AttendanceLogs
         Dim PageSize As Integer = Session("PageSize")
         Dim DisplayNumber As Integer = (PageSize * (PageNumber - 1)) + 1
         If DisplayNumber > i Then
-            DisplayNumber = TotalPages
+            DisplayNumber = i
         End If
-        lblPage.Text = "Displaying " & DisplayNumber & " to " & (DisplayNumber - 1 + grid1.Rows.Count) & " of " & i & " records"
+        lblPage.Text = "Displaying " & DisplayNumber & " to " & Max(DisplayNumber, DisplayNumber - 1 + grid1.Rows.Count) & " of " & i & " records"
         btnFirst.Enabled = True
         btnPrev.Enabled = True
         btnNext.Enabled = True
@@ -263,9 +269,9 @@ Partial Class AttendanceLogs
             End If
         Catch ex As Exception
         End Try
-        ' Text already containing a colon is treated as hours:minutes and left unchanged. Zero
+        ' Text already containing a colon, or not a number, is left unchanged. Zero
         ' minutes keep their original text.
-        If Not e.Row.Cells(12).Text.Contains(":") Then
+        If Not e.Row.Cells(12).Text.Contains(":") AndAlso IsNumeric(e.Row.Cells(12).Text) Then
             If CType(e.Row.Cells(12).Text, Integer) > 0 Then
                 Dim d As Integer = CType(e.Row.Cells(12).Text, Integer)
                 Dim d1 As Double = d / 60
@@ -278,10 +284,10 @@ Partial Class AttendanceLogs
                 If (i1 * 60 + i2) > d Then
                     i1 = i1 - 1
                 End If
-                e.Row.Cells(12).Text = i1 & ":" & i2
+                e.Row.Cells(12).Text = i1 & ":" & i2.ToString("00")
             End If
         End If
-        If Not e.Row.Cells(13).Text.Contains(":") Then
+        If Not e.Row.Cells(13).Text.Contains(":") AndAlso IsNumeric(e.Row.Cells(13).Text) Then
             If CType(e.Row.Cells(13).Text, Integer) > 0 Then
                 Dim d As Integer = CType(e.Row.Cells(13).Text, Integer)
                 Dim d1 As Double = d / 60
@@ -291,10 +297,10 @@ Partial Class AttendanceLogs
                 If (i1 * 60 + i2) > d Then
                     i1 = i1 - 1
                 End If
-                e.Row.Cells(13).Text = i1 & ":" & i2
+                e.Row.Cells(13).Text = i1 & ":" & i2.ToString("00")
             End If
         End If
-        If Not e.Row.Cells(14).Text.Contains(":") Then
+        If Not e.Row.Cells(14).Text.Contains(":") AndAlso IsNumeric(e.Row.Cells(14).Text) Then
             If CType(e.Row.Cells(14).Text, Integer) > 0 Then
                 Dim d As Integer = CType(e.Row.Cells(14).Text, Integer)
                 Dim d1 As Double = d / 60
@@ -304,7 +310,7 @@ Partial Class AttendanceLogs
                 If (i1 * 60 + i2) > d Then
                     i1 = i1 - 1
                 End If
-                e.Row.Cells(14).Text = i1 & ":" & i2
+                e.Row.Cells(14).Text = i1 & ":" & i2.ToString("00")
             End If
         End If
     End Sub
