@@ -138,7 +138,8 @@ Public Class AttendancelogsPage
             Else
 
             End If
-        Catch
+        Catch ex As Exception
+            ClientScript.RegisterStartupScript(Me.GetType(), "BindAttLogsError", "<script type='text/javascript'>alert('Unable to load attendance logs. Please try again.');</script>")
         End Try
     End Sub
 
