@@ -87,8 +87,8 @@ Partial Public Class BackupRestoreLogs
 
             ' Defaults the range to the first of the current month through now; on the 15th it
             ' covers the 1st to the 15th.
-            calFromDate.SelectedDate = Now.ToString("yyyy-MM-01 hh:mm:ss")
-            calToDate.SelectedDate = Now.ToString("yyyy-MM-dd hh:mm:ss")
+            calFromDate.SelectedDate = Now.ToString("yyyy-MM-01 00:00:00")
+            calToDate.SelectedDate = Now.ToString("yyyy-MM-dd HH:mm:ss")
 
 
         End If
