@@ -38,7 +38,7 @@ Public Class CompanyDocument
             Me.grdCompDoc.Columns(0).Visible = False
             Me.grdCompDoc.Columns(1).Visible = False
         Catch ex As Exception
-
+            ClientScript.RegisterStartupScript(Me.GetType(), "LoadError", "<script type='text/javascript'>alert('Company documents could not be loaded.');</script>")
         End Try
     End Sub
     Protected Sub grdCompDoc_PageIndexChanging(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewPageEventArgs) Handles grdCompDoc.PageIndexChanging
