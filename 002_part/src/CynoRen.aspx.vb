@@ -41,7 +41,7 @@ Partial Class LiveTransactionsParameters
     End Sub
 
     Protected Sub btnGo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnGo.Click
-        Response.Redirect("~/devicetransactions.aspx?DeviceId=" & drpDevice.SelectedValue & "&RecordCount=" & txtRecordCount.Text & "&Location=" & drpLocation.SelectedValue)
+        Response.Redirect("~/devicetransactions.aspx?DeviceId=" & Server.UrlEncode(drpDevice.SelectedValue) & "&RecordCount=" & Server.UrlEncode(txtRecordCount.Text) & "&Location=" & Server.UrlEncode(drpLocation.SelectedValue))
     End Sub
 
 End Class
