@@ -96,6 +96,7 @@ Partial Class _Default
                         Response.Redirect("ESS/HomePage.aspx")
                     Else
                         ltlMessage.Text = "You Don't have Permission to access"
+                        Exit Sub
                     End If
 
                 Else
