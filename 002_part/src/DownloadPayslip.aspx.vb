@@ -64,6 +64,7 @@ Public Class DownloadPayslip
             grdPayslip.Columns(0).Visible = False
             grdPayslip.Columns(1).Visible = False
         Catch
+            ClientScript.RegisterStartupScript(Me.[GetType](), "LoadError", "<script type='text/javascript'>alert('Unable to load payslips. Please try again.'); </script>")
         End Try
       
 
