@@ -220,7 +220,7 @@ Partial Class AddEdit_EditEmployee
 
         Try
             calDOR.SelectedDate = CDate(ds.Tables(0).Rows(0).Item("DOR"))
-            If calDOR.SelectedDate = CDate("01/Jan/3000") Or txtDOR.Text = "1900-01-01" Then
+            If calDOR.SelectedDate = CDate("01/Jan/3000") Or calDOR.SelectedDate = CDate("01/Jan/1900") Then
                 txtDOR.Text = ""
                 calDOR.SelectedDate = Nothing
             Else
@@ -482,13 +482,20 @@ Partial Class AddEdit_EditEmployee
 
         If fileUploadImg.HasFile Then
 
+            Dim srcStream As MemoryStream = Nothing
+            Dim stream As MemoryStream = Nothing
+            Dim srcImg As System.Drawing.Image = Nothing
+            Dim img As System.Drawing.Image = Nothing
             Try
 
-                pic = fileUploadImg.FileBytes
-                Dim stream As New MemoryStream(pic, 0, pic.Length)
-                stream.Write(pic, 0, pic.Length)
+                Dim uploaded() As Byte = fileUploadImg.FileBytes
+                srcStream = New MemoryStream(uploaded, 0, uploaded.Length)
+                srcStream.Write(uploaded, 0, uploaded.Length)
+                srcStream.Position = 0
 
-                Dim img As System.Drawing.Image = System.Drawing.Image.FromStream(stream)
+                srcImg = System.Drawing.Image.FromStream(srcStream)
+                ' ResizeImage replaces img, so the decoded image is kept in srcImg to be disposed.
+                img = srcImg
                 Dim uti As New Utilities
                 uti.ResizeImage(img, 120, 140)
                 stream = New MemoryStream()
@@ -504,6 +511,11 @@ Partial Class AddEdit_EditEmployee
             Catch ex As Exception
                 ltlMessage.Text = "Error occured while uploading Employee Picture"
                 Exit Sub
+            Finally
+                If img IsNot Nothing Then img.Dispose()
+                If srcImg IsNot Nothing Then srcImg.Dispose()
+                If srcStream IsNot Nothing Then srcStream.Dispose()
+                If stream IsNot Nothing Then stream.Dispose()
             End Try
 
 
