@@ -27,6 +27,8 @@ Public Class ExportEmployeesPersonal
         ' A value that will not parse and the placeholder value 0 both count as no selection.
         If Integer.TryParse(drpCompny.SelectedValue, CompanyId) = False OrElse CompanyId = 0 Then
             ltlMessage.Text = "Please select a company"
+        ElseIf Not UserHasCompany(CompanyId) Then
+            ltlMessage.Text = "Please select a company"
         ElseIf Not txtFileName.Text.Contains("xls") Then
             ltlMessage.Text = "file format should be excel only."
         ElseIf txtFileName.Text.Trim = "" Then
@@ -57,7 +59,7 @@ Public Class ExportEmployeesPersonal
                 For i As Integer = 0 To dt.Columns.Count - 1
                     If dt.Columns(i).DataType.Name.ToLower = "datetime" Then
                         ' Date columns keep only the date part, for example 2021-03-05.
-                        Response.Write(colLine + CDate(Convert.ToString(row(i))).ToString("yyyy-MM-dd"))
+                        Response.Write(colLine + If(IsDBNull(row(i)), "", CDate(Convert.ToString(row(i))).ToString("yyyy-MM-dd")))
                     Else
                         ' Carriage returns and line feeds become spaces so each record stays on
                         ' one line.
@@ -72,5 +74,15 @@ Public Class ExportEmployeesPersonal
         End If
 
     End Sub
+
+    Private Function UserHasCompany(ByVal companyId As Integer) As Boolean
+        Dim objCom As New FenreNorLibrary.Masters
+        Dim dsCom As New DataSet()
+        objCom.GetCompanies(dsCom, CInt(Session.Item("SystemUserId")))
+        For Each dr As DataRow In dsCom.Tables(0).Rows
+            If Convert.ToInt32(dr.Item("CompanyId")) = companyId Then Return True
+        Next
+        Return False
+    End Function
 
 End Class
