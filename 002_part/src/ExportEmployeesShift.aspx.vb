@@ -90,13 +90,16 @@ Public Partial Class ExportEmployeesShift
             For k As Integer = 1 To 31 Step 1
                 Try
                     Dim datCurrentDate As Date = CType(Request.QueryString("Year") & "-" & Request.QueryString("Month") & "-" & CStr(k), Date)
-                    Dim dv2 As New DataView(ds.Tables(0), "EmployeeId1='" & dt.Rows(i).Item("EmployeeId1").ToString() & "' and AttendanceDate = #" & datCurrentDate & "#", "", DataViewRowState.CurrentRows)
+                    Dim dv2 As New DataView(ds.Tables(0), "EmployeeId1='" & dt.Rows(i).Item("EmployeeId1").ToString().Replace("'", "''") & "' and AttendanceDate = #" & datCurrentDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#", "", DataViewRowState.CurrentRows)
                     If dv2.Count > 0 Then
                         ' If several rows match the same employee and day, only the first one's
                         ' ShiftCode is used.
                         dtResult.Rows(i).Item(k) = dv2(0).Item("ShiftCode")
                     End If
+                Catch ex As Exception When k > dateMonthEndDate.Day
                 Catch ex As Exception
+                    ltlMessage.Text = "Shift details could not be exported."
+                    Exit Sub
                 End Try
             Next
 
