@@ -6,7 +6,11 @@ Partial Class GetTransactions
     Inherits System.Web.UI.Page
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim recvStr As Date = Request.QueryString("TDate")
+        Dim recvStr As Date
+        If Not Date.TryParse(Request.QueryString("TDate"), recvStr) Then
+            Response.StatusCode = 400
+            Return
+        End If
 
         Dim str As New System.Text.StringBuilder
 
@@ -55,7 +59,8 @@ Partial Class GetTransactions
 
             Next
         Catch ex As Exception
-
+            Response.StatusCode = 500
+            Return
         End Try
 
         Dim strOut As String = ""
