@@ -50,7 +50,7 @@ Partial Class HolidayPage
         End If
     End Sub
     ''' <summary>
-    ''' Any exception from loading or binding is caught and ignored, so the page still renders.
+    ''' Any exception from loading or binding is caught, the grid is cleared and the user is told, so the page still renders.
     ''' </summary>
     Public Sub BindHolidayList(ByVal FilterCondition As String)
         Try
@@ -60,6 +60,9 @@ Partial Class HolidayPage
             grvList.DataSource = ds
             grvList.DataBind()
         Catch
+            grvList.DataSource = Nothing
+            grvList.DataBind()
+            ClientScript.RegisterStartupScript(Me.GetType(), "HolidayLoadError", "<script type='text/javascript'>alert('The holiday list could not be loaded. Please try again later.');</script>")
         End Try
     End Sub
 
