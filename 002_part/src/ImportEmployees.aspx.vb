@@ -79,11 +79,14 @@ Partial Class ImportEmployees
             ' Concurrent uploads each get their own file.
             Dim filePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
             Try
-                ' Encoding.ASCII turns every byte above 127 into '?', so the text written back is
-                ' pure ASCII. That text is read the same way under the CharacterSet=65001 (UTF-8)
-                ' setting in the connection string.
-                Dim fileStr As String = Encoding.ASCII.GetString(fileUpload.FileBytes)
-                File.WriteAllText(filePath, fileStr)
+                ' The bytes are read as UTF-8, or in the encoding named by a byte order mark, and
+                ' the mark itself is dropped. The text is written back as UTF-8, which is how the
+                ' CharacterSet=65001 (UTF-8) setting in the connection string reads it.
+                Dim fileStr As String
+                Using reader As New StreamReader(New MemoryStream(fileUpload.FileBytes), Encoding.UTF8, True)
+                    fileStr = reader.ReadToEnd()
+                End Using
+                File.WriteAllText(filePath, fileStr, New UTF8Encoding(False))
 
                 '' reading the file into dataset ds
                 Dim objEmp As EmployeeManagement = New EmployeeManagement()
@@ -127,10 +130,13 @@ Partial Class ImportEmployees
                 Dim MyDataAdapter1 As New OleDb.OleDbDataAdapter
 
                 MyDataAdapter1.SelectCommand = MyCommand
-                MyDataAdapter1.Fill(ds)
-                ' From here on, ds is the whole file in memory; the connection is not needed
-                ' again.
-                myConnection.Close()
+                Try
+                    MyDataAdapter1.Fill(ds)
+                Finally
+                    ' From here on, ds is the whole file in memory; the connection is not needed
+                    ' again.
+                    myConnection.Close()
+                End Try
 
                 Dim RowCount As Integer = 0
 
@@ -449,7 +455,8 @@ Partial Class ImportEmployees
 
                         '' checking for department exists
                         Dim iSuccess As Integer = 0
-                        ' When the name is empty, DepartmentId is left untouched for this row.
+                        ' When the name is empty, a new employee gets the department selected in the
+                        ' list and an existing one keeps its own.
                         If DepartmentName <> "" Then
                             ' DataTable.Select compares strings without regard to case by default,
                             ' so "sales" matches an existing "Sales" and no duplicate is created.
@@ -463,7 +470,11 @@ Partial Class ImportEmployees
                                 objMaster.AddEditDepartment(CompanyId, DepartmentName, 0, DepartmentName, "", objEmployee.DepartmentId, iSuccess)
                                 bDepartmentAdded = True
                             End If
-
+                        Else
+                            Dim dsExisting As DataSet = Nothing
+                            Dim iNotFound As Integer = 0
+                            objEmp.GetEmployee(objEmployee.EmployeeId, dsExisting, iNotFound)
+                            If iNotFound = 1 Then objEmployee.DepartmentId = DepartmentId
                         End If
 
                         '' checking for Designation exists
@@ -535,6 +546,9 @@ Partial Class ImportEmployees
                 ' Skipped rows and rows whose import returned neither 1 nor 2 are left out of both
                 ' totals.
                 ltlMessage.Text = "Records Inserted: " + InsertCount.ToString() + "  and Records Updated: " + UpdateCount.ToString() + "."
+                If ErrorString <> "" Then
+                    ltlMessage.Text = ltlMessage.Text & " Rows skipped for missing EmployeeId: " & ErrorString.Replace(vbCrLf, " ")
+                End If
 
             Catch ex As Exception
                 ' Any error outside the per-field Try blocks ends the import at that row. Rows
