@@ -24,7 +24,7 @@ Partial Public Class ImportEmployeesLeaveBalance
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not Page.IsPostBack Then
             Try
-                Me.lblYear.Text = Request.QueryString("Year")
+                Me.lblYear.Text = HttpUtility.HtmlEncode(Request.QueryString("Year"))
             Catch ex As Exception
 
             End Try
@@ -41,7 +41,7 @@ Partial Public Class ImportEmployeesLeaveBalance
                     Else
                         Dim objdtEmployeeId As New System.Data.DataSet
                         objEmployeeManagement.GetEmployee(objemployee.EmployeeId, objdtEmployeeId, ErrorCode)
-                        If CDbl(objemployee.EmployeeId) = 0 Then
+                        If objdtEmployeeId.Tables.Count = 0 OrElse objdtEmployeeId.Tables(0).Rows.Count = 0 Then
                         Else
 
                             objemployee.Id = CInt(objdtEmployeeId.Tables(0).Rows(0)("Id").ToString)
@@ -149,7 +149,7 @@ Partial Public Class ImportEmployeesLeaveBalance
                 name1 = fileUpload.PostedFile.FileName.ToString().Split("\")
                 Filename = Path.GetFileName(name1(name1.Length - 1))
                 newfilename = Filepath & "\" & Filename
-                If Filename = "" OrElse Not String.Equals(Path.GetDirectoryName(Path.GetFullPath(newfilename)), Path.GetFullPath(Filepath).TrimEnd(Path.DirectorySeparatorChar), StringComparison.OrdinalIgnoreCase) Then
+                If Filename = "" OrElse Not String.Equals(Path.GetExtension(Filename), ".csv", StringComparison.OrdinalIgnoreCase) OrElse Not String.Equals(Path.GetDirectoryName(Path.GetFullPath(newfilename)), Path.GetFullPath(Filepath).TrimEnd(Path.DirectorySeparatorChar), StringComparison.OrdinalIgnoreCase) Then
                     ltlMessage.Text = "Please check file format." & "<br /><br />"
                     Return
                 End If
