@@ -29,7 +29,7 @@ Partial Public Class ImportEmployeesOfficial
     Protected Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
 
         dtResult = New DataTable
-        dtResult.Columns.Add("EmployeeId", GetType(Integer))
+        dtResult.Columns.Add("EmployeeId", GetType(String))
         dtResult.Columns.Add("EmployeeName", GetType(String))
         dtResult.Columns.Add("SLNumber", GetType(Integer))
         dtResult.Columns.Add("Status", GetType(String))
@@ -142,7 +142,6 @@ Partial Public Class ImportEmployeesOfficial
                 Dim iFailed As Integer = 0
                 Dim iSuccess As Integer = 0
                 Dim sCompanyFailed As String = ""
-                Dim ilastrow As Integer = 0
 
                 While k < dt.Rows.Count
 
@@ -157,14 +156,12 @@ Partial Public Class ImportEmployeesOfficial
                         Continue While
                     End If
 
-                    ilastrow = k + 1
-
                     bEntryExists = True
-                    Dim SL As Integer
+                    Dim SL As Integer = 0
                     Dim EmployeeObje As New FenreNorLibrary.Employee
 
                     Try
-                        SL = CInt(Convert.ChangeType(dt.Rows(k)("SL"), TypeCode.Int16))
+                        SL = CInt(Convert.ChangeType(dt.Rows(k)("SL"), TypeCode.Int32))
                     Catch ex As Exception
 
 
@@ -268,7 +265,7 @@ Partial Public Class ImportEmployeesOfficial
                             Try
 
 
-                                EmployeeObje.DOJ = Date.Parse(dt.Rows(k)("DOj"), CultureInfo.InvariantCulture).ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture)
+                                EmployeeObje.DOJ = Convert.ToDateTime(dt.Rows(k)("DOj"), CultureInfo.InvariantCulture).ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture)
                             Catch ex As Exception
 
                             End Try
@@ -276,7 +273,7 @@ Partial Public Class ImportEmployeesOfficial
 
                             EmployeeObje.DOC = "1900-01-01"
                             Try
-                                EmployeeObje.DOC = Date.Parse(dt.Rows(k)("DOC"), CultureInfo.InvariantCulture).ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture)
+                                EmployeeObje.DOC = Convert.ToDateTime(dt.Rows(k)("DOC"), CultureInfo.InvariantCulture).ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture)
                             Catch ex As Exception
 
                             End Try
@@ -284,7 +281,7 @@ Partial Public Class ImportEmployeesOfficial
 
                             EmployeeObje.DOR = "3000-01-01"
                             Try
-                                EmployeeObje.DOR = Date.Parse(dt.Rows(k)("DOR"), CultureInfo.InvariantCulture).ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture)
+                                EmployeeObje.DOR = Convert.ToDateTime(dt.Rows(k)("DOR"), CultureInfo.InvariantCulture).ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture)
                             Catch ex As Exception
 
                             End Try
@@ -469,18 +466,23 @@ Partial Public Class ImportEmployeesOfficial
                 End While
 
                 If sCompanyFailed = "" Then
-                    ltlMessage.Text = "Total " & ilastrow.ToString & " Employee official details imported."
+                    ltlMessage.Text = "Total " & (iSuccess + iFailed).ToString & " Employee official details imported."
                 Else
                     lblError.Visible = True
                     GridView1.DataSource = dtResult
                     GridView1.DataBind()
-                    ltlMessage.Text = "Total " & ilastrow.ToString & " Employee official details imported.Some error occured while importing.You can see the error by clicking Display Error link."
+                    ltlMessage.Text = "Total " & (iSuccess + iFailed).ToString & " Employee official details imported.Some error occured while importing.You can see the error by clicking Display Error link."
                 End If
 
             Catch ex As Exception
                 ltlMessage.Text = "Please check file format.<br /><br />"
                 ltlMessage.Text &= ex.Message & "<br /><br />"
 
+            Finally
+                Try
+                    If File.Exists(CompleteFile) Then File.Delete(CompleteFile)
+                Catch
+                End Try
             End Try
         Else
             ltlMessage.Text = "Please select a file."
