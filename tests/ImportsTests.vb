@@ -78,7 +78,7 @@ Public Class ImportsTests
         Upload(w, "/ImportEmployeesOfficial.aspx", c, "EmployeeOfficial.xlsx")
         Assert.Contains("Total 2 Employee official details imported.<", w.Html)
         Upload(w, "/ImportEmployeesPersonal.aspx", c, "EmployeePersonal.xls")
-        Assert.Contains("Total 2 Employee personal details imported.Some error occured", w.Html)
+        Assert.Contains("Total 1 Employee personal details imported.Some error occured", w.Html)
         Assert.Contains("<td>X999</td><td>&nbsp;</td><td>2</td><td>First add official details</td>", w.Html)
         Export(w, "/ExportEmployeesOfficial.aspx", c, "o.xls")
         Assert.Equal({"EmployeeId", "EmployeeName", "EmployeeSex", "BloodGroup", "DepartmentName", "EmployeeStatus", "Designation", "Shift", "EmploymentType", "AttendanceRule",

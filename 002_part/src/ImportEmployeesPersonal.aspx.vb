@@ -173,29 +173,25 @@ Partial Class ImportEmployeesPersonal
                     intColCount += 1
                 Next
                 Dim Message As String = ""
-                ' A header mismatch only sets the message. Rows are still read and imported, and
-                ' the message is overwritten by the summary after the loop.
+                ' A header mismatch shows the message and stops the import before any row is read.
                 CheckHeader(strArr, Message)
 
                 If Message <> "" Then
                     ltlMessage.Text = Message
+                    Exit Sub
                 End If
 
                 Dim i As Integer = 0
                 Dim RecordsImported As Integer = 0
                 Dim objDatabaseOp As New DatabaseOp
 
-                Dim TotalRecordCount As Integer = 0
-                Dim ErrorCount As Integer = 0
                 Dim ErrorRowNumbers As String = ""
 
                 While i < dtSource.Rows.Count
 
-                    ' Dim without an initializer inside a loop is not reset on each pass in VB, so
-                    ' when the SL cell is blank or fails the Int16 conversion, SiNo keeps the
-                    ' previous row's value (0 on the first row). Values above 32767 also fail that
-                    ' conversion.
-                    Dim SiNo As Integer
+                    ' SiNo is reset to 0 on each pass, so a blank or unconvertible SL cell shows 0
+                    ' rather than the previous row's value.
+                    Dim SiNo As Integer = 0
 
                     Dim bContinue As Boolean = False
                     Dim drNew As DataRow
@@ -212,17 +208,13 @@ Partial Class ImportEmployeesPersonal
 
                     End If
 
-                    ' This is the zero-based index of the last non-blank row plus one, so it also
-                    ' counts skipped blank rows and failed rows. For example, if rows 0 to 9 are
-                    ' read, row 4 is blank and row 9 is the last one filled, it is 10.
-                    TotalRecordCount = i + 1
                     bContinue = True
 
 
                     Dim objEmployee1 As New Employee
 
                     Try
-                        SiNo = CType(Convert.ChangeType(dtSource.Rows(i)("SL"), TypeCode.Int16), Integer)
+                        SiNo = CType(Convert.ChangeType(dtSource.Rows(i)("SL"), TypeCode.Int32), Integer)
                     Catch ex As Exception
 
                     End Try
@@ -312,11 +304,11 @@ Partial Class ImportEmployeesPersonal
 
 
                                 ' The fixed date is kept when DOB is blank or unparseable. Parsing
-                                ' uses the invariant culture, so "03/04/1990" is read as month
-                                ' first (4 March 1990), whatever the server culture is.
+                                ' uses the server's current culture, so "03/04/1990" is read in the
+                                ' same day/month order as the server's short date pattern.
                                 objEmployee1.DOB = "1900-01-01"
                                 Try
-                                    objEmployee1.DOB = Date.Parse(CType(dtSource.Rows(i)("DOB"), String), System.Globalization.CultureInfo.InvariantCulture).ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture)
+                                    objEmployee1.DOB = Date.Parse(CType(dtSource.Rows(i)("DOB"), String), System.Globalization.CultureInfo.CurrentCulture).ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture)
                                 Catch ex As Exception
 
                                 End Try
@@ -567,17 +559,13 @@ Partial Class ImportEmployeesPersonal
 
                                 End Try
 
-                                ' iRecordNumber is reused as an output. A result of 1 counts as
-                                ' imported and 2 counts as an error; any other value changes
-                                ' neither counter.
+                                ' iRecordNumber is reused as an output: 1 (added) and 2 (updated) both
+                                ' count as imported.
                                 iRecordNumber = 0
                                 objEmployeeManagement.ImportEmployee(objEmployee1, CType(drpCompny.SelectedValue, Integer), iRecordNumber, Session("SystemUserId"), "", "", "", False)
 
-                                If iRecordNumber = 1 Then
+                                If iRecordNumber = 1 OrElse iRecordNumber = 2 Then
                                     RecordsImported = RecordsImported + 1
-                                End If
-                                If iRecordNumber = 2 Then
-                                    ErrorCount = ErrorCount + 1
                                 End If
 
 
@@ -610,14 +598,14 @@ Partial Class ImportEmployeesPersonal
                 End While
 
                 If ErrorRowNumbers = "" Then
-                    ltlMessage.Text = "Total " & TotalRecordCount.ToString & " Employee personal details imported."
+                    ltlMessage.Text = "Total " & RecordsImported.ToString & " Employee personal details imported."
                 Else
                     lblError.Visible = True
 
                     GridView1.DataSource = dtResult
                     GridView1.DataBind()
 
-                    ltlMessage.Text = "Total " & TotalRecordCount.ToString & " Employee personal details imported.Some error occured while importing.You can see the error by clicking Display Error link."
+                    ltlMessage.Text = "Total " & RecordsImported.ToString & " Employee personal details imported.Some error occured while importing.You can see the error by clicking Display Error link."
 
                 End If
 
@@ -626,6 +614,12 @@ Partial Class ImportEmployeesPersonal
                 ltlMessage.Text = "Please check file format.<br /><br />"
                 ltlMessage.Text = ltlMessage.Text & ex.Message & "<br /><br />"
 
+            Finally
+                Try
+                    System.IO.File.Delete(SaveLocation)
+                Catch delEx As System.IO.IOException
+
+                End Try
             End Try
 
         Else
