@@ -98,7 +98,7 @@ Public Class ImportsTests
         w.Post(P & "txtShiftName", "General", P & "txtCode", "GS", P & "drpInTimeHr", "09", P & "drpOutTimeHr", "18", P & "btnOK", "Add")
         w.Get("/ImportEmployeesShift.aspx?Month=2&Year=2026")
         w.Upload(P & "fileUpload", "EmployeeShift.xlsx", Data("EmployeeShift.xlsx"), P & "btnOK", "OK")
-        Assert.Contains("Total 2 Employee shift details imported.Some error occured", w.Html)
+        Assert.Contains("Total 1 Employee shift details imported.Some error occured", w.Html)
         Assert.Contains("<td>X101</td><td>1</td><td>2026-02-03</td><td>NS</td><td>Shiftcode not found</td>", w.Html)
         Assert.Contains("<td>X999</td><td>2</td><td>&nbsp;</td><td>&nbsp;</td><td>EmployeeId not found in database</td>", w.Html)
         Export(w, "/ExportEmployeesShift.aspx?CompanyId=" & c & "&Year=2026&Month=2", Nothing, "s.xls")

@@ -12,11 +12,11 @@ Public Partial Class ImportEmployeesShift
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         If Not IsPostBack Then
             Try
-                lblMonth.Text = Request.QueryString("Month")
+                lblMonth.Text = Server.HtmlEncode(Request.QueryString("Month"))
             Catch ex As Exception
             End Try
             Try
-                lblYear.Text = Request.QueryString("Year")
+                lblYear.Text = Server.HtmlEncode(Request.QueryString("Year"))
             Catch ex As Exception
             End Try
         End If
@@ -39,10 +39,7 @@ Public Partial Class ImportEmployeesShift
             If System.IO.Directory.Exists(uploadPath) = False Then
                 System.IO.Directory.CreateDirectory(uploadPath)
             End If
-            Dim FileName = ""
-            Dim strArr() As String = fileUpload.PostedFile.FileName.Split("\")
-            FileName = Path.ChangeExtension(Path.GetFileName(strArr(strArr.Length - 1)), ".xls")
-            SaveLocation = uploadPath + "\" + FileName
+            SaveLocation = uploadPath + "\" + Guid.NewGuid().ToString("N") + ".xls"
 
             Dim fi As IO.FileInfo = New IO.FileInfo(SaveLocation)
             If fi.Exists Then
@@ -97,7 +94,6 @@ Public Partial Class ImportEmployeesShift
                         RowNumber += 1
                         Continue While
                     End If
-                    nDeviceSRNo = RowNumber + 1
                     MustContinue = True
                     Dim objEmp As New Employee
                     Dim retId As Integer = 0
@@ -133,13 +129,21 @@ Public Partial Class ImportEmployeesShift
                                                     End If
                                                 End If
                                             Catch ex As Exception
+                                                ' Days past the month's end fail the date conversion; only a filled cell is an error.
+                                                If Not String.IsNullOrEmpty(dataTable2.Rows(i)(i1).ToString) Then
+                                                    strError = strError & "Row Number: " & RowNumber.ToString & vbNewLine
+                                                    dtResult.Rows.Add(objEmp.EmployeeId, RowNumber + 1, strDate, dataTable2.Rows(i)(i1).ToString, "Invalid shift date or shift code")
+                                                End If
                                             End Try
                                         Catch ex As Exception
                                         End Try
                                     End If
                                 Next
                                 objEmployee.UpdateEmployeeShiftByEmployeeId(objEmp.Id, arrShifts, CInt(Session("SystemUserId")))
+                                nDeviceSRNo += 1
                             Catch ex As Exception
+                                strError = strError & "Row Number: " & RowNumber.ToString & vbNewLine
+                                dtResult.Rows.Add(objEmp.EmployeeId, RowNumber + 1, "", "", "Shift details not saved")
                             End Try
                         Else
                             strError = strError & "Row Number: " & i.ToString & vbNewLine
@@ -163,6 +167,11 @@ Public Partial Class ImportEmployeesShift
             Catch ex As Exception
                 ltlMessage.Text = "Please check file format.<br /><br />"
                 ltlMessage.Text &= ex.Message & "<br /><br />"
+            Finally
+                Try
+                    If File.Exists(SaveLocation) Then File.Delete(SaveLocation)
+                Catch
+                End Try
             End Try
         Else
             ltlMessage.Text = "Please select a file."
