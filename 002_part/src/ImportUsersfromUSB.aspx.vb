@@ -259,7 +259,7 @@ Public Class ImportUsersfromUSB
             grid1.AllowPaging = True
             grid1.PageSize = 15
             grid1.DataBind()
-            ltlMessage.Text = "Users downloaded successfully."
+            ltlMessage.Text = "Users downloaded successfully. Inserted: " & InsertCount.ToString() & ", Updated: " & UpdateCount.ToString() & "<br/>" & Server.HtmlEncode(msg).Replace(Environment.NewLine, "<br/>")
         Else
             ltlMessage.Text = "Plz load users."
         End If
