@@ -39,6 +39,7 @@ Partial Class LeaveRecords
         Try
             ' Non-numeric page size text falls back to 100.
             PageSize = CInt(txtPageSize.Text)
+            If PageSize <= 0 Then PageSize = 100
         Catch ex As Exception
             PageSize = 100
         End Try
@@ -75,8 +76,7 @@ Partial Class LeaveRecords
                                   TotalRecords, Session("SystemUserId"), _
                                   " EmployeeLeaveId as Id, FromDate, ToDate, EmployeeId, EmployeeName, LeaveType, LeaveValue as Duration," & _
                                   " Status, ApprovedBy, ApprovedDate,ID as EmpID")
-            ' Any exception here leaves the grid unbound and the Session totals from the earlier
-            ' request in place.
+            ' Any exception here shows an empty grid and resets the Session totals.
             grid1.DataSource = ds
             grid1.DataBind()
             Session("TotalRecords") = TotalRecords
@@ -87,7 +87,10 @@ Partial Class LeaveRecords
             If TotalRecords > (TP * PageSize) Then TP += 1
             Session("TotalPages") = TP
         Catch ex As Exception
-
+            Session("TotalRecords") = 0
+            Session("TotalPages") = 0
+            grid1.DataSource = New DataTable()
+            grid1.DataBind()
         End Try
     End Sub
 
@@ -221,10 +224,10 @@ Partial Class LeaveRecords
         Dim Firstrecord As Integer = (PageSize * (PageNumber - 1)) + 1
 
         If Firstrecord > TotalRecords Then
-            Firstrecord = TotalPages
+            Firstrecord = 0
         End If
                                                     'Due to problems during development, I had to write this kludge to display the correct count
-        lblPage.Text = "Displaying " & Firstrecord & " to " & Firstrecord - 1 + grid1.Rows.Count & " of " & TotalRecords & " records"
+        lblPage.Text = "Displaying " & Firstrecord & " to " & Math.Max(Firstrecord - 1 + grid1.Rows.Count, 0) & " of " & TotalRecords & " records"
 
         'Enable all buttons and take action based on page number
         btnFirst.Enabled = True
