@@ -102,6 +102,7 @@ Public Class LeaveSummary
         Catch ex As Exception
             PageSize = 100
         End Try
+        If PageSize = 0 Then PageSize = 100
         Session("PageSize") = PageSize
 
         ' An empty or non-numeric SelectedValue leaves the id at 0, the same value as the "-
@@ -264,6 +265,7 @@ Public Class LeaveSummary
     Protected Sub drpCompny_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles drpCompny.SelectedIndexChanged
         If drpCompny.SelectedValue = 0 Then
             drpDepartment.DataSource = Nothing
+            drpDepartment.Items.Clear()
         Else
             Dim objMaster As FenreNorLibrary.Masters
             objMaster = New FenreNorLibrary.Masters()
@@ -320,21 +322,27 @@ Public Class LeaveSummary
     Public Sub DoPaging()
         Dim PageNumber As Integer = CInt(Session("PageNumber"))
         Dim TotalPages As Integer = CInt(Session("TotalPages"))
-        ' These clamps change only the local copy. CreateGrid reads Session("PageNumber") itself,
-        ' so the clamped value drives only the label and the buttons.
+        ' The clamped value is stored back in Session("PageNumber"), which CreateGrid reads, and
+        ' it is clamped again once CreateGrid has counted the pages for the current filters.
         If PageNumber >= TotalPages Then PageNumber = TotalPages
         If PageNumber <= 0 Then PageNumber = 1
+        Session("PageNumber") = PageNumber
         CreateGrid()
         TotalPages = CInt(Session("TotalPages"))
+        If PageNumber > TotalPages AndAlso TotalPages > 0 Then
+            PageNumber = TotalPages
+            Session("PageNumber") = PageNumber
+            CreateGrid()
+        End If
         Dim TotalRecords As Integer = Session("TotalRecords")
         Dim PageSize As Integer = Session("PageSize")
         ' For page 3 at 100 per page, the first record is 201. With 50 grid rows, the label reads
         ' 201 to 250.
         Dim FirstRecordOnPage As Integer = (PageSize * (PageNumber - 1)) + 1
         If FirstRecordOnPage > TotalRecords Then
-            FirstRecordOnPage = TotalPages
+            FirstRecordOnPage = 0
         End If
-        lblPage.Text = "Displaying " & FirstRecordOnPage & " to " & (FirstRecordOnPage - 1) + grid1.Rows.Count & " of " & TotalRecords & " records"
+        lblPage.Text = "Displaying " & FirstRecordOnPage & " to " & Math.Max(FirstRecordOnPage - 1, 0) + grid1.Rows.Count & " of " & TotalRecords & " records"
         btnFirst.Enabled = True
         btnPrev.Enabled = True
         btnNext.Enabled = True
@@ -383,7 +391,7 @@ Public Class LeaveSummary
         s.Append(Environment.NewLine)
         For r As Integer = 0 To resultTable.Tables(0).Rows.Count - 1
             For c As Integer = 0 To resultTable.Tables(0).Columns.Count - 1
-                s.Append(resultTable.Tables(0).Rows(r).Item(c).ToString & ",")
+                s.Append(CsvField(resultTable.Tables(0).Rows(r).Item(c).ToString) & ",")
             Next
             s.Append(Environment.NewLine)
         Next
@@ -394,6 +402,13 @@ Public Class LeaveSummary
         Response.End()
 
     End Sub
+
+    Private Function CsvField(ByVal value As String) As String
+        If value.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+            Return """" & value.Replace("""", """""") & """"
+        End If
+        Return value
+    End Function
 
     Protected Sub btnImport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnImport.Click
         ' The import page receives the selected year in the query string.
