@@ -158,13 +158,14 @@ Public Class LeaveSummaryESS
             Dim db As New DataSet
 
             objclsEmployee.GetEmployeeLeaveSummary(db, CInt(drpYear.SelectedValue), empID)
-            ' Assumes the call always returns at least one table. DataBind runs only when rows
-            ' exist.
+            ' Assumes the call always returns at least one table. An empty result is bound as
+            ' well, so rows from an earlier selection are cleared.
             If db.Tables(0).Rows.Count > 0 Then
                 grvList.DataSource = db
                 grvList.DataBind()
             Else
                 grvList.DataSource = Nothing
+                grvList.DataBind()
             End If
         Else
             grvList.DataSource = Nothing
