@@ -8,7 +8,7 @@ Partial Public Class Main
         If (Me.Page.IsPostBack = False) Then
             iframeContent.Attributes.Add("src", "Home.aspx")
         Else
-            Dim loggedUserPermissions As Object = Session("LoggedInUserPermissions")
+            Dim loggedUserPermissions As Object = If(Session("LoggedInUserPermissions"), "")
             If Not loggedUserPermissions = "MainAdmin" Then
                 Select Case osm.SelectedId
                     Case "Companies", "Departments", "Holidays", "ShiftTypes", "LeaveTypes", "AttendanceRules", "Designations", "EmploymentTypes", "HolidayGroups", "MasterSettings"
