@@ -13,7 +13,14 @@ Public Class ProfilePage
 
     Dim strEmpId As String
     Dim strEmpName As String
-    Public Shared pic As Byte() = Nothing
+    Public Shared Property pic As Byte()
+        Get
+            Return TryCast(HttpContext.Current.Session("ProfilePic"), Byte())
+        End Get
+        Set(ByVal value As Byte())
+            HttpContext.Current.Session("ProfilePic") = value
+        End Set
+    End Property
 
     Protected Property FilterCondition As String
         Get
@@ -133,6 +140,8 @@ Public Class ProfilePage
             End If
 
         Catch
+            btnupdate.Enabled = False
+            Page.ClientScript.RegisterStartupScript(Me.GetType(), "ErrorAlert", "alert('Could not load employee details. Please contact admin.');", True)
         End Try
     End Sub
 
@@ -149,13 +158,16 @@ Public Class ProfilePage
 
     Protected Sub grv_EmpList_PageIndexChanging(ByVal sender As Object, ByVal e As GridViewPageEventArgs) Handles grv_EmpList.PageIndexChanging
         grv_EmpList.PageIndex = e.NewPageIndex
-        BindEmployeeList(FilterCondition)
+        BindEmployeeList(If(TryCast(ViewState("SearchCondition"), String), FilterCondition))
     End Sub
     Protected Sub btnupdate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnupdate.Click
         Dim objEmployee As New FenreNorLibrary.EssEmployee
         Dim objPage As New FenreNorLibrary.EssManagement
 
 
+        If Session("ID") Is Nothing OrElse hdntxtId.Value <> Session("ID").ToString Then
+            Return
+        End If
         objEmployee.EmployeeId = hdntxtId.Value
         objEmployee.DOB = txtDOB.Text
         objEmployee.Gender = drpGender.SelectedValue.ToString
@@ -209,6 +221,7 @@ Public Class ProfilePage
 
         '=================================================selected Details Filter-code End
 
+        ViewState("SearchCondition") = FilterCondition
         BindEmployeeList(FilterCondition)
 
     End Sub
@@ -217,28 +230,37 @@ Public Class ProfilePage
 
         If fileUploadImg.HasFile Then
 
+            Dim previousPic As Byte() = pic
             Try
                 pic = fileUploadImg.FileBytes
 
-                Dim ms As MemoryStream = New MemoryStream(pic, 0, pic.Length)
+                Using ms As MemoryStream = New MemoryStream(pic, 0, pic.Length)
 
-                ' Write the file to the Stream
-                ms.Write(pic, 0, pic.Length)
-                ' Create the image and Stream
-                Dim img As System.Drawing.Image = System.Drawing.Image.FromStream(ms)
+                    ' Write the file to the Stream
+                    ms.Write(pic, 0, pic.Length)
+                    ' Create the image and Stream
+                    Using img As System.Drawing.Image = System.Drawing.Image.FromStream(ms)
 
-                Dim objUtilities As New Utilities()
-                objUtilities.ResizeImage(img, 120, 140)
+                        Dim objUtilities As New Utilities()
+                        ' A Using variable can't be replaced, so the resized copy goes in its own variable.
+                        Dim resized As System.Drawing.Image = img
+                        objUtilities.ResizeImage(resized, 120, 140)
 
-                ms = New MemoryStream
-                img.Save(ms, ImageFormat.Jpeg)
-                pic = New Byte(ms.Length - 1) {}
-                ms.Position = 0
-                ms.Read(pic, 0, ms.Length)
+                        Using outMs As MemoryStream = New MemoryStream
+                            resized.Save(outMs, ImageFormat.Jpeg)
+                            pic = New Byte(outMs.Length - 1) {}
+                            outMs.Position = 0
+                            outMs.Read(pic, 0, outMs.Length)
+                        End Using
+                        resized.Dispose()
+                    End Using
+                End Using
 
                 EmployeePic.ImageUrl = "data:image/jpg;base64," + Convert.ToBase64String(pic)
 
             Catch ex As Exception
+                pic = previousPic
+                Page.ClientScript.RegisterStartupScript(Me.GetType(), "ErrorAlert", "alert('The selected file could not be loaded as an image.');", True)
                 Return
 
             End Try
