@@ -36,6 +36,11 @@ Partial Public Class AddEdit_AddEditODRecords
                     Dim ds As New DataSet
                     Dim objEmployeeManagement As New RealBioLibrary.EmployeeManagement
                     objEmployeeManagement.GetEmployeeOnDutyDetails(ds, odId)
+                    If ds.Tables.Count = 0 OrElse ds.Tables(0).Rows.Count = 0 Then
+                        ltlMessage.Text = "Record does not exist."
+                        btnOK.Enabled = False
+                        Exit Sub
+                    End If
                     calfromDate.SelectedDate = CDate(ds.Tables(0).Rows(0).Item("FromDate"))
                     calToDate.SelectedDate = CDate(ds.Tables(0).Rows(0).Item("ToDate"))
                     calInTime.SelectedDate = CDate(ds.Tables(0).Rows(0).Item("InTime"))
