@@ -89,7 +89,11 @@ Public Class ODRecords
             Session("TotalPages") = lTotalPages
 
         Catch ex As Exception
-
+            Me.grid1.DataSource = New DataTable()
+            Me.grid1.DataBind()
+            Session("TotalRecords") = 0
+            Session("TotalPages") = 0
+            ClientScript.RegisterStartupScript(Me.GetType(), "ODRecordsLoadError", "alert('Unable to load on-duty records. Please check the filters and page size.');", True)
         End Try
     End Sub
 
@@ -223,10 +227,10 @@ Public Class ODRecords
         Dim iStartRecord As Integer = iPageSize * (iPageNumber - 1) + 1
 
         If iStartRecord > iTotalRecords Then
-            iStartRecord = iTotalPages
+            iStartRecord = 0
         End If
 
-        Me.lblPage.Text = "Displaying " & iStartRecord & " to " & iStartRecord - 1 + Me.grid1.Rows.Count & " of " & iTotalRecords & " records"
+        Me.lblPage.Text = "Displaying " & iStartRecord & " to " & Math.Max(iStartRecord - 1 + Me.grid1.Rows.Count, 0) & " of " & iTotalRecords & " records"
 
         'Enable / Disable buttons.
         Me.btnFirst.Enabled = True
