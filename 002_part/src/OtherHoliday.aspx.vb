@@ -53,6 +53,9 @@ Partial Public Class OtherHolidayPage
             grvList.DataBind()
 
         Catch ex As Exception
+            grvList.DataSource = Nothing
+            grvList.DataBind()
+            ClientScript.RegisterStartupScript(Me.GetType(), "HolidayLoadError", "<script type='text/javascript'>alert('The holiday list could not be loaded. Please try again later.');</script>")
         End Try
     End Sub
 
