@@ -103,6 +103,7 @@ Partial Public Class PunchRecordPage
             grvList.DataSource = ds
             grvList.DataBind()
         Catch ex As Exception
+            ClientScript.RegisterStartupScript(Me.[GetType](), "BindAttLogsError", "<script type='text/javascript'>alert('Unable to load punch records. Please check the dates and try again.');</script>")
         End Try
     End Sub
 
