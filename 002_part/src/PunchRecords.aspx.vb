@@ -70,6 +70,9 @@ Partial Public Class PunchRecords
             ' Non-numeric page-size text falls back to 100, so the 500000 start value is always
             ' replaced.
             pagesize = CType(txtPageSize.Text, Integer)
+            If pagesize = 0 Then
+                pagesize = 100
+            End If
         Catch ex As Exception
             pagesize = 100
         End Try
@@ -220,10 +223,15 @@ Partial Public Class PunchRecords
 
         ' Page 3 at 100 per page starts at record 201.
         DisplayFrom = (pagesize * (pageNumber - 1)) + 1
-        If DisplayFrom > totalRecords Then
-            DisplayFrom = totalPages
+        If DisplayFrom > totalRecords AndAlso totalPages > 0 Then
+            pageNumber = totalPages
+            Session("PageNumber") = pageNumber
+            CreateGrid()
+            DisplayFrom = (pagesize * (pageNumber - 1)) + 1
+        ElseIf DisplayFrom > totalRecords Then
+            DisplayFrom = 0
         End If
-        lblPage.Text = "Displaying " & DisplayFrom & " to " & DisplayFrom - 1 + Me.grid1.Rows.Count & " of " & totalRecords & " records"
+        lblPage.Text = "Displaying " & DisplayFrom & " to " & Math.Max(DisplayFrom - 1 + Me.grid1.Rows.Count, 0) & " of " & totalRecords & " records"
 
         btnFirst.Enabled = True
         btnPrev.Enabled = True
