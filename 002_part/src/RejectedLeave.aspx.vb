@@ -52,8 +52,9 @@ Public Class RejectedLeave
                        Not DateTime.TryParse(Request.QueryString("Todate").ToString.Replace("#", ""), CultureInfo.InvariantCulture, DateTimeStyles.None, dteTo) Then
                         Exit Sub
                     End If
-                    FilterCondition = FilterCondition & " and EmployeeLeaves.FromDate <= #" & dteTo.ToString("MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "# and EmployeeLeaves.ToDate >=  #" & dteFrom.ToString("MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "# and EmployeeLeaves.Status = 'Rejected' "
+                    FilterCondition = FilterCondition & " and EmployeeLeaves.FromDate <= #" & dteTo.ToString("MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "# and EmployeeLeaves.ToDate >=  #" & dteFrom.ToString("MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "# "
                 End If
+                FilterCondition = FilterCondition & " and EmployeeLeaves.Status = 'Rejected' "
                 If Request.QueryString("EId").ToString() <> "" Then
                     FilterCondition = FilterCondition & " and Employees.EmployeeId LIKE  '" & Request.QueryString("EId").Replace("'", "''") & "%' "
                 End If
@@ -87,6 +88,7 @@ Public Class RejectedLeave
             End If
 
         Catch
+            ClientScript.RegisterStartupScript(Me.[GetType](), "BindError", "<script type='text/javascript'>alert('Unable to load the leave list.');</script>")
         End Try
     End Sub
 
