@@ -58,9 +58,10 @@ Partial Public Class RejectedOD
                 If (Not Request.QueryString("fdate").ToString() = "" AndAlso Not Request.QueryString("Todate").ToString() = "" AndAlso IsDate(Request.QueryString("fdate").ToString()) AndAlso IsDate(Request.QueryString("Todate").ToString())) Then
 
 
-                    Me.FilterCondition += " and EmployeeOnDutyRecords.FromDate <= #" & Request.QueryString("Todate").ToString() & "# and EmployeeOnDutyRecords.ToDate >= #" & Request.QueryString("fdate").ToString() & "# and EmployeeOnDutyRecords.Status = 'Rejected' "
+                    Me.FilterCondition += " and EmployeeOnDutyRecords.FromDate <= #" & CDate(Request.QueryString("Todate").ToString()).ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "# and EmployeeOnDutyRecords.ToDate >= #" & CDate(Request.QueryString("fdate").ToString()).ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "# "
 
                 End If
+                Me.FilterCondition += " and EmployeeOnDutyRecords.Status = 'Rejected' "
                 If (Not Request.QueryString("EId").ToString() = "") Then
                     Me.FilterCondition += " and Employees.EmployeeId LIKE  '" + Request.QueryString("EId").Replace("'", "''") + "%' "
                 End If
@@ -93,7 +94,7 @@ Partial Public Class RejectedOD
             End If
 
         Catch ex As Exception
-
+            Me.Page.ClientScript.RegisterStartupScript(Me.GetType(), "ErrorAlert", "alert('Could not able to load OD entries. Please contact admin.');", True)
         End Try
 
     End Sub
