@@ -30,6 +30,7 @@ Partial Public Class SaveDeviceOperations
         trIpAddressMask.Visible = False
         trIpAddressGateway.Visible = False
         trEnroll.Visible = False
+        trUserId.Visible = False
         lblOpName.Text = cmd
         If cmd = "AddUser" OrElse cmd = "UpdateUser" Then
             trGroupId.Visible = True
