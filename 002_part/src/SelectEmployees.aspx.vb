@@ -21,9 +21,13 @@ Partial Class AddEdit_SelectEmployees
         Dim body As HtmlGenericControl = TryCast(Master.FindControl("body"), HtmlGenericControl)
         body.Attributes.Add("onLoad", "assignEventsToCheckboxes();")
 
-        ' This runs on every request, postbacks included, so the grid is rebound and PageNumber is
-        ' set to 1 before any button handler runs.
-        btnFirst_Click(sender, e)
+        ' This runs on every request, postbacks included, so the grid is rebound before any button
+        ' handler runs; PageNumber is set to 1 only on the first load.
+        If Page.IsPostBack Then
+            DoPaging()
+        Else
+            btnFirst_Click(sender, e)
+        End If
 
         If (Not Page.IsPostBack) Then
             ' This holds an empty string until btnOK replaces it with a List(Of String).
@@ -96,7 +100,7 @@ Partial Class AddEdit_SelectEmployees
 
         ' The last record shown counts the rows actually bound; for example, page 3 at size 100
         ' with 45 rows reads 201 to 245.
-        lblPage.Text = "Displaying " & _firstRecord & " to " & (_firstRecord - 1 + Dg_Employees.Rows.Count) & " of " & _rowCount & " records"
+        lblPage.Text = "Displaying " & _firstRecord & " to " & (Math.Max(_firstRecord - 1, 0) + Dg_Employees.Rows.Count) & " of " & _rowCount & " records"
 
         btnFirst.Enabled = True
         btnPrev.Enabled = True
@@ -132,6 +136,7 @@ Partial Class AddEdit_SelectEmployees
         Dim _pageSize As Integer
         Try
             _pageSize = CInt(txtPageSize.Text)
+            If _pageSize = 0 Then _pageSize = 100
         Catch ex As Exception
             ' An empty or non-numeric page size falls back to 100 rows.
             _pageSize = 100
