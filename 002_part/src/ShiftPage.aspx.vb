@@ -67,6 +67,10 @@ Public Class ShiftPage
         ' Uses the month's display text, not its value, giving "01-<month text>-<year>". It is
         ' sent as SpecificMonth instead of fdate/Todate.
         Dim strdt As String = "01" & "-" & drpMonth.SelectedItem.Text & "-" & drpYears.SelectedValue
+        ' Page_Load has already registered the redirect when the session is gone.
+        If Session("EmpRole") Is Nothing Then
+            Exit Sub
+        End If
         If Session("EmpRole").ToString() = "Normal User" Then
             shiftIframe.Attributes.Add("src", "SelfshiftPage.aspx?SpecificMonth=" & strdt & "")
         Else
