@@ -205,6 +205,7 @@ Partial Class ShiftScheduling
 
         If drpCompny.SelectedValue = 0 Then
             drpDepartment.DataSource = Nothing
+            drpDepartment.Items.Clear()
             Exit Sub
         End If
 
@@ -327,10 +328,10 @@ Partial Class ShiftScheduling
         Dim pageSize As Integer = Session("PageSize")
 
         Dim displayingStart As Integer = (pageSize * (pageNumber - 1)) + 1
-        If displayingStart > totalRecords Then displayingStart = totalPages
+        If displayingStart > totalRecords Then displayingStart = 0
 
 
-        lblPage.Text = "Displaying " & displayingStart & " to " & (displayingStart - 1 + grid1.Rows.Count) & " of " & totalRecords & " records"
+        lblPage.Text = "Displaying " & displayingStart & " to " & Math.Max(displayingStart - 1 + grid1.Rows.Count, 0) & " of " & totalRecords & " records"
 
         btnFirst.Enabled = True
         btnPrev.Enabled = True
