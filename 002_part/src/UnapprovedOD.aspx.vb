@@ -75,7 +75,7 @@ Partial Public Class UnapprovedOD
                 grvODList.Columns(12).Visible = False
             End If
         Catch ex As Exception
-
+            Me.Page.ClientScript.RegisterStartupScript(Me.GetType(), "ErrorAlert", "alert('Could not able to load OD entries. Please contact admin.');", True)
         End Try
     End Sub
 
@@ -85,6 +85,7 @@ Partial Public Class UnapprovedOD
     End Sub
 
     Protected Sub grdselfOD_RowCommand(sender As Object, e As GridViewCommandEventArgs)
+        If e.CommandName = "Page" Then Exit Sub
         grdselfOD.Columns(2).Visible = True
         Dim objODEntry As New FenreNorLibrary.EssEmployee
         Dim marg As New FenreNorLibrary.EssManagement
@@ -116,6 +117,7 @@ Partial Public Class UnapprovedOD
     End Sub
 
     Protected Sub grvODList_RowCommand(sender As Object, e As GridViewCommandEventArgs)
+        If e.CommandName = "Page" Then Exit Sub
         grvODList.Columns(2).Visible = True
         grvODList.Columns(12).Visible = True
         Dim objODEntry As New FenreNorLibrary.EssEmployee
