@@ -34,6 +34,7 @@ Public Class UploadEmployeePayslip
         ' Zero is the value of the "- Select -" row, meaning no department is chosen.
         If CDbl(drpDepartment.SelectedValue) = 0 Then
             drpEmployee.DataSource = Nothing
+            drpEmployee.Items.Clear()
         Else
             Dim objEmployee As New EmployeeManagement
             Dim dsEmployees As New DataSet
@@ -120,6 +121,8 @@ Public Class UploadEmployeePayslip
             ltlMessage.Text = "Document Name is mandatory"
         ElseIf Not fileUpload.HasFile Then
             ltlMessage.Text = "Please select a File."
+        ElseIf drpEmployee.SelectedValue = "0" Then
+            ltlMessage.Text = "Please select an Employee."
         Else
             ValidateFile(blnValid)
             If Not blnValid Then
@@ -182,6 +185,8 @@ Public Class UploadEmployeePayslip
         ' Company 0 is the "- Select -" row, so no departments are queried for it.
         If CDbl(drpCompny.SelectedValue) = 0 Then
             drpDepartment.DataSource = Nothing
+            drpDepartment.Items.Clear()
+            drpDepartment.Items.Add(New System.Web.UI.WebControls.ListItem("- Select -", "0"))
         Else
             Dim objMasters As New Masters
             Dim dsDepartments As New DataSet
