@@ -11,12 +11,10 @@ Partial Public Class AddEdit_AddLeaveRecord
         Dim Body As Web.UI.HtmlControls.HtmlGenericControl = TryCast(Master.FindControl("body"), Web.UI.HtmlControls.HtmlGenericControl)
         'add the javascript event to the body
         Body.Attributes.Add("onLoad", "assignEventsToCheckboxes();")
-        ' This runs on postbacks too, before the clicked button's handler, so Session PageNumber
-        ' is 1 and the grid is rebound each time a handler starts.
-        btnFirst_Click(sender, e)
-        ' Drop-down items and default dates are filled only once, and view state keeps them across
-        ' postbacks.
+        ' The first grid page, drop-down items and default dates are filled only once, and view
+        ' state keeps them across postbacks.
         If Not IsPostBack Then
+            btnFirst_Click(sender, e)
             LoadDropDownList()
             calfromDate.SelectedDate = DateTime.Now
             calToDate.SelectedDate = DateTime.Now
@@ -55,6 +53,7 @@ Partial Public Class AddEdit_AddLeaveRecord
         Dim TotalPages As Integer = CInt(Session("TotalPages"))
         If PageNumber >= TotalPages Then PageNumber = TotalPages
         If PageNumber <= 0 Then PageNumber = 1
+        Session("PageNumber") = PageNumber
 
         CreateGrid()
 
@@ -65,8 +64,8 @@ Partial Public Class AddEdit_AddLeaveRecord
         ' Example: PageSize 100 on page 3 gives 201, and the label then shows 201 to 200 plus the
         ' rows bound.
         Dim StartRecord As Integer = PageSize * (PageNumber - 1) + 1
-        If StartRecord > TotalRecords Then StartRecord = TotalPages
-        lblPage.Text = "Displaying " & StartRecord & " to " & StartRecord - 1 + Dg_Employees.Rows.Count & " of " & TotalRecords & " records"
+        If StartRecord > TotalRecords Then StartRecord = 0
+        lblPage.Text = "Displaying " & StartRecord & " to " & Math.Max(StartRecord - 1 + Dg_Employees.Rows.Count, 0) & " of " & TotalRecords & " records"
 
         btnFirst.Enabled = True
         btnPrev.Enabled = True
@@ -77,7 +76,7 @@ Partial Public Class AddEdit_AddLeaveRecord
             btnFirst.Enabled = False
             btnPrev.Enabled = False
         End If
-        If PageNumber = TotalPages Then
+        If PageNumber >= TotalPages Then
             btnNext.Enabled = False
             btnLast.Enabled = False
         End If
@@ -108,11 +107,15 @@ Partial Public Class AddEdit_AddLeaveRecord
             End If
             d = d.AddDays(1)
         End While
-        ' 1900-01-01 is sent when the approved date is blank or cannot be parsed.
+        ' 1900-01-01 is sent when the approved date is blank.
         Dim ApprovedDate As DateTime = CDate("1900-01-01")
         Try
             ApprovedDate = CDate(txtApprovedDate.Text)
         Catch ex As Exception
+            If txtApprovedDate.Text.Trim() <> "" Then
+                ltlMessage.Text = "Approved date is not valid."
+                Return
+            End If
         End Try
         Dim IsDuplicate As Integer = 0
 
@@ -129,11 +132,11 @@ Partial Public Class AddEdit_AddLeaveRecord
         End Select
         Dim LeaveDays As Integer = DateDiff(DateInterval.Day, calfromDate.SelectedDate, calToDate.SelectedDate) + 1
         Dim EmployeeMgmt As New FenreNorLibrary.EmployeeManagement()
+        Dim DuplicateFound As Integer = 0
         For Each hRow As Hashtable In Dg_Employees.SelectedRecords
             Dim LastId As Integer = 0
-            ' This is reset for each employee, so after the loop it reflects only the last one.
-            ' Records for earlier employees have already been added even when a duplicate is
-            ' reported.
+            ' This is reset for each employee; DuplicateFound keeps whether any of them was a duplicate.
+            ' Records for the other employees are still added when a duplicate is reported.
             IsDuplicate = 0
             ' The same quote removal and # substitution are applied to all three free-text fields,
             ' so keep them identical.
@@ -141,8 +144,9 @@ Partial Public Class AddEdit_AddLeaveRecord
             If IsDuplicate = 0 Then
                 EmployeeMgmt.RecalculateLeaves(calfromDate.SelectedDate.Year, CInt(hRow("Id").ToString()))
             End If
+            If IsDuplicate = 1 Then DuplicateFound = 1
         Next
-        If IsDuplicate = 1 Then
+        If DuplicateFound = 1 Then
             ltlMessage.Text = "Error: Duplicate Record."
             Return
         End If
@@ -168,6 +172,7 @@ Partial Public Class AddEdit_AddLeaveRecord
         Dim PageSize As Integer
         Try
             PageSize = CInt(txtPageSize.Text)
+            If PageSize = 0 Then PageSize = 100
         Catch ex As Exception
             ' Non-numeric page size text falls back to 100 rows.
             PageSize = 100
@@ -222,6 +227,7 @@ Partial Public Class AddEdit_AddLeaveRecord
         ' 0 is the "- Select -" placeholder row.
         If CDbl(drpCompny.SelectedValue) = 0 Then
             drpDepartment.DataSource = Nothing
+            drpDepartment.Items.Clear()
             Return
         End If
         Dim objMaster As New FenreNorLibrary.Masters()
