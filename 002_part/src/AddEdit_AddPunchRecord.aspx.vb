@@ -17,10 +17,9 @@ Partial Class AddEdit_AddPunchRecord
         ' Each load sets the body's onLoad to assignEventsToCheckboxes(), so the grid checkboxes
         ' are wired again after every postback re-renders them.
         attributeBody.Attributes.Add("onLoad", "assignEventsToCheckboxes();")
-        ' The grid is rebuilt on page 1 for every request, postbacks included, before any button
-        ' handler runs; paging handlers then rebuild it for their own page.
-        btnFirst_Click(sender, e)
+        ' The first grid page is filled only on the first load; paging handlers rebuild it for their own page.
         If Not IsPostBack Then
+            btnFirst_Click(sender, e)
             lblLogId.Text = 0
 
             LoadDropDownList()
@@ -58,22 +57,23 @@ Partial Class AddEdit_AddPunchRecord
 
             Dim id As Hashtable
             Dim filePath As Integer
+            Dim DuplicateFound As Integer = 0
 
             ' One punch record is added per selected employee.
             For Each id In Dg_Employees.SelectedRecords
 
-                ' filePath is reset before each call, so after the loop it holds only what the
-                ' last call returned.
+                ' filePath is reset before each call; DuplicateFound keeps whether any call found a duplicate.
                 filePath = 0
 
                 ' Apostrophes are stripped from the code, and each "#" becomes "@123456", before
                 ' it is stored.
                 objAttendance.AddEmployeePunchRecord(id("EmployeeId").ToString(), Me.drpDeviceName.SelectedValue, calLogeDate.SelectedDate, txtCode.Text.Replace("'", "").Replace("#", "@123456"), DateTime.Now, 1, LogId, filePath, Session.Item("SystemUserId"))
+                If filePath = 1 Then DuplicateFound = 1
 
             Next
 
 
-            If filePath = 1 Then
+            If DuplicateFound = 1 Then
                 Me.ltlMessage.Text = "Error: Duplicate Record."
                 Exit Sub
             Else
@@ -121,8 +121,7 @@ Partial Class AddEdit_AddPunchRecord
         ' PageNumber drops to 0 and the next line raises it to 1.
         If PageNumber >= TotalPages Then PageNumber = TotalPages
         If PageNumber <= 0 Then PageNumber = 1
-        ' CreateGrid reads Session("PageNumber"), not this clamped local, which only drives the
-        ' label and buttons.
+        Session("PageNumber") = PageNumber
         CreateGrid()
         TotalPages = Session("TotalPages")
         Dim TotalRecords As Integer = Session("TotalRecords")
@@ -130,8 +129,8 @@ Partial Class AddEdit_AddPunchRecord
         ' For example, PageSize 100 on page 3 gives 201; with 50 rows shown the label reads 201 to
         ' 250.
         Dim FirstRecordOnPage As Integer = (PageSize * (PageNumber - 1)) + 1
-        If FirstRecordOnPage > TotalRecords Then FirstRecordOnPage = TotalPages
-        lblPage.Text = "Displaying " & FirstRecordOnPage & " to " & (FirstRecordOnPage - 1) + Dg_Employees.Rows.Count & " of " & TotalRecords & " records"
+        If FirstRecordOnPage > TotalRecords Then FirstRecordOnPage = 0
+        lblPage.Text = "Displaying " & FirstRecordOnPage & " to " & Math.Max(FirstRecordOnPage - 1 + Dg_Employees.Rows.Count, 0) & " of " & TotalRecords & " records"
 
         btnFirst.Enabled = True
         btnPrev.Enabled = True
@@ -143,7 +142,7 @@ Partial Class AddEdit_AddPunchRecord
         End If
         ' A single page makes both this and the PageNumber = 1 check true, disabling all four
         ' buttons.
-        If PageNumber = TotalPages Then
+        If PageNumber >= TotalPages Then
             btnNext.Enabled = False
             btnLast.Enabled = False
         End If
@@ -164,6 +163,7 @@ Partial Class AddEdit_AddPunchRecord
         Dim PageSize As Integer
         Try
             PageSize = txtPageSize.Text
+            If PageSize = 0 Then PageSize = 100
         Catch ex As Exception
             ' Page size text that is not a number falls back to 100.
             PageSize = 100
