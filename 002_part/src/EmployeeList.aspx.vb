@@ -92,6 +92,7 @@ Partial Public Class EmployeeList
         Try
             ' Empty, non-numeric, or values above 32767 fall back to a page size of 100.
             iPageSize = Convert.ToInt16(txtPageSize.Text)
+            If iPageSize = 0 Then iPageSize = 100
         Catch ex As Exception
             iPageSize = 100
         End Try
@@ -192,7 +193,7 @@ Partial Public Class EmployeeList
     End Sub
 
     Protected Sub btnNext_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNext.Click
-        ' There is no upper bound here; DoPaging limits its own copy to TotalPages.
+        ' There is no upper bound here; DoPaging limits it to TotalPages.
         Session("PageNumber") = Session("PageNumber") + 1
 
         DoPaging()
@@ -222,8 +223,7 @@ Partial Public Class EmployeeList
 
         If iCurPage <= 0 Then iCurPage = 1
 
-        ' CreateGrid reads the page from Session("PageNumber"), not the clamped iCurPage. The
-        ' clamped value drives only the label and button states.
+        Session("PageNumber") = iCurPage
         CreateGrid()
 
         ' Update the paging information.
@@ -234,12 +234,12 @@ Partial Public Class EmployeeList
         ' 201.
         Dim iFrom As Integer = (iPageSize * (iCurPage - 1)) + 1
         If iFrom > iTotalRecords Then
-            iFrom = iTotalPages
+            iFrom = 0
         End If
 
         ' The last record number counts the rows actually bound. For example, 201 + 45 - 1 = 245
         ' on a short final page.
-        lblPage.Text = "Displaying " & iFrom & " to " & (iFrom - 1 + grid1.Rows.Count) & " of " & iTotalRecords & " records"
+        lblPage.Text = "Displaying " & iFrom & " to " & Math.Max(iFrom - 1 + grid1.Rows.Count, 0) & " of " & iTotalRecords & " records"
 
         btnFirst.Enabled = True
         btnPrev.Enabled = True
@@ -251,7 +251,7 @@ Partial Public Class EmployeeList
             btnPrev.Enabled = False
         End If
 
-        If iCurPage = iTotalPages Then
+        If iCurPage >= iTotalPages Then
             btnNext.Enabled = False
             btnLast.Enabled = False
         End If
