@@ -80,6 +80,11 @@ Partial Class AddEdit_AddEditLeaveRecord
                     Dim leaveRecord As New DataSet
                     Dim empMng As New FenreNorLibrary.EmployeeManagement
                     empMng.GetEmployeeLeaveDetails(leaveRecord, leaveRecordId)
+                    If leaveRecord.Tables(0).Rows.Count = 0 Then
+                        ltlMessage.Text = "Record does not exist."
+                        btnOK.Enabled = False
+                        Exit Sub
+                    End If
                     calfromDate.SelectedDate = CDate(leaveRecord.Tables(0).Rows(0)("FromDate"))
                     calToDate.SelectedDate = CDate(leaveRecord.Tables(0).Rows(0)("ToDate"))
                     drpLeaveType.SelectedValue = leaveRecord.Tables(0).Rows(0)("LeaveTypeId")
@@ -160,7 +165,10 @@ Partial Class AddEdit_AddEditLeaveRecord
         Try
             approvedDate = CDate(txtApprovedDate.Text)
         Catch ex As Exception
-
+            If txtApprovedDate.Text.Trim() <> "" Then
+                ltlMessage.Text = "Approved date is not valid."
+                Exit Sub
+            End If
         End Try
 
         Dim leaveValue As Double = 1
