@@ -103,11 +103,15 @@ Partial Public Class AddEdit_AddODRecord
             End If
             d = d.AddDays(1)
         End While
-        ' 1900-01-01 is sent when the approved date is blank or cannot be parsed.
+        ' 1900-01-01 is sent when the approved date is blank.
         Dim ApprovedDate As DateTime = CDate("1900-01-01")
         Try
             ApprovedDate = CDate(txtApprovedDate.Text)
         Catch ex As Exception
+            If txtApprovedDate.Text.Trim() <> "" Then
+                ltlMessage.Text = "Approved date is not valid."
+                Exit Sub
+            End If
         End Try
         Dim IsDuplicate As Integer = 0
 
