@@ -42,6 +42,12 @@ Public Class AddEdit_AddEditCompanyDocument
                 If _CompanyDocumentId <> 0 Then
                     btnOK.Text = "Save"
                     oMaster.GetCompanyDocumentDetails(ds, _CompanyDocumentId)
+                    If (ds.Tables(0).Rows.Count = 0) Then
+                        ltlMessage.Text = "Document not found."
+                        btnOK.Enabled = False
+                        btnDownload.Visible = False
+                        Exit Sub
+                    End If
                     calDocumentDate.SelectedDate = ds.Tables(0).Rows(0)("DocumentDate")
                     txtDocumentName.Text = ds.Tables(0).Rows(0)("DocumentName")
                     txtDescription.Text = ds.Tables(0).Rows(0)("Description")
@@ -130,9 +136,11 @@ Public Class AddEdit_AddEditCompanyDocument
             context.Response.ClearHeaders()
             context.Response.ClearContent()
             context.Response.AppendHeader("content-length", DocBytes.Length.ToString())
-            context.Response.AppendHeader("content-disposition", "attachment; filename=" + sFileName)
+            context.Response.AppendHeader("content-disposition", "attachment; filename=""" + sFileName + """")
 
             context.Response.BinaryWrite(DocBytes)
+            context.Response.Flush()
+            context.Response.SuppressContent = True
 
             context.ApplicationInstance.CompleteRequest()
         End If
