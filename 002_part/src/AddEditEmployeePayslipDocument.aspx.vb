@@ -12,7 +12,7 @@ Partial Class AddEdit_employee_AddEditEmployeePayslipDocument
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then
             btnOK.Text = "Add"
-            lblEmployeeId.Text = Request.QueryString("EmployeeId")
+            lblEmployeeId.Text = Server.HtmlEncode(Request.QueryString("EmployeeId"))
             lblEmployeeDocumentId.Text = 0
             LoadDropDownList()
             Dim objEmployee As New EmployeeManagement
@@ -35,6 +35,12 @@ Partial Class AddEdit_employee_AddEditEmployeePayslipDocument
                     End If
 
                     objEmployee.GetEmployeePayslipDocumentDetails(dsEmployeeDocument, intEmployeeDocumentId)
+                    If (dsEmployeeDocument.Tables(0).Rows.Count = 0) Then
+                        ltlMessage.Text = "Document not found."
+                        btnOK.Enabled = False
+                        btnDownload.Visible = False
+                        Exit Sub
+                    End If
 
                     If CDate(dsEmployeeDocument.Tables(0).Rows(0).Item("DocumentDate")).Month.ToString.Length = 1 Then
                         drpPayslipMonth.SelectedValue = CDate(dsEmployeeDocument.Tables(0).Rows(0).Item("DocumentDate")).Month
