@@ -14,7 +14,7 @@ Partial Class AddEdit_employee_AddEditEmployeeDocument
         If Not IsPostBack Then
 
             btnOK.Text = "Add"
-            lblEmployeeId.Text = Request.QueryString("EmployeeId")
+            lblEmployeeId.Text = Server.HtmlEncode(Request.QueryString("EmployeeId"))
             lblEmployeeDocumentId.Text = 0
 
             Dim empManagement As New EmployeeManagement
