@@ -70,8 +70,10 @@ Public Class CompanyDocument
                 context.Response.ClearHeaders()
                 context.Response.ClearContent()
                 context.Response.AppendHeader("content-length", bytes.Length.ToString())
-                context.Response.AppendHeader("content-disposition", "attachment; filename=" & strFileName)
+                context.Response.AppendHeader("content-disposition", "attachment; filename=""" & strFileName & """")
                 context.Response.BinaryWrite(bytes)
+                context.Response.Flush()
+                context.Response.SuppressContent = True
                 context.ApplicationInstance.CompleteRequest()
             End If
         End If
