@@ -93,8 +93,10 @@ Public Class DownloadPayslip
                 currentContext.Response.ClearContent()
                 currentContext.Response.AppendHeader("content-length", b.Length.ToString())
                 currentContext.Response.AppendHeader("content-disposition",
-                                         "attachment; filename=" & strFilename)
+                                         "attachment; filename=""" & strFilename & """")
                 currentContext.Response.BinaryWrite(b)
+                currentContext.Response.Flush()
+                currentContext.Response.SuppressContent = True
                 currentContext.ApplicationInstance.CompleteRequest()
 
             End If
