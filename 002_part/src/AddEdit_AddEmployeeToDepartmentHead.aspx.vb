@@ -6,7 +6,7 @@ Partial Class AddEdit_AddEmployeeToDepartmentHead
     Inherits System.Web.UI.Page
 
     Protected Sub btnBack_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBack.Click
-        Response.Redirect("~/AddEdit/AddEditDepartmentHeads.aspx?code=" + Request.QueryString("Code").ToString + "&Name=" + Request.QueryString("Name") + "")
+        Response.Redirect("~/AddEdit/AddEditDepartmentHeads.aspx?code=" + Server.UrlEncode(Request.QueryString("Code").ToString) + "&Name=" + Server.UrlEncode(Request.QueryString("Name")) + "")
     End Sub
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
