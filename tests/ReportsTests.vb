@@ -63,7 +63,7 @@ Public Class ReportsTests
     Public Sub MonthlyReportListsTheMonthsDaysPerEmployeeOver31DaysAtMost()
         Dim csv = Report("MonthlyReports", "DTFromDate", "01/Mar/2025", "DTToDate", "10/Apr/2025", "txtEmployeeId", Tag, "chkRecalculate", "on").Html, rows = DataOf(csv, "MonthlyStatusTable")
         Assert.Contains("ToDate,31-Mar-2025", csv)
-        Assert.Equal({"Mar-2025", "P", "09:05", "18:10", "9:5", "A"}, {"AttendanceMonth", "Status3", "In3", "Out3", "Duration3", "Status5"}.Select(Function(c) RowOf(rows, E1)(c)))
+        Assert.Equal({"Mar-2025", "P", "09:05", "18:10", "9:05", "A"}, {"AttendanceMonth", "Status3", "In3", "Out3", "Duration3", "Status5"}.Select(Function(c) RowOf(rows, E1)(c)))
         Assert.Equal({"L", "1"}, {"Status4", "Leave"}.Select(Function(c) RowOf(rows, E2)(c)))
     End Sub
 

@@ -464,13 +464,13 @@ Partial Public Class GenerateReport
                             propertyInfoOut.SetValue(ReportProcessingRow, Convert.ChangeType(oDate.ToString("HH:mm"), propertyInfoStatus.PropertyType), Nothing)
                             Dim durationTime As Integer = AttendanceDataSet.Tables("Attendance").Rows(k)("WorkDuration")
                             ' This is the same hour and minute split as in the daily branch.
-                            ' Minutes are not zero-padded, so 65 minutes becomes "1:5".
+                            ' Minutes are zero-padded, so 65 minutes becomes "1:05".
                             Dim durationHr As Integer = durationTime / 60
                             Dim durationMin As Integer = durationTime Mod 60
                             If (durationHr * 60) + durationMin > durationTime Then
                                 durationHr -= 1
                             End If
-                            propertyInfoDuration.SetValue(ReportProcessingRow, Convert.ChangeType(durationHr & ":" & durationMin, propertyInfoStatus.PropertyType), Nothing)
+                            propertyInfoDuration.SetValue(ReportProcessingRow, Convert.ChangeType(durationHr & ":" & durationMin.ToString("00"), propertyInfoStatus.PropertyType), Nothing)
 
                             durationTime = AttendanceDataSet.Tables("Attendance").Rows(k)("OverStay")
                             durationHr = durationTime / 60
@@ -478,7 +478,7 @@ Partial Public Class GenerateReport
                             If (durationHr * 60) + durationMin > durationTime Then
                                 durationHr -= 1
                             End If
-                            propertyInfoOverStay.SetValue(ReportProcessingRow, Convert.ChangeType(durationHr & ":" & durationMin, propertyInfoStatus.PropertyType), Nothing)
+                            propertyInfoOverStay.SetValue(ReportProcessingRow, Convert.ChangeType(durationHr & ":" & durationMin.ToString("00"), propertyInfoStatus.PropertyType), Nothing)
 
                             propertyInfoShift.SetValue(ReportProcessingRow, Convert.ChangeType(AttendanceDataSet.Tables("Attendance").Rows(k)("ShiftCode").ToString, propertyInfoStatus.PropertyType), Nothing)
                             ' ShiftCode is overwritten on every matching day, so it ends up
@@ -519,13 +519,13 @@ Partial Public Class GenerateReport
                     ReportProcessingRow.Leave = leaves
                     Dim durationtotalduration As Integer = totalduration
                     ' Monthly totals use the same correction. Example: 605 minutes of work becomes
-                    ' "10:5".
+                    ' "10:05".
                     Dim durationtotalhour As Integer = durationtotalduration / 60
                     Dim durationtotalminutes As Integer = durationtotalduration Mod 60
                     If (durationtotalhour * 60) + durationtotalminutes > durationtotalduration Then
                         durationtotalhour -= 1
                     End If
-                    ReportProcessingRow.TotalDuration = durationtotalhour & ":" & durationtotalminutes
+                    ReportProcessingRow.TotalDuration = durationtotalhour & ":" & durationtotalminutes.ToString("00")
                     durationtotalhour = 0 : durationtotalminutes = 0
                     durationtotalduration = totalbreak
                     durationtotalhour = durationtotalduration / 60
@@ -533,7 +533,7 @@ Partial Public Class GenerateReport
                     If (durationtotalhour * 60) + durationtotalminutes > durationtotalduration Then
                         durationtotalhour -= 1
                     End If
-                    ReportProcessingRow.TotalBreakHrs = durationtotalhour & ":" & durationtotalminutes
+                    ReportProcessingRow.TotalBreakHrs = durationtotalhour & ":" & durationtotalminutes.ToString("00")
                     ReportDataSet1.MonthlyStatusTable.Rows.Add(ReportProcessingRow)
                     intLoop += 1
                 End While
