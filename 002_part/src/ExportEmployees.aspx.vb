@@ -60,6 +60,10 @@ Partial Class ExportEmployees
             ltlMessage.Text = "Please select a company"
             Exit Sub
         End If
+        If Not UserHasCompany(iCompanyId) Then
+            ltlMessage.Text = "Please select a company"
+            Exit Sub
+        End If
         If Not (Integer.TryParse(drpDepartment.SelectedValue, iDepartmentId)) OrElse iDepartmentId = 0 Then
             ltlMessage.Text = "Please select a department"
             Exit Sub
@@ -133,6 +137,16 @@ Partial Class ExportEmployees
             End If
         Next
         Return sbName.ToString()
+    End Function
+
+    Private Function UserHasCompany(ByVal companyId As Integer) As Boolean
+        Dim objCom As New Masters
+        Dim dsCom As New DataSet()
+        objCom.GetCompanies(dsCom, CInt(Session.Item("SystemUserId")))
+        For Each dr As DataRow In dsCom.Tables(0).Rows
+            If Convert.ToInt32(dr.Item("CompanyId")) = companyId Then Return True
+        Next
+        Return False
     End Function
 
 End Class
