@@ -12,7 +12,14 @@ Partial Class AddEdit_EditEmployee
     Public Shared EmployeeFace() As Byte = Nothing
     Public Shared EmployeeFpCount As Integer = 0
     Public Shared EmployeeFaceCount As Integer = 0
-    Public Shared pic() As Byte = Nothing
+    Public Shared Property pic As Byte()
+        Get
+            Return TryCast(HttpContext.Current.Session("EmployeePic"), Byte())
+        End Get
+        Set(ByVal value As Byte())
+            HttpContext.Current.Session("EmployeePic") = value
+        End Set
+    End Property
     Public Shared HolidayGroupDefaultId As Integer
     Protected Sub btnBack_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnBack.Click
         Response.Redirect("~/EmployeeList.aspx")
@@ -502,7 +509,7 @@ Partial Class AddEdit_EditEmployee
                 img.Save(stream, Drawing.Imaging.ImageFormat.Jpeg)
 
 
-                ReDim pic(CInt(stream.Length - 1))
+                pic = New Byte(CInt(stream.Length - 1)) {}
 
                 stream.Position = 0
                 stream.Read(pic, 0, stream.Length)
