@@ -39,9 +39,10 @@ Partial Public Class ApprovedLeave
                     Dim toLiteral As String = ToDateLiteral(Request.QueryString("Todate").ToString())
                     Dim fromDateLiteral As String = ToDateLiteral(Request.QueryString("fdate").ToString())
                     If (toLiteral IsNot Nothing AndAlso fromDateLiteral IsNot Nothing) Then
-                        FilterCondition = FilterCondition & " and EmployeeLeaves.FromDate <= " & toLiteral & " and EmployeeLeaves.ToDate >=  " & fromDateLiteral & " and EmployeeLeaves.Status = 'Approved' "
+                        FilterCondition = FilterCondition & " and EmployeeLeaves.FromDate <= " & toLiteral & " and EmployeeLeaves.ToDate >=  " & fromDateLiteral & " "
                     End If
                 End If
+                FilterCondition = FilterCondition & " and EmployeeLeaves.Status = 'Approved' "
 
                 If (Request.QueryString("EId").ToString() <> "") Then
                     FilterCondition = FilterCondition & " and Employees.EmployeeId LIKE  '" & Request.QueryString("EId").Replace("'", "''") & "%' "
@@ -92,7 +93,7 @@ Partial Public Class ApprovedLeave
             End If
 
         Catch ex As Exception
-
+            ClientScript.RegisterStartupScript(Me.[GetType](), "BindError", "<script type='text/javascript'>alert('Unable to load the leave list.');</script>")
         End Try
     End Sub
 #End Region
