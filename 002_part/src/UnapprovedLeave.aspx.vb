@@ -57,9 +57,10 @@ Public Class UnapprovedLeave
 
                 If (Not Request.QueryString("fdate").ToString() = "") Then
                     If (Not Request.QueryString("Todate").ToString() = "") Then
-                        FilterCondition = FilterCondition & " and EmployeeLeaves.FromDate <= #" & Request.QueryString("Todate").ToString().Replace("#", "").Replace("'", "") & "# and EmployeeLeaves.ToDate >=  #" & Request.QueryString("fdate").ToString().Replace("#", "").Replace("'", "") & "# and EmployeeLeaves.Status = 'Applied' "
+                        FilterCondition = FilterCondition & " and EmployeeLeaves.FromDate <= #" & Request.QueryString("Todate").ToString().Replace("#", "").Replace("'", "") & "# and EmployeeLeaves.ToDate >=  #" & Request.QueryString("fdate").ToString().Replace("#", "").Replace("'", "") & "# "
                     End If
                 End If
+                FilterCondition = FilterCondition & " and EmployeeLeaves.Status = 'Applied' "
 
                 If (Not Request.QueryString("EId").ToString() = "") Then
                     FilterCondition = FilterCondition & " and Employees.EmployeeId LIKE  '" & Request.QueryString("EId").Replace("'", "''") & "%' "
@@ -106,6 +107,7 @@ Public Class UnapprovedLeave
                 grv_LaeveList.Columns(14).Visible = False
             End If
         Catch
+            ClientScript.RegisterStartupScript(Me.[GetType](), "BindError", "<script type='text/javascript'>alert('Unable to load the leave list.');</script>")
         End Try
     End Sub
 
@@ -120,6 +122,7 @@ Public Class UnapprovedLeave
     End Sub
 
     Protected Sub grdselfleave_RowCommand(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewCommandEventArgs)
+        If e.CommandName = "Page" Then Exit Sub
         grdselfleave.Columns(2).Visible = True
         grdselfleave.Columns(8).Visible = True
         grdselfleave.Columns(7).Visible = True
