@@ -40,8 +40,9 @@ Partial Public Class UnapprovedOD
                 End If
 
                 If Not Request.QueryString("fdate").ToString() = "" AndAlso Not Request.QueryString("Todate").ToString() = "" Then
-                    FilterCondition = FilterCondition & " and EmployeeOnDutyRecords.FromDate <= #" & Request.QueryString("Todate").ToString().Replace("#", "") & "# and EmployeeOnDutyRecords.ToDate >= #" & Request.QueryString("fdate").ToString().Replace("#", "") & "# and EmployeeOnDutyRecords.Status = 'Applied' "
+                    FilterCondition = FilterCondition & " and EmployeeOnDutyRecords.FromDate <= #" & Request.QueryString("Todate").ToString().Replace("#", "") & "# and EmployeeOnDutyRecords.ToDate >= #" & Request.QueryString("fdate").ToString().Replace("#", "") & "# "
                 End If
+                FilterCondition = FilterCondition & " and EmployeeOnDutyRecords.Status = 'Applied' "
 
                 If Not Request.QueryString("EId").ToString() = "" Then
                     FilterCondition = FilterCondition & " and Employees.EmployeeId LIKE  '" & Request.QueryString("EId").Replace("'", "''") & "%' "
