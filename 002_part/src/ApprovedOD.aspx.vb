@@ -59,8 +59,9 @@ Public Class ApprovedOD
                     If Not (TryFormatFilterDate(Request.QueryString("fdate").ToString, fromText) AndAlso TryFormatFilterDate(Request.QueryString("Todate").ToString, toText)) Then
                         Return
                     End If
-                    FilterCondition = FilterCondition & " and EmployeeOnDutyRecords.FromDate <= #" & toText & "# and EmployeeOnDutyRecords.ToDate >= #" & fromText & "# and EmployeeOnDutyRecords.Status = 'Approved' "
+                    FilterCondition = FilterCondition & " and EmployeeOnDutyRecords.FromDate <= #" & toText & "# and EmployeeOnDutyRecords.ToDate >= #" & fromText & "# "
                 End If
+                FilterCondition = FilterCondition & " and EmployeeOnDutyRecords.Status = 'Approved' "
                 If (Request.QueryString("EId").ToString <> "") Then
                     FilterCondition = FilterCondition & " and Employees.EmployeeId LIKE  '" & Request.QueryString("EId").Replace("'", "''") & "%' "
                 End If
