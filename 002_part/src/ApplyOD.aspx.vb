@@ -54,11 +54,12 @@ Partial Public Class ApplyOD
         Dim DateFrom, DateTo As DateTime
         ' An empty box leaves the date at its DateTime default. The check below stops before that
         ' default is used.
+        Dim validDates As Boolean = True
         If txt_FromDate.Text <> "" Then
-            DateFrom = Convert.ToDateTime(txt_FromDate.Text)
+            validDates = DateTime.TryParse(txt_FromDate.Text, DateFrom)
         End If
         If txt_ToDate.Text <> "" Then
-            DateTo = Convert.ToDateTime(txt_ToDate.Text)
+            validDates = DateTime.TryParse(txt_ToDate.Text, DateTo) AndAlso validDates
         End If
 
         If txt_FromDate.Text = "" Or txt_ToDate.Text = "" Then
@@ -66,7 +67,7 @@ Partial Public Class ApplyOD
             Exit Sub
         Else
             ' A From date equal to the To date is allowed.
-            If DateFrom > DateTo Then
+            If Not validDates OrElse DateFrom > DateTo Then
                 Page.ClientScript.RegisterStartupScript(Me.GetType(), "ErrorAlert", "alert('Select Fromdate and Todate Correctly.');", True)
                 Exit Sub
             End If
