@@ -92,10 +92,9 @@ Partial Public Class AssignLeavePage
     End Sub
 
     Protected Sub txt_ToDate_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
-        ' Both boxes must hold parseable dates here, since Convert.ToDateTime throws on empty or
-        ' unreadable text.
-        Dim FromDate As DateTime = Convert.ToDateTime(txt_FromDate.Text)
-        Dim Todate As DateTime = Convert.ToDateTime(txt_ToDate.Text)
+        ' Unreadable or empty dates leave the duration list as it is.
+        Dim FromDate, Todate As DateTime
+        If Not (DateTime.TryParse(txt_FromDate.Text, FromDate) AndAlso DateTime.TryParse(txt_ToDate.Text, Todate)) Then Exit Sub
 
         ' Part-day duration applies only to a single-day leave, so the duration list is enabled
         ' only when both dates are equal.
@@ -144,18 +143,19 @@ Partial Public Class AssignLeavePage
         End If
         ' Dates are parsed only when present; an empty box leaves the default Date value, and the
         ' empty check just below stops the request.
+        Dim validDates As Boolean = True
         If txt_FromDate.Text <> "" Then
-            FrmDt = Convert.ToDateTime(txt_FromDate.Text)
+            validDates = DateTime.TryParse(txt_FromDate.Text, FrmDt)
         End If
         If txt_ToDate.Text <> "" Then
-            Todt = Convert.ToDateTime(txt_ToDate.Text)
+            validDates = DateTime.TryParse(txt_ToDate.Text, Todt) AndAlso validDates
         End If
 
         If txt_FromDate.Text = "" OrElse txt_ToDate.Text = "" Then
             Me.Page.ClientScript.RegisterStartupScript(Me.GetType(), "ErrorAlert", "alert('Select Fromdate and Todate .');", True)
             Exit Sub
         End If
-        If FrmDt > Todt Then
+        If Not validDates OrElse FrmDt > Todt Then
             Me.Page.ClientScript.RegisterStartupScript(Me.GetType(), "ErrorAlert", "alert('Select Fromdate and Todate Correctly.');", True)
             Exit Sub
         End If
