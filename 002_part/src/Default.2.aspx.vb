@@ -14,7 +14,7 @@ Public Class _Default1
             lblErr.Text = "Invalid Login Details"
 
         Else
-            If ((ds.Tables(0).Rows(0)("ESSRole").ToString() = "Normal User") And (rbtn.SelectedValue.ToString() = "Department Head")) Then
+            If ((ds.Tables(0).Rows(0)("ESSRole").ToString() <> "HR Executive") And (rbtn.SelectedValue.ToString() = "Department Head")) Then
                 lblErr.Text = "You Don't have Permission to access"
             Else
                 Session("DepartmentId") = ds.Tables(0).Rows(0)("DepartmentId")
