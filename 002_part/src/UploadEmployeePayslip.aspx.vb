@@ -152,8 +152,7 @@ Public Class UploadEmployeePayslip
     End Sub
 
     ''' <summary>
-    ''' The comparison is exact and case-sensitive, so ".PDF" or a name with no extension sets
-    ''' booRes to False.
+    ''' The comparison ignores case, so ".PDF" passes; a name with no extension sets booRes to False.
     ''' </summary>
     Public Sub ValidateFile(ByRef booRes As Boolean)
         Dim allowedExtensions As String() = {"pdf"}
@@ -161,7 +160,7 @@ Public Class UploadEmployeePayslip
         Dim blnFound As Boolean = False
 
         For i As Integer = 0 To allowedExtensions.Length - 1
-            If strExtension = "." & allowedExtensions(i) Then
+            If String.Equals(strExtension, "." & allowedExtensions(i), StringComparison.OrdinalIgnoreCase) Then
                 blnFound = True
                 Exit For
             End If
