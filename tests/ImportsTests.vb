@@ -55,12 +55,14 @@ Public Class ImportsTests
         Assert.Contains("Records Inserted: 2  and Records Updated: 0.", w.Html)
         ImportCsv(w, c, "SL,EmployeeId,EmployeeName" & vbLf & "1,B" & u & ",Ravi Kumar" & vbLf)
         Assert.Contains("Records Inserted: 0  and Records Updated: 1.", w.Html)
+        ImportCsv(w, c, "SL,EmployeeId,EmployeeName" & vbLf & "1,C" & u & ",Chandra" & vbLf)
         Export(w, "/ExportEmployees.aspx", c, "staff.csv", "Stores " & u)
         Assert.StartsWith("SL,EmployeeId,EmployeeName,DepartmentName,Designation,EmploymentType,", w.Html)
         Assert.Contains(vbCrLf & "1,B" & u & ",Ravi Kumar,Stores " & u & ",Clerk " & u & ",Contract " & u & ",", w.Html)
         Assert.DoesNotContain("A" & u, w.Html)
         Export(w, "/ExportEmployees.aspx", c, "staff.csv", "Sales")
         Assert.Contains(",A" & u & ",Asha Rao,Sales,Manager,Permanent,,,,,2020-01-15,", w.Html)
+        Assert.Contains(",C" & u & ",Chandra,Sales,", w.Html)
     End Sub
 
     <Fact>
@@ -77,6 +79,11 @@ Public Class ImportsTests
         Dim w = Web.Admin(), c = NewCompany(w)
         Upload(w, "/ImportEmployeesOfficial.aspx", c, "EmployeeOfficial.xlsx")
         Assert.Contains("Total 2 Employee official details imported.<", w.Html)
+        ' The import gives each employee a login of its id and no role, which heads no department.
+        Dim l As New Web
+        l.Get("Default.aspx")
+        l.Post("drpLoginType", "Employee", "__EVENTTARGET", "drpLoginType")
+        Assert.Contains("You Don't have Permission to access", l.Post("txtLogin", "X101", "txtPassword", "X101", "rbtn", "Department Head", "btnLogin", "Login"))
         Upload(w, "/ImportEmployeesPersonal.aspx", c, "EmployeePersonal.xls")
         Assert.Contains("Total 1 Employee personal details imported.Some error occured", w.Html)
         Assert.Contains("<td>X999</td><td>&nbsp;</td><td>2</td><td>First add official details</td>", w.Html)

@@ -131,6 +131,9 @@ Public Class RecordsTests
         w.Post("__EVENTTARGET", grid, "__EVENTARGUMENT", Regex.Match(row, "'(e\d+)'").Groups(1).Value)
         w.Post(grid & "$3", "12", "__EVENTTARGET", grid, "__EVENTARGUMENT", Regex.Match(w.Html, "'(u\d+)'").Groups(1).Value)
         Assert.Matches(Leave & "<.*>12<.*>3<.*>9<", w.Html)
+        w.Post("__EVENTTARGET", grid, "__EVENTARGUMENT", Regex.Match(row, "'(e\d+)'").Groups(1).Value)
+        w.Post(grid & "$3", "", "__EVENTTARGET", grid, "__EVENTARGUMENT", Regex.Match(w.Html, "'(u\d+)'").Groups(1).Value)
+        Assert.Matches(Leave & "<.*>12<.*>3<.*>9<", w.Html)
         w.Get("/AddEdit/employee/EmployeeLeaveRecords.aspx?EmployeeId=" & AnnId)
         w.Follow(Year & "-05-04", "Edit")
         w.Post("drpValue", "1/2 Day", "btnOK", "Save")
@@ -171,6 +174,11 @@ Public Class RecordsTests
         Assert.Contains("Error: Duplicate Record.", w.Html)
         For Each days In {New String() {"-09-03", "-09-05"}, New String() {"-09-01", "-09-03"}}
             AddForTagged(w, "AddODRecord", "1", "txtFromDate", Year & days(0), "txtToDate", Year & days(1), "drpInTimeHr", "10", "drpOutTimeHr", "11")
+        Next
+        Assert.Contains("Error: Duplicate Record.", w.Html)
+        ' The duplicate is the first of the ticked employees.
+        For Each ticked In {"0", "0,1"}
+            AddForTagged(w, "AddODRecord", ticked, "txtFromDate", Year & "-09-10", "txtToDate", Year & "-09-10", "drpInTimeHr", "10", "drpOutTimeHr", "11")
         Next
         Assert.Contains("Error: Duplicate Record.", w.Html)
     End Sub
