@@ -137,6 +137,7 @@ Partial Class AddEdit_AddEmployeeToDepartmentHead
         Dim pageSize As Int32
         Try
             pageSize = CInt(txtPageSize.Text)
+            If pageSize = 0 Then pageSize = 100
         Catch ex As Exception
             pageSize = 100
         End Try

@@ -130,6 +130,7 @@ Partial Class ShiftScheduling
 
         Try
             pageSize = txtPageSize.Text
+            If pageSize = 0 Then pageSize = 100
         Catch ex As Exception
             pageSize = 100
         End Try
