@@ -139,7 +139,7 @@ Partial Public Class ImportEmployeesOfficial
                 Dim k As Integer = 0
 
                 Dim objDb As New FenreNorLibrary.DatabaseOp
-                Dim iFailed As Integer = 0
+                Dim iUpdated As Integer = 0
                 Dim iSuccess As Integer = 0
                 Dim sCompanyFailed As String = ""
 
@@ -434,7 +434,7 @@ Partial Public Class ImportEmployeesOfficial
                                 iSuccess += 1
                             End If
                             If iRes = 2 Then
-                                iFailed += 1
+                                iUpdated += 1
                             End If
 
                             If departmentAdd = True Then
@@ -466,12 +466,12 @@ Partial Public Class ImportEmployeesOfficial
                 End While
 
                 If sCompanyFailed = "" Then
-                    ltlMessage.Text = "Total " & (iSuccess + iFailed).ToString & " Employee official details imported."
+                    ltlMessage.Text = "Total " & (iSuccess + iUpdated).ToString & " Employee official details imported."
                 Else
                     lblError.Visible = True
                     GridView1.DataSource = dtResult
                     GridView1.DataBind()
-                    ltlMessage.Text = "Total " & (iSuccess + iFailed).ToString & " Employee official details imported.Some error occured while importing.You can see the error by clicking Display Error link."
+                    ltlMessage.Text = "Total " & (iSuccess + iUpdated).ToString & " Employee official details imported.Some error occured while importing.You can see the error by clicking Display Error link."
                 End If
 
             Catch ex As Exception
