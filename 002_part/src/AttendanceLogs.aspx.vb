@@ -29,7 +29,7 @@ Partial Class AttendanceLogs
     End Sub
     Public Sub CreateGrid()
         Dim Am As New AttendanceManagement
-        Dim aaDS As New DataSet
+        Dim attendanceDS As New DataSet
         Dim CompanyId As Integer = 0
         Dim DepartmentId As Integer = 0
         Dim CodeFilter As String = txtId.Text
@@ -90,10 +90,10 @@ Partial Class AttendanceLogs
                 DepartmentId = CType(drpDepartment.SelectedValue, Integer)
             Catch ex As Exception
             End Try
-            Am.GetAttendanceLogs(aaDS, strFilter, CompanyId, DepartmentId, CodeFilter, NameFilter, PageSize, PageNumber, TotalRecords,
+            Am.GetAttendanceLogs(attendanceDS, strFilter, CompanyId, DepartmentId, CodeFilter, NameFilter, PageSize, PageNumber, TotalRecords,
                       CType(Session("SystemUserId"), Integer), " AttendanceDate,EmployeeId,EmployeeCode,EmployeeName" &
                        ",ShiftCode,InTime,OutTime,LateComing,EarlyGoing,LeaveDuration,LeaveDetails,OnDuty,WorkDuration,OverStay,BreakHrs,Status")
-            grid1.DataSource = aaDS
+            grid1.DataSource = attendanceDS
             grid1.DataBind()
             Session("TotalRecords") = TotalRecords
             ' TotalRecords / PageSize is a floating division rounded to Integer, so this line
