@@ -13,7 +13,7 @@ Public Class EssTests
         Sql(String.Join("", {"EmployeeLeaves", "EmployeeOnDutyRecords", "EmployeeShifts", "Attendance", "EmployeePayslips", "DepartmentHeads"}.Select(Function(t) $"DELETE FROM {t} WHERE EmployeeId {mine};")) &
             "DELETE FROM DeviceLogs WHERE UserId = 'ESS1'; DELETE FROM Employees WHERE CompanyId = 1301; DELETE FROM Companies WHERE CompanyId = 1301;" &
             "DELETE FROM Departments WHERE DepartmentId IN (1301, 1302); DELETE FROM Designations WHERE DesignationId = 1301; DELETE FROM EmploymentTypes WHERE EmploymentTypeId = 1301;" &
-            "DELETE FROM LeaveTypes WHERE LeaveTypeId = 1301; DELETE FROM Shifts WHERE ShiftId = 1301; DELETE FROM HolidayGroups WHERE HolidayGroupId IN (1301, 1302);" &
+            "DELETE FROM LeaveTypes WHERE LeaveTypeId IN (1301, 1302); DELETE FROM Shifts WHERE ShiftId = 1301; DELETE FROM HolidayGroups WHERE HolidayGroupId IN (1301, 1302);" &
             "DELETE FROM Holidays WHERE HolidayGroupId IN (1301, 1302); DELETE FROM CompanyDocuments WHERE CompanyId = 1301;" &
             "INSERT INTO Companies (CompanyId, CompanyName) VALUES (1301, 'Ess Co');" &
             "INSERT INTO Departments (DepartmentId, CompanyId, DepartmentName) VALUES (1301, 1301, 'Ess Sales'), (1302, 1301, 'Ess Stores');" &
@@ -193,6 +193,23 @@ Public Class EssTests
         w.Post("__EVENTTARGET", "grdselfleave", "__EVENTARGUMENT", "Delete$0")
         Assert.Contains("Leave Deleted Successfully.", w.Html)
         Assert.Contains("No Records Found", w.Html)
+        w.Get("AssignLeavePage.aspx")
+        w.Post("txt_FromDate", $"{Y}/04/07", "txt_ToDate", $"{Y}/04/07", "lstHeads", "bala@ess.test", "btn_Apply", "Apply")
+        Assert.Contains("alert('Select LeaveType.')", w.Html)
+        Sql("INSERT INTO LeaveTypes (LeaveTypeId, LeaveType, LeaveTypeCode) VALUES (1302, 'Ess Gone', 'EGN')")
+        w.Get("AssignLeavePage.aspx")
+        Sql("DELETE FROM LeaveTypes WHERE LeaveTypeId = 1302")
+        w.Post("drp_LeaveType", "1302", "__EVENTTARGET", "drp_LeaveType")
+        w.Post("txt_FromDate", $"{Y}/04/07", "txt_ToDate", $"{Y}/04/07", "lstHeads", "bala@ess.test", "btn_Apply", "Apply")
+        Assert.Contains("alert('You don\'t have Leave Balance to apply for this Leavetype')", w.Html)
+        ' Half day chosen for one date, then the range made three days: three full days.
+        w.Get("AssignLeavePage.aspx")
+        w.Post("drp_LeaveType", "1301", "__EVENTTARGET", "drp_LeaveType")
+        w.Post("txt_FromDate", $"{Y}/04/08", "txt_ToDate", $"{Y}/04/08", "__EVENTTARGET", "txt_ToDate")
+        w.Post("drp_Duration", "0.5", "txt_ToDate", $"{Y}/04/10", "__EVENTTARGET", "txt_ToDate")
+        w.Post("lstHeads", "bala@ess.test", "btn_Apply", "Apply")
+        w.Get(Range("UnapprovedLeave"))
+        Assert.Contains($"<td>{Y}-04-08</td><td>{Y}-04-10</td><td>3</td>", w.Html)
     End Sub
 
     <Fact>

@@ -120,7 +120,7 @@ Partial Public Class AssignLeavePage
         Dim Todt As New Date
 
         Dim EmailIds As String
-        If drp_LeaveType.SelectedValue.ToString = "" Then
+        If drp_LeaveType.SelectedValue.ToString = "" Or drp_LeaveType.SelectedValue.ToString = "0" Then
             Me.Page.ClientScript.RegisterStartupScript(Me.GetType(), "Alert", "alert('Select LeaveType.');", True)
             drp_LeaveType.Focus()
             Exit Sub
@@ -162,7 +162,7 @@ Partial Public Class AssignLeavePage
         ' This relies on the text written by the leave type change handler, so the balance box
         ' must be refreshed whenever the type changes.
         If txt_LeaveBalance.Text = "NA" Then
-            Me.Page.ClientScript.RegisterStartupScript(Me.GetType(), "ErrorAlert", "alert('You don't have Leave Balance to apply for this Leavetype');", True)
+            Me.Page.ClientScript.RegisterStartupScript(Me.GetType(), "ErrorAlert", "alert('You don\'t have Leave Balance to apply for this Leavetype');", True)
             Exit Sub
         End If
 
@@ -176,6 +176,8 @@ Partial Public Class AssignLeavePage
 
 
         Else
+            ' Part-day durations apply to a single date only, so a range counts full days.
+            drp_Duration.SelectedIndex = 0
             dtdifference = Todt - FrmDt
             ' The range counts both ends, so 3rd to 5th gives 2 days of difference plus 1, that is
             ' 3 days.
