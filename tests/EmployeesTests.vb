@@ -116,6 +116,18 @@ Public Class EmployeesTests
         Assert.Contains("value=""2024-02-03""", w.Html)
         Assert.Contains("src=""data:image/jpg;base64,", w.Html)
         Assert.Matches("selected=""selected"" value=""\d+"">" & Manager, w.Html)
+        ' Fay's fingerprint, from a USB file, stays when another admin opens Bob's page before she is saved.
+        Dim fay = Web.Unique("F")
+        w.Get("/ImportUsersfromUSB.aspx")
+        w.Post("drpCompny", "=" & Co, "__EVENTTARGET", "ctl00$ContentPlaceHolder1$drpCompny")
+        w.Upload("fileUpload", "users.txt", Text.Encoding.ASCII.GetBytes($"UserId={fay}{vbLf}UserName=Fay{vbLf}FpCount=1{vbLf}Fp=AQID{vbLf}"), "btnLoad", "Load")
+        w.Post("drpDepartment", "=" & Dept, "chkFpSelect", "on", "btnDownload", "Import")
+        Dim fayId = Regex.Match(List(w, "txtId", fay), "EditEmployee.aspx\?EmployeeId=(\d+)").Groups(1).Value
+        w.Get("/AddEdit/employee/EditEmployee.aspx?EmployeeId=" & fayId)
+        Web.Admin().Get("/AddEdit/employee/EditEmployee.aspx?EmployeeId=" & id)
+        w.Post("Sex", "rdBtnFemale", "btnOK", "Save")
+        w.Get("EditEmployee.aspx?EmployeeId=" & fayId)
+        Assert.Contains("lblFpCount"">1<", w.Html)
         w.Get("EditEmployeePersonal.aspx?EmployeeId=" & id)
         Assert.Contains("Male children count must be a number.", w.Post("txtMaleChildCount", "two", "btnOK", "Save"))
         w.Post("txtMaleChildCount", "2", "txtContactNo", "555-1", "txtDOB", "1990-05-06", "txtHobbies", "Chess", "btnOK", "Save")

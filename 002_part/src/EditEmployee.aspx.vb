@@ -6,12 +6,54 @@ Imports FenreNorLibrary.EmployeeManagement
 Partial Class AddEdit_EditEmployee
     Inherits System.Web.UI.Page
 
-    Public Shared isFPChanged As Boolean = False
-    Public Shared isFaceChanged As Boolean = False
-    Public Shared EmployeeFp() As Byte = Nothing
-    Public Shared EmployeeFace() As Byte = Nothing
-    Public Shared EmployeeFpCount As Integer = 0
-    Public Shared EmployeeFaceCount As Integer = 0
+    Public Shared Property isFPChanged As Boolean
+        Get
+            Return CBool(HttpContext.Current.Session("isFPChanged"))
+        End Get
+        Set(ByVal value As Boolean)
+            HttpContext.Current.Session("isFPChanged") = value
+        End Set
+    End Property
+    Public Shared Property isFaceChanged As Boolean
+        Get
+            Return CBool(HttpContext.Current.Session("isFaceChanged"))
+        End Get
+        Set(ByVal value As Boolean)
+            HttpContext.Current.Session("isFaceChanged") = value
+        End Set
+    End Property
+    Public Shared Property EmployeeFp As Byte()
+        Get
+            Return TryCast(HttpContext.Current.Session("EmployeeFp"), Byte())
+        End Get
+        Set(ByVal value As Byte())
+            HttpContext.Current.Session("EmployeeFp") = value
+        End Set
+    End Property
+    Public Shared Property EmployeeFace As Byte()
+        Get
+            Return TryCast(HttpContext.Current.Session("EmployeeFace"), Byte())
+        End Get
+        Set(ByVal value As Byte())
+            HttpContext.Current.Session("EmployeeFace") = value
+        End Set
+    End Property
+    Public Shared Property EmployeeFpCount As Integer
+        Get
+            Return CInt(HttpContext.Current.Session("EmployeeFpCount"))
+        End Get
+        Set(ByVal value As Integer)
+            HttpContext.Current.Session("EmployeeFpCount") = value
+        End Set
+    End Property
+    Public Shared Property EmployeeFaceCount As Integer
+        Get
+            Return CInt(HttpContext.Current.Session("EmployeeFaceCount"))
+        End Get
+        Set(ByVal value As Integer)
+            HttpContext.Current.Session("EmployeeFaceCount") = value
+        End Set
+    End Property
     Public Shared Property pic As Byte()
         Get
             Return TryCast(HttpContext.Current.Session("EmployeePic"), Byte())
