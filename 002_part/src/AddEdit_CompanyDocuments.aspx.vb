@@ -53,7 +53,7 @@ Public Class AddEdit_CompanyDocuments
             objC.DeleteCompanyDocument(nCompanyId, CInt(Session("SystemUserId").ToString))
             LoadGrid()
         Catch ex As Exception
-
+            ltlMessage.Text = ex.Message
         End Try
     End Sub
 
